@@ -1,0 +1,71 @@
+Namespace BookMaker
+Partial Class CssDiyForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents butOneClick As System.Windows.Forms.Button
+    Friend WithEvents butExit As System.Windows.Forms.Button
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents tbCreator As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNewbiePadCreator As System.Windows.Forms.Label
+    Friend WithEvents tbTeam As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents tbPubDate As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNewbiePadPubdate As System.Windows.Forms.Label
+    Friend WithEvents tbPublisher As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNewbiePadPublisher As System.Windows.Forms.Label
+    Friend WithEvents tbTranslator As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents tbAuthor As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNewbiePadAuthor As System.Windows.Forms.Label
+    Friend WithEvents tbBookName As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNewbiePadBookname As System.Windows.Forms.Label
+    Friend WithEvents butObject As System.Windows.Forms.Button
+    Friend WithEvents tbPathSave As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents butSource As System.Windows.Forms.Button
+    Friend WithEvents tbSource As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cbCutDepth As System.Windows.Forms.ComboBox
+    Friend WithEvents cbShowDepth As System.Windows.Forms.ComboBox
+    Friend WithEvents PictureBoxCover As System.Windows.Forms.PictureBox
+    Friend WithEvents btCoverOpen As System.Windows.Forms.Button
+    Friend WithEvents cbCutPrefix As System.Windows.Forms.ComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents tbDescription As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents tbBookType As System.Windows.Forms.TextBox
+    Friend WithEvents LabelNewbiePadType As System.Windows.Forms.Label
+    Friend WithEvents tbBookVer As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents CheckBoxHowtoreadPage As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxContentsPage As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxTitlePage As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxCoverPage As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxCopyrightPage As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBoxAboutPage As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripContainerMain As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripProgressBar3 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents TabControlBook As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageBook As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageOld As System.Windows.Forms.TabPage
+    Friend WithEvents DataGridViewBook As System.Windows.Forms.DataGridView
+    Friend WithEvents ButtonCancel As System.Windows.Forms.Button
+    Friend WithEvents ButtonApply As System.Windows.Forms.Button
+    Friend WithEvents TableLayoutPanelCover As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents PanelButtons As System.Windows.Forms.Panel
+    Friend WithEvents TabPageStyle As System.Windows.Forms.TabPage
+    Friend WithEvents ButtonCover As System.Windows.Forms.Button
+    Friend WithEvents ButtonSave As System.Windows.Forms.Button
+    Friend WithEvents ButtonAdd As System.Windows.Forms.Button
+    Friend WithEvents TabPageMaking As System.Windows.Forms.TabPage
+    Friend WithEvents DataGridViewMaking As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ComboBoxCssSelect As System.Windows.Forms.ComboBox
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+End Class
+End Namespace

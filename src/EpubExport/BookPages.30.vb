@@ -1,0 +1,247 @@
+Imports System.Text.RegularExpressions
+Imports Ebook.Metadata
+Imports Ebook.Text
+Imports Ebook.Navigation
+Imports Localization
+
+Namespace EpubExport
+Partial Module BookPages
+
+#Region "存储路径"
+#End Region
+
+#Region "其他变量"
+#Region "ccm"
+    Public Enum IndentStyle
+        Unset
+        Basic
+        Detailed
+        Full
+    End Enum
+    Public Enum AnnotationMode
+        None
+        ByHeading
+        ByParagraph
+        ByFile
+    End Enum
+    Public Enum WritingDirection
+        Before
+        After
+    End Enum
+    Public Enum ExportFormat2
+        Text
+        Image
+        Table
+        Note
+        Cover
+    End Enum
+    Public Enum ExportMode
+        Lowest = 1
+        Low
+        BelowNormal
+        Normal
+        AboveNormal
+        High
+        Highest
+    End Enum
+    Public Enum CssItem
+        Level0
+        Level1
+        Level2
+        Level3
+        Level4
+        Level5
+    End Enum
+    Public Structure CoverOptions
+        Public Title As String
+        Public FileName As String
+        Public Identifier As String
+        Public Level As CssItem
+        Public Summary As String
+        Public Source As String
+        Public Notes As String
+    End Structure
+    Public Enum HtmlStyle
+        Hidden
+        Visible
+    End Enum
+    Public Enum DisplayStyle
+        Plain
+        Emphasized
+    End Enum
+#End Region
+#End Region
+
+#Region "版本控制"
+
+    ''' <summary>
+    ''' 拆分为单个主题
+    ''' </summary>
+    Public Function SplitContentIntoFiles(content As String, worker As System.ComponentModel.BackgroundWorker) As Integer
+        Dim astrData As String
+
+        '标题类型
+        Dim cutTag As String
+        ReportStepProgress(worker, False, UiLocalizer.Resources.GetString("PromptMSplit", UiLocalizer.UiCulture))
+        ' An empty cutDepth falls back to depth 2, and any value outside 1 to 6 reaches Case Else,
+        ' which also splits at h1 and h2.
+        cutTag = IIf(BookTable.Rows(CurrentRowIndex)("cutDepth") = "", 2, BookTable.Rows(CurrentRowIndex)("cutDepth"))
+        Dim findTag As String = Nothing
+        Select Case cutTag
+            Case "1"
+                findTag = "h1"
+            Case "2"
+                findTag = "h[1-2]"
+            Case "3"
+                findTag = "h[1-3]"
+            Case "4"
+                findTag = "h[1-4]"
+            Case "5"
+                findTag = "h[1-5]"
+            Case "6"
+                findTag = "h[1-6]"
+            Case Else
+                findTag = "h[1-2]"
+        End Select
+        ReportStepProgress(worker, False, UiLocalizer.Resources.GetString("PromptMSplitTag", UiLocalizer.UiCulture) + "...")
+        ' The marker is inserted into the content and later split on, so the regex form in ss must
+        ' stay the escaped twin of s.
+        Dim s As String = "^c^"
+        Dim ss As String = "\^c\^"
+        Dim cap As String
+        Dim rep As String
+        Dim brfind As Boolean = False
+        Dim brCount As Integer = 0
+
+        '寻找同行的 标题
+
+        rep = "(?<n>\n)(?<main><" + findTag + "[^<>]*>)"
+        cap = "${n}" + s + "${main}"
+        If System.Text.RegularExpressions.Regex.IsMatch(content, rep) Then
+            content = System.Text.RegularExpressions.Regex.Replace(content, rep, cap)
+            brfind = True
+        End If
+
+        '没有找到同行的，做段落的处理
+        If Not brfind Then
+            Dim zd As Integer
+            Dim lines() As String
+            Dim Count As Integer
+            Dim Minline As Integer
+            Dim i As Integer
+            Dim m As Integer
+            lines = Regex.Split(content, "\r?\n")
+            Count = lines.Count
+            Minline = BookTable.Rows(CurrentRowIndex)("CutParagraphs")
+            zd = Int(Count / Minline)
+            For m = 1 To zd - 1
+                i = Minline * m + 1
+                If i = 1 Then Continue For
+                If i = lines.Count - 1 Then Continue For
+                ' From each cut point, the search moves forward to the next line that starts with
+                ' one of these block tags. The marker then opens that line and never splits inside
+                ' a tag.
+                While Not (Left(lines(i), 2).ToLower = "<h".ToLower Or
+                    Left(lines(i), 2).ToLower = "<p".ToLower Or
+                    Left(lines(i), 2).ToLower = "<t".ToLower Or
+                    Left(lines(i), 2).ToLower = "<d".ToLower Or
+                    Left(lines(i), 2).ToLower = "<s".ToLower Or
+                    Left(lines(i), 2).ToLower = "<u".ToLower Or
+                    Left(lines(i), 2).ToLower = "<o".ToLower)
+                    i = i + 1
+                End While
+                lines(i) = s + lines(i)
+                brCount = brCount + 1
+
+            Next
+            ' Lines are joined again with CRLF whatever the original line ending was.
+            content = Join(lines, vbCrLf)
+        End If
+        Dim k As Integer = 0
+        Dim f As String = "((.*\r?\n)*?)" + "\^c\^"
+        Dim parts() As String
+        Dim header As String
+        Dim sections() As String
+        parts = System.Text.RegularExpressions.Regex.Split(content, ss)
+        For Each fragment As String In parts
+            '自动命名
+            ReportStepProgress(worker, True, String.Format(UiLocalizer.Resources.GetString("PromptMSplitFile", UiLocalizer.UiCulture) + "{0}/{1}", CStr(k + 1), parts.Count))
+            ' Leading lines that hold only empty paragraphs or spaces are dropped before the
+            ' emptiness check.
+            fragment = System.Text.RegularExpressions.Regex.Replace(fragment, "^((<p>)*[\s| 　|\b&nbsp;\b|\b&#160;\b]*(</p>)*)*\r?\n", "")
+            fragment = System.Text.RegularExpressions.Regex.Replace(fragment, "^(<br />\r?\n)*", "")
+            ' A skipped fragment does not advance k, so file numbers stay contiguous.
+            If fragment = "" Then Continue For
+            If fragment = "&nbp;" Then Continue For
+            ReDim Preserve sections(k)
+            sections(k) = fragment
+            Dim sectionLines() As String = Regex.Split(sections(k), "\r?\n")
+            Dim title As String = sectionLines(0).Trim
+            Dim headTag As String = ""
+            ' This only matches when the first line is one complete heading with no nested tags or
+            ' slashes.
+            Dim r As Match = Regex.Match(title, "<(h\d)[^<>\/]*>([^<>\/]*)</(h[^<>\/]*)>")
+            If r.Success Then '断开的标题
+                headTag = r.Groups(1).Value
+                title = r.Groups(2).Value
+            End If
+            If title = "封面" AndAlso IsOxenBook() Then Continue For        '不拆分封面
+            ' The first part, or a part that does not open with a heading, is tagged at the cut
+            ' depth and titled from its first line with the tags removed.
+            If k = 0 Or headTag = "" Then
+                headTag = "h" + cutTag.ToString
+                title = Regex.Replace(sectionLines(0), "<br />", " ")
+                title = Regex.Replace(sectionLines(0), "</?[^>]+>", "")
+            End If
+            Dim Tag As New NavPoint
+            Tag = CreateSection(k + 1, title, headTag)
+            ' A summary heading always sets Publisher. A notes heading sets it only while
+            ' Publisher is still empty.
+            If FileEncodings.ContainsToken(Tag.Identifier, UiLocalizer.Resources.GetString("strHeadingBriefs", UiLocalizer.UiCulture)) Then
+                BookInfo.Publisher = sections(k)
+            End If
+            If BookInfo.Publisher = "" And FileEncodings.ContainsToken(Tag.Identifier, UiLocalizer.Resources.GetString("strHeadingNotes", UiLocalizer.UiCulture)) Then
+                BookInfo.Publisher = sections(k)
+            End If
+            If CurrentItem.Href = "copyright" Then
+                Dim t As String = Regex.Replace(sections(k), "</?[^>]+>", "")
+                WriteTextFile(Tag.Href + ".txt", TempDirectory, t)
+            End If
+            If CurrentItem.Href = "backcover" Then
+                Debug.Print(sections(k))
+                Dim t As String = Regex.Replace(sections(k), "</?[^>]+>", "")
+                Debug.Print(t)
+                WriteTextFile(Tag.Href + ".txt", TempDirectory, t)
+            End If
+            ReportStepProgress(worker, False, String.Format(UiLocalizer.Resources.GetString("PromptMTag", UiLocalizer.UiCulture) + "{0}/{1}-" + UiLocalizer.Resources.GetString("PromptMTagSave", UiLocalizer.UiCulture) + "-{2}", Tag.Order, CStr(ChapterItems.Count), Tag.Identifier))
+            header = GetXhtmlHeader() + vbCrLf + "<head>" + vbCrLf + "  <title>" & Tag.Identifier & "</title>" + vbCrLf +
+                "  <link href=" + """" + StylesheetFolder + "/" + StylesheetName + """ rel=" + """stylesheet""" + " type=" + """text/css" + """ />" + vbCrLf +
+                "</head>" + vbCrLf + vbCrLf +
+                "<body>" + vbCrLf
+
+            astrData = header & sections(k) & GetXhtmlFooter()
+            If CurrentItem.Label <> "annotation.xhtml" Then WriteTextFile(Tag.Label, OutputFolder3, astrData)
+            k = k + 1
+        Next
+        ' This is the number of sections kept minus one, so three written sections return 2.
+        Return k - 1
+
+    End Function
+
+    ''' <summary>
+    ''' 去字符
+    ''' </summary>
+
+    Public Function StripControlChars(ByVal text As String) As String
+
+        text = text.Replace(ChrW(1), "")
+        text = text.Replace(ChrW(2), "")
+        text = text.Replace(ChrW(3), "")
+        Return text
+    End Function
+
+
+#End Region
+
+End Module
+End Namespace
