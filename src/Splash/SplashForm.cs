@@ -1,6 +1,6 @@
 namespace Splash
 {
-    using bg;
+    using Microsoft.VisualBasic.ApplicationServices;
     using Microsoft.VisualBasic;
     using Microsoft.VisualBasic.CompilerServices;
     using System;
@@ -39,6 +39,8 @@ namespace Splash
         private Label labelStartBField;
 
         private static List<WeakReference> instanceList = new List<WeakReference>();
+        private static readonly AssemblyInfo Info = new AssemblyInfo(System.Reflection.Assembly.GetEntryAssembly() ?? typeof(SplashForm).Assembly);
+        private static System.Globalization.CultureInfo currentCulture;
 
         [DebuggerNonUserCode()]
         private static void TrackInstance(object instance)
@@ -422,20 +424,20 @@ namespace Splash
             string sloganA, sloganB, cultureName;
             bool matched;
 
-            matched = !string.IsNullOrEmpty(h.bt.bqk.Info.Title);
-            if (matched) ApplicationTitle.Text = h.bt.bqk.Info.Title;
+            matched = !string.IsNullOrEmpty(Info.Title);
+            if (matched) ApplicationTitle.Text = Info.Title;
             else
             {
-                ApplicationTitle.Text = System.IO.Path.GetFileNameWithoutExtension(h.bt.bqk.Info.AssemblyName);
+                ApplicationTitle.Text = System.IO.Path.GetFileNameWithoutExtension(Info.AssemblyName);
             }
 
-            Version.Text = string.Format(Strings.Trim(Version.Text), Strings.Trim(Conversions.ToString(h.bt.bqk.Info.Version.Major)), Strings.Trim(Conversions.ToString(h.bt.bqk.Info.Version.Minor)));
-            Copyright.Text = h.bt.bqk.Info.Copyright;
+            Version.Text = string.Format(Strings.Trim(Version.Text), Strings.Trim(Conversions.ToString(Info.Version.Major)), Strings.Trim(Conversions.ToString(Info.Version.Minor)));
+            Copyright.Text = Info.Copyright;
 
-            ce.lk = System.Threading.Thread.CurrentThread.CurrentCulture;
+            currentCulture = System.Threading.Thread.CurrentThread.CurrentCulture;
             sloganA = "";
             sloganB = "";
-            cultureName = ce.lk.Name;
+            cultureName = currentCulture.Name;
 
             matched = (cultureName == "zh-CN") || (cultureName == "zh-SG");
             if (matched)
