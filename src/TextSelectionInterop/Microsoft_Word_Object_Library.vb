@@ -26,20 +26,20 @@ Public Interface ITextSelection
 	''' application then uses its own default.
 	''' </summary>
 	<DispId(101)> _
-	Sub Collapse(<InAttribute(), [Optional]()> ByRef Direction As Object)
+	Sub Collapse(<InAttribute(), [Optional]()> Optional ByRef Direction As Object = Nothing)
 
 	<DispId(104)> _
 	Sub InsertAfter(<InAttribute()> ByVal Text As String)
 
 	<DispId(122)> _
-	Sub InsertBreak(<InAttribute(), [Optional]()> ByRef Type As Object)
+	Sub InsertBreak(<InAttribute(), [Optional]()> Optional ByRef Type As Object = Nothing)
 
 	''' <summary>
 	''' Any of the four arguments may be Type.Missing. The call returns a range rather than moving
 	''' only the selection.
 	''' </summary>
 	<DispId(173)> _
-	Function [GoTo](<InAttribute(), [Optional]()> ByRef [What] As Object, <InAttribute(), [Optional]()> ByRef [Which] As Object, <InAttribute(), [Optional]()> ByRef Count As Object, <InAttribute(), [Optional]()> ByRef Name As Object) As RangeInterop.IRange
+	Function [GoTo](<InAttribute(), [Optional]()> Optional ByRef [What] As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef [Which] As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef Count As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef Name As Object = Nothing) As RangeInterop.IRange
 
 	<DispId(507)> _
 	Sub TypeText(<InAttribute()> ByVal Text As String)
@@ -89,7 +89,7 @@ Public Interface IItemList
 	''' Only Range is required. Pass Type.Missing for each optional argument not needed.
 	''' </summary>
 	<DispId(103)> _
-	Function Add(<InAttribute()> ByVal Range As RangeInterop.IRange, <InAttribute(), [Optional]()> ByRef Columns As Object, <InAttribute(), [Optional]()> ByRef Rows As Object, <InAttribute(), [Optional]()> ByRef DefaultTableBehavior As Object, <InAttribute(), [Optional]()> ByRef AutoFitBehavior As Object, <InAttribute(), [Optional]()> ByRef RecordCount As Object, <InAttribute(), [Optional]()> ByRef NumColumns As Object, <InAttribute(), [Optional]()> ByRef RecordSeparator As Object, <InAttribute(), [Optional]()> ByRef InitialColumnWidth As Object, <InAttribute(), [Optional]()> ByRef UseSmartQuotes As Object, <InAttribute(), [Optional]()> ByRef Encoding As Object, <InAttribute(), [Optional]()> ByRef DelimOptions As Object) As Deletions.IDeletableRange
+	Function Add(<InAttribute()> ByVal Range As RangeInterop.IRange, <InAttribute(), [Optional]()> Optional ByRef Columns As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef Rows As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef DefaultTableBehavior As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef AutoFitBehavior As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef RecordCount As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef NumColumns As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef RecordSeparator As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef InitialColumnWidth As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef UseSmartQuotes As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef Encoding As Object = Nothing, <InAttribute(), [Optional]()> Optional ByRef DelimOptions As Object = Nothing) As Deletions.IDeletableRange
 End Interface
 
 End Namespace
