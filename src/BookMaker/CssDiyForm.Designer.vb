@@ -109,7 +109,6 @@ Partial Public Class CssDiyForm
     Friend WithEvents _paddingBottomComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents _pageTopLabel As System.Windows.Forms.Label
     Friend WithEvents _cssFileTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents _panel1 As System.Windows.Forms.Panel
     Friend WithEvents _cssAdvanceSplitContainer As System.Windows.Forms.SplitContainer
     Friend WithEvents _cssSelectorListView As System.Windows.Forms.ListView
     Friend WithEvents _marginRightComboBox As System.Windows.Forms.ComboBox
@@ -255,7 +254,6 @@ Partial Public Class CssDiyForm
     Friend WithEvents _epubModStatusLabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents _versionStatusLabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents _mainSplitContainer As System.Windows.Forms.SplitContainer
-    Friend WithEvents _splitContainer2 As System.Windows.Forms.SplitContainer
     Friend WithEvents _tableLayout3 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents _addBookTableLayout As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents _newbieStep1Label As System.Windows.Forms.Label

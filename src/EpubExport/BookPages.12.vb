@@ -13,7 +13,7 @@ Partial Module BookPages
     Public Sub LoadBookInfo()
         Dim clsid As New Guid("00020906-0000-0000-C000-000000000046")
         Dim doc As Interop.WordDocument
-        doc = Activator.CreateInstance(Type.GetTypeFromCLSID(clsid))
+        doc = New Interop.WordDocument()
         Dim i As Integer
         BookInfo = Nothing
         BookInfo = New Ebook.Metadata.BookMetadata

@@ -13,45 +13,145 @@ Partial Module BookPages
 #Region "其他变量"
 #Region "ccm"
     Public Enum IndentStyle
-        Unset
-        Basic
-        Detailed
-        Full
+        Normal = 0
+        Css = 0
+        gNoIndent = 0
+        None = 1
+        DropCap = 1
+        gIndent2NotAlignTop = 1
+        Space = 2
+        gIndent2 = 2
+        Diy = 3
+        Original = 3
+        gIndent2NotAlign = 3
     End Enum
     Public Enum AnnotationMode
-        None
-        ByHeading
-        ByParagraph
-        ByFile
+        InPage = 0
+        SeparateFile = 1
+        Endnotes = 1
+        inLine = 1
     End Enum
     Public Enum WritingDirection
-        Before
-        After
+        Horizontal = 0
+        Vertical = 1
+        Verticality = 1
+        DoubleDefault = 2
     End Enum
     Public Enum ExportFormat2
-        Text
-        Image
-        Table
-        Note
-        Cover
+        Epub2 = 0
+        Epub = 0
+        SingleFile = 0
+        DAISY_202 = 0
+        DTBook = 0
+        Epub3 = 1
+        Epub32 = 2
+        Epub3Fixed = 2
+        EpubFixedLayout = 2
+        Html = 2
+        Kindle = 2
+        azw3f = 2
+        Mobi6 = 3
+        Mobi = 3
+        Mobi7 = 3
+        PlainText = 3
+        Mobi8 = 4
+        Azw3 = 4
+        Kf8 = 4
     End Enum
     Public Enum ExportMode
-        Lowest = 1
-        Low
-        BelowNormal
-        Normal
-        AboveNormal
-        High
-        Highest
+        Doc = 0
+        WordToEpub = 0
+        WordTwoThr = 0
+        Docx = 1
+        Wps = 1
+        WpsOffice = 1
+        WordHtmlToEpub = 1
+        Txt = 2
+        TxtToEpub = 2
+        WpsInside = 2
+        Txts = 3
+        Texts = 3
+        TxtsToEpub = 3
+        Markdown = 4
+        MarkdownToEpub = 4
+        BookRTF = 4
+        Html = 5
+        HtmlToEpub = 5
+        Chm = 6
+        ChmToEpub = 6
+        Left = 6
+        Guider = 0
+        Friendly = 1
+        Netizen = 2
+        Expert = 3
+        Totle = 5
     End Enum
+    ' Values of the edition record's fields. Each field has its own names; the lowest of each
+    ' is 0, which is what an unregistered copy has.
     Public Enum CssItem
-        Level0
-        Level1
-        Level2
-        Level3
-        Level4
-        Level5
+        None = 0
+        Common = 0
+        bdINI = 0
+        键 = 0
+        Free = 0
+        jsauNone = 0
+        Unregistered = 0
+        EasyMode = 0
+        Minimal = 0
+        Txt = 0
+        Simple = 0
+        Trial = 1
+        Pocket = 1
+        bdLite = 1
+        文 = 1
+        jsauClass = 1
+        ExpertLite = 1
+        Rtf = 1
+        Rising = 2
+        bdStandard = 2
+        jsauSpan = 2
+        Basic = 2
+        Awe = 2
+        Multi = 2
+        MultiSimple = 2
+        Standard = 3
+        Convenient = 3
+        bdPro = 3
+        jsauImg = 3
+        Epub = 3
+        Professional = 4
+        Touching = 4
+        bdFull = 4
+        jsauText = 4
+        Extended = 4
+        Mobi = 4
+        Enterprise = 5
+        Full = 5
+        Microsoft = 5
+        Advanced = 6
+        Ultimate = 7
     End Enum
+    Public Enum EditionLevel
+        Trial
+        Basic
+        Standard
+        Professional
+        Enterprise
+    End Enum
+    Public Enum enmMode
+        Lite
+        STD
+        PRO
+        Stuff
+        Sons
+    End Enum
+    Public Enum enu_Clean_Outline
+        H1toH5
+        H1toH7
+        H1toH9
+        AllLevels
+    End Enum
+    ' The edition (licence) record: every gate in the program reads it.
     Public Structure CoverOptions
         Public Title As String
         Public FileName As String
@@ -60,14 +160,27 @@ Partial Module BookPages
         Public Summary As String
         Public Source As String
         Public Notes As String
+        Public Mode As CssItem
+        Public Kind As CssItem
+        Public CssLevel As CssItem
+        Public CssMode As CssItem
+        Public BookForm As CssItem
+        Public OutlineMode As enu_Clean_Outline
+        Public CurModifiedIniCount As Integer
+        Public epubstar_versionType As String
+        Public epubstar_subAppVer As String
     End Structure
     Public Enum HtmlStyle
-        Hidden
-        Visible
+        gNoChange = 0
+        Hidden = 1
+        Visible = 1
     End Enum
     Public Enum DisplayStyle
-        Plain
-        Emphasized
+        Beside = 0
+        SideBySide = 0
+        Floating = 1
+        Float = 1
+        NoFloat = 2
     End Enum
 #End Region
 #End Region

@@ -101,7 +101,7 @@ Partial Module BookPages
         Dim SelectorTagAll As String = Nothing
         ss = "~"
         tt = "`"
-        For K = 0 To ExportSettingsForm.DataGridViewSelectorTag.RowCount - 1
+        For K As Integer = 0 To ExportSettingsForm.DataGridViewSelectorTag.RowCount - 1
             ' Rows with an empty first cell are skipped entirely.
             If Trim(CType(ExportSettingsForm.DataGridViewSelectorTag.Item(0, K).Value, String)) <> "" Then
                 Dim ij As String

@@ -9,7 +9,7 @@ Partial Module BookPages
     ''' (702), plus 11 unit cells for each selector (297). Every one of those column names has to
     ''' exist in the table, because a single unknown name throws.
     ''' </summary>
-    Public Function BuildStylesheet(ByVal rowIndex As Integer) As String
+    Public Function BuildPageStylesheet(ByVal rowIndex As Integer) As String
         Dim ruleTitle As String = Nothing
         ' These are declared outside the Try block, and each one is later assigned the local array
         ' of its own block. Assigning an array copies only the reference, so bodyRule and body

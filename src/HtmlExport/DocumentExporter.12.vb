@@ -42,7 +42,7 @@ Namespace HtmlExport
         Public Sub TrimParagraphIndent(段落 As IParagraph)
             Dim i As Integer
             Dim 範囲 As IRange
-            Dim 文書 As WordDocument = BookPages.WordDocument
+            Dim 文書 As Interop.WordDocument = BookPages.WordDocument
 
             範囲 = 文書.Range(段落.Range.Start, 段落.Range.End)
 

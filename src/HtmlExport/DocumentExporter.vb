@@ -21,15 +21,15 @@ Partial Module DocumentExporter
         Try
             'Start applicaiton
             Dim WordGUID As New Guid("000209FF-0000-0000-C000-000000000046")
-            BookPages.WordApp = Activator.CreateInstance(Type.GetTypeFromCLSID(WordGUID))
+            BookPages.WordApp = CreateObject("Word.Application")
             If BookPages.WordApp Is Nothing Then
                 MsgBox(BookPages.GeneratorName & UiLocalizer.Resources.GetString("PromptWordVer", UiLocalizer.UiCulture))
                 Return False
             End If
             WordGUID = New Guid("00020906-0000-0000-C000-000000000046")
-            BookPages.WordDocument = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(WordGUID)), WordDocument)
+            BookPages.WordDocument = New WordDocument()
             WordGUID = New Guid("00020906-0000-0000-C000-000000000046")
-            BookPages.ActiveDocument = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(WordGUID)), WordDocument)
+            BookPages.ActiveDocument = New WordDocument()
 
             '初始化
             ProgressForm.pgbSub.Minimum = 0
@@ -68,7 +68,7 @@ Partial Module DocumentExporter
             BookPages.ReportStepProgress(by, True, UiLocalizer.Resources.GetString("PromptMPreOpensource", UiLocalizer.UiCulture))
             If BookPages.WordApp Is Nothing Then
                 WordGUID = New Guid("000209FF-0000-0000-C000-000000000046")
-                BookPages.WordApp = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(WordGUID)), k.WordApplication)
+                BookPages.WordApp = CType(CreateObject("Word.Application"), k.WordApplication)
             End If
 
             '禁止显示
