@@ -73,7 +73,7 @@ Partial Public Class CssDiyForm
     End Sub
     Private Sub OnSettingsDialogLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         ' ShowDialog is modal, so this form waits until the settings dialog closes.
-        Hosting.HostContext.Forms.SettingsForm.ShowDialog()
+        ' No settings form is part of this program: SettingsForm.ShowDialog()
     End Sub
     ''' <summary>
     ''' Despite its name, this runs on every text change of tbPathSave, so the save paths are
@@ -83,7 +83,7 @@ Partial Public Class CssDiyForm
         BookPages.UpdateSavePaths()
     End Sub
     Private Sub OnShowFormButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Hosting.HostContext.Forms.CoverForm.Show()
+        ' No cover form is part of this program: CoverForm.Show()
     End Sub
     ''' <summary>
     ''' The tooltip shows "column, row", for example "0, 4" for the date cell. This matches the row

@@ -378,7 +378,7 @@ Partial Public Class CssDiyForm
     Private Sub OpenInWordClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemFileCreateWord.Click
         ' The /t switch makes Word start a new document based on the template rather than open the
         ' template itself.
-        Process.Start("winword.exe", " /t" & BookPages.HtmlWordTemplate)
+        Process.Start("winword.exe", " /t" & BookPages.WordTemplatePath)
     End Sub
 
     Private Sub CloseButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemFileExit.Click
@@ -517,31 +517,31 @@ Partial Public Class CssDiyForm
         ' The indices 0 to 4 used by these handlers must match the order of the tab pages. Each
         ' one also forces the options panel visible.
         TabControlBook.SelectedIndex = 0
-        BookPages.ViewBookOptions = True
+        BookPages.ToolStripModeOptions = True
         ApplyBookOptionsLayout()
     End Sub
 
     Private Sub SelectBookTabOneClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemMakingInfo.Click
         TabControlBook.SelectedIndex = 1
-        BookPages.ViewBookOptions = True
+        BookPages.ToolStripModeOptions = True
         ApplyBookOptionsLayout()
     End Sub
 
     Private Sub SelectBookTabTwoClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemSelectorTag.Click
         TabControlBook.SelectedIndex = 2
-        BookPages.ViewBookOptions = True
+        BookPages.ToolStripModeOptions = True
         ApplyBookOptionsLayout()
     End Sub
 
     Private Sub SelectBookTabThreeClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemStyles.Click
         TabControlBook.SelectedIndex = 3
-        BookPages.ViewBookOptions = True
+        BookPages.ToolStripModeOptions = True
         ApplyBookOptionsLayout()
     End Sub
 
     Private Sub SelectBookTabFourClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemCoverDIY.Click
         TabControlBook.SelectedIndex = 4
-        BookPages.ViewBookOptions = True
+        BookPages.ToolStripModeOptions = True
         ApplyBookOptionsLayout()
     End Sub
 
@@ -591,12 +591,12 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub ToggleRulerClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemViewBookList.Click
-        BookPages.ViewBookList = Not BookPages.ViewBookList
+        BookPages.ToolStripModeList = Not BookPages.ToolStripModeList
         ApplyBookListLayout()
     End Sub
 
     Private Sub ToggleTabsClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemViewBookOptions.Click
-        BookPages.ViewBookOptions = Not BookPages.ViewBookOptions
+        BookPages.ToolStripModeOptions = Not BookPages.ToolStripModeOptions
         ApplyBookOptionsLayout()
     End Sub
 
@@ -672,7 +672,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub ShowFirstDialogClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemRegistry.Click
-        My.Forms.RegistryForm.ShowDialog()
+        My.Forms.RegistrationForm.ShowDialog()
     End Sub
 
     Private Sub ShowPreviewClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemDonate.Click
@@ -688,7 +688,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub ShowSecondDialogClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemAbout.Click
-        My.Forms.AboutForm.ShowDialog()
+        My.Forms.AboutBox.ShowDialog()
     End Sub
 
 #End Region

@@ -187,7 +187,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub OnSettingsClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Call ca.HostContext.Forms.SettingsDialog.ShowDialog()
+        ' No settings dialog is part of this program: Call SettingsDialog.ShowDialog()
     End Sub
 
     Private Sub OnSaveConfigClick(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -250,7 +250,7 @@ Partial Module BookPages
                 Case "开本"
                     BookInfo.Date = bookRow.Cells(0).Value
                 Case "页码"
-                    BookInfo.PageCount = bookRow.Cells(0).Value
+                    BookInfo.Pages = bookRow.Cells(0).Value
                 Case "字数"
                     BookInfo.Format = bookRow.Cells(0).Value
                 Case "ISBN"

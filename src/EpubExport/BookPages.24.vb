@@ -183,7 +183,7 @@ Partial Module BookPages
         ChDrive(Microsoft.VisualBasic.Left(BookDirectory, 2))
         ChDir(BookDirectory)
         Dim r As Object
-        r = ay.ProcessHelper.RunAndWait(BookDirectory + "\epubcab.bat")
+        r = StartHiddenProcess(BookDirectory + "\epubcab.bat")
         If r = 0 Then
             ProgressForm.lblInfo.BackColor = System.Drawing.Color.LightYellow
             ProgressForm.lblInfo.Height = 126

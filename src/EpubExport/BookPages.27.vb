@@ -78,8 +78,8 @@ Partial Module BookPages
             stb2d = stcp & "开本／" & BookInfo.[Date] & stcpz & vbCrLf
         End If
 
-        If BookInfo.PageCount <> "" Then
-            stb2m = stcp & "页码／" & BookInfo.PageCount & stcpz & vbCrLf
+        If BookInfo.Pages <> "" Then
+            stb2m = stcp & "页码／" & BookInfo.Pages & stcpz & vbCrLf
         End If
 
         If BookInfo.Format <> "" Then

@@ -176,10 +176,10 @@ Partial Module BookPages
                 MsgBox("It's worth waiting the html format support.")
                 ' Puts the menu back to the EpubMod mode saved in the config, so the unsupported
                 ' choice does not stay selected.
-                ExportSettingsForm.ApplyEpubMode(ReadConfigValue("Menu", "EpubMod", Nothing))
+                ExportSettingsForm.OpenFileByExtension(ReadConfigValue("Menu", "EpubMod", Nothing))
             Case ExportMode.Chm
                 MsgBox("It's worth waiting the chm format support.")
-                ExportSettingsForm.ApplyEpubMode(ReadConfigValue("Menu", "EpubMod", Nothing))
+                ExportSettingsForm.OpenFileByExtension(ReadConfigValue("Menu", "EpubMod", Nothing))
         End Select
         Return result
     End Function
@@ -331,7 +331,6 @@ Partial Module BookPages
         DocumentExporter.ReleaseWordObjects()
         ExportSettingsForm.Dispose()
         ExportSettingsForm.Close()
-        MainForm.Close()
     End Sub
 
     ''' <summary>
@@ -609,7 +608,7 @@ Partial Module BookPages
     Public Sub LoadOptionsIntoForm()
         ExportSettingsForm.Text = GeneratorName
         ProgressForm.Text = GeneratorName
-        AboutForm.Text = GeneratorName
+        My.Forms.AboutBox.Text = GeneratorName
 
         ' Beta builds skip the update check, so DefaultTemplatePath keeps its previous value in
         ' that case.

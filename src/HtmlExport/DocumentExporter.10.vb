@@ -17,10 +17,10 @@ Partial Module DocumentExporter
         ' An id is attached only when the paragraph's outline level equals the current entry's
         ' level and that level is from 3 to MaxDepth. Levels 1 and 2 never get an id, and only the
         ' h3 to h9 tags below use h_id.
-        Dim t_h As Boolean = p1.OutlineLevel = BookPages.CurrentEntry.Level AndAlso (BookPages.CurrentEntry.Level > 2 And BookPages.CurrentEntry.Level <= BookPages.MaxDepth)
+        Dim t_h As Boolean = p1.OutlineLevel = BookPages.CurrentEntry.Size AndAlso (BookPages.CurrentEntry.Size > 2 And BookPages.CurrentEntry.Size <= BookPages.MaxDepth)
         Dim h_id As String
         If t_h Then
-            h_id = " id = """ & BookPages.CurrentEntry.Id & """"
+            h_id = " id = """ & BookPages.CurrentEntry.Properties & """"
         Else
             h_id = ""
         End If

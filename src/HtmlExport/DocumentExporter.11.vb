@@ -16,14 +16,14 @@ Partial Module DocumentExporter
         ' The id attribute goes only on the heading that is the current contents entry, and only
         ' for levels 3 through MaxDepth. For example, with MaxDepth 4, a level-3 heading gets an
         ' id and a level-2 heading does not. VB's And evaluates every term.
-        If para.OutlineLevel = BookPages.CurrentEntry.Level And BookPages.CurrentEntry.Level > 2 And BookPages.CurrentEntry.Level <= BookPages.MaxDepth Then
+        If para.OutlineLevel = BookPages.CurrentEntry.Size And BookPages.CurrentEntry.Size > 2 And BookPages.CurrentEntry.Size <= BookPages.MaxDepth Then
             withId = 1
         Else
             withId = 0
         End If
         Dim idAttr As String
         If withId Then
-            idAttr = " id = """ & BookPages.CurrentEntry.Id & """"
+            idAttr = " id = """ & BookPages.CurrentEntry.Properties & """"
         Else
             idAttr = ""
         End If

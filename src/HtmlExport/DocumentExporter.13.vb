@@ -18,8 +18,8 @@ Partial Module DocumentExporter
         ' Only outline levels 3 through MaxDepth get an id, and only the h3 and deeper tags use
         ' it, so h1 and h2 never carry one. For example, level 4 with MaxDepth 5 and anchor "a4"
         ' gives the tag <h4 id = "a4">.
-        If BookPages.CurrentEntry.OutlineLevel > 2 And BookPages.CurrentEntry.OutlineLevel <= BookPages.MaxDepth Then
-            str_Outline_Custom_ID = " id = """ & BookPages.CurrentEntry.OutlineAnchor & """"
+        If BookPages.CurrentEntry.Size > 2 And BookPages.CurrentEntry.Size <= BookPages.MaxDepth Then
+            str_Outline_Custom_ID = " id = """ & BookPages.CurrentEntry.Properties & """"
         Else
             str_Outline_Custom_ID = ""
         End If

@@ -7,7 +7,7 @@ Partial Module DocumentExporter
 	Public Sub ApplyHeadingTags(ByVal para As Paragraphs.IParagraph)
         ' The id is added only for depths 3 through MaxDepth. For example, depth 3 with MaxDepth 4
         ' gets an id, while depth 2 never does.
-        Dim sb As String = IIf(EpubExport.BookPages.CurrentEntry.csy > 2 And EpubExport.BookPages.CurrentEntry.csy <= EpubExport.BookPages.MaxDepth, " id = """ & EpubExport.BookPages.CurrentEntry.csz & """", "")
+        Dim sb As String = IIf(EpubExport.BookPages.CurrentEntry.Size > 2 And EpubExport.BookPages.CurrentEntry.Size <= EpubExport.BookPages.MaxDepth, " id = """ & EpubExport.BookPages.CurrentEntry.Properties & """", "")
         Dim bt As String = ""
         Dim bc As String = ""
 
@@ -38,7 +38,7 @@ Partial Module DocumentExporter
 	End Sub
 
     Public Sub ApplyStyleTags(ByVal para As Paragraphs.IParagraph)
-        Dim sb As String = IIf(EpubExport.BookPages.CurrentEntry.csy > 2 And EpubExport.BookPages.CurrentEntry.csy <= EpubExport.BookPages.MaxDepth, " id = """ & EpubExport.BookPages.CurrentEntry.csz & """", "")
+        Dim sb As String = IIf(EpubExport.BookPages.CurrentEntry.Size > 2 And EpubExport.BookPages.CurrentEntry.Size <= EpubExport.BookPages.MaxDepth, " id = """ & EpubExport.BookPages.CurrentEntry.Properties & """", "")
         Dim bt As String = ""
         Dim bc As String = ""
 

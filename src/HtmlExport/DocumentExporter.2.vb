@@ -118,7 +118,7 @@ Partial Module DocumentExporter
             ReplaceSoftReturns(BookPages.WordDocument.Range(System.Reflection.Missing.Value, System.Reflection.Missing.Value))
 
             ' 7    Change   HyperLinks
-            If Left(AssemblyInfo.Info.Version.ToString, 3) = "3.0" Then
+            If Left(My.Application.Info.Version.ToString, 3) = "3.0" Then
                 BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreHyperLinks", UiLocalizer.UiCulture))
                 ConvertHyperlinks(worker)
                 ' 3.1 增加  List的处理
@@ -200,10 +200,10 @@ Partial Module DocumentExporter
 
             ' The split works on the whole tagged text, so every tagging pass above has to finish
             ' before it runs.
-            BookPages.SplitFileCount = BookPages.SplitContentIntoFiles(BookPages.WordDocument.Content.Text, worker)
+            BookPages.ContentFileCount = BookPages.SplitContentIntoFiles(BookPages.WordDocument.Content.Text, worker)
             ' -1 from the split means failure; Word is released and the export stops before any
             ' book data is collected.
-            If BookPages.SplitFileCount = -1 Then
+            If BookPages.ContentFileCount = -1 Then
                 ReleaseWordObjects()
                 ProgressForm.Close()
                 Return False

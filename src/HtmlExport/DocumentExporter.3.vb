@@ -101,7 +101,7 @@ Partial Module DocumentExporter
             WrapTableMarkup(BookPages.WordDocument.Range())
 
             BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreObjects", UiLocalizer.UiCulture))
-            If BookPages.ObjectCount = -1 Then
+            If BookPages.ContentFileCount = -1 Then
                 ReleaseWordObjects()
 
                 ProgressForm.Close()

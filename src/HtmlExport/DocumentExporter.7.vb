@@ -135,10 +135,10 @@ Partial Module DocumentExporter
                 ' A section found under the briefs heading always sets BriefsText. A notes heading
                 ' is used only while BriefsText is still empty.
                 If FileEncodings.ContainsToken(currentHeading.Identifier, UiLocalizer.Resources.GetString("strHeadingBriefs", UiLocalizer.UiCulture)) Then
-                    BookPages.BookInfo.BriefsText = arrOrigSubDocRanges(intSection).Text
+                    BookPages.BookInfo.Publisher = arrOrigSubDocRanges(intSection).Text
                 End If
-                If BookPages.BookInfo.BriefsText = "" And FileEncodings.ContainsToken(currentHeading.Identifier, UiLocalizer.Resources.GetString("strHeadingNotes", UiLocalizer.UiCulture)) Then
-                    BookPages.BookInfo.BriefsText = arrOrigSubDocRanges(intSection).Text
+                If BookPages.BookInfo.Publisher = "" And FileEncodings.ContainsToken(currentHeading.Identifier, UiLocalizer.Resources.GetString("strHeadingNotes", UiLocalizer.UiCulture)) Then
+                    BookPages.BookInfo.Publisher = arrOrigSubDocRanges(intSection).Text
                 End If
 
                 ' The copy goes through the system clipboard, so whatever the clipboard held
@@ -299,10 +299,10 @@ Partial Module DocumentExporter
                 currentHeading = New Ebook.Navigation.NavPoint
                 currentHeading = BookPages.CreateSection(intSection + 1, strText, strTag1)
                 If FileEncodings.ContainsToken(currentHeading.Identifier, UiLocalizer.Resources.GetString("strHeadingBriefs", UiLocalizer.UiCulture)) Then
-                    BookPages.BookInfo.BriefsText = arrOrigSubDocRanges(intSection).Text
+                    BookPages.BookInfo.Publisher = arrOrigSubDocRanges(intSection).Text
                 End If
-                If BookPages.BookInfo.BriefsText = "" And FileEncodings.ContainsToken(currentHeading.Identifier, UiLocalizer.Resources.GetString("strHeadingNotes", UiLocalizer.UiCulture)) Then
-                    BookPages.BookInfo.BriefsText = arrOrigSubDocRanges(intSection).Text
+                If BookPages.BookInfo.Publisher = "" And FileEncodings.ContainsToken(currentHeading.Identifier, UiLocalizer.Resources.GetString("strHeadingNotes", UiLocalizer.UiCulture)) Then
+                    BookPages.BookInfo.Publisher = arrOrigSubDocRanges(intSection).Text
                 End If
 
                 docFragment.Range.Copy()

@@ -6,8 +6,8 @@ Partial Module DocumentExporter
         Dim 段落范围 As RangeInterop.IRange
         ' Only levels 3 through MaxDepth get an anchor id. Only the h3–h9 cases use it, so h1, h2
         ' and class paragraphs never carry an id.
-        If EpubExport.BookPages.CurrentEntry.Level > 2 And EpubExport.BookPages.CurrentEntry.Level <= EpubExport.BookPages.MaxDepth Then
-            段落信息 = " id = """ & EpubExport.BookPages.CurrentEntry.AnchorId & """"
+        If EpubExport.BookPages.CurrentEntry.Size > 2 And EpubExport.BookPages.CurrentEntry.Size <= EpubExport.BookPages.MaxDepth Then
+            段落信息 = " id = """ & EpubExport.BookPages.CurrentEntry.Properties & """"
         Else
             段落信息 = ""
         End If

@@ -27,11 +27,11 @@ Partial Class ProgressForm
         Me.pgbSub = New System.Windows.Forms.ProgressBar()
         Me.lblInfo = New System.Windows.Forms.Label()
         Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.CutLabel = New System.Windows.Forms.Label()
+        Me.lblCut = New System.Windows.Forms.Label()
         Me.lblData = New System.Windows.Forms.Label()
-        Me.HtmlLabel = New System.Windows.Forms.Label()
-        Me.CabLabel = New System.Windows.Forms.Label()
-        Me.OkLabel = New System.Windows.Forms.Label()
+        Me.lblHTML = New System.Windows.Forms.Label()
+        Me.lblCab = New System.Windows.Forms.Label()
+        Me.lblOK = New System.Windows.Forms.Label()
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -59,30 +59,30 @@ Partial Class ProgressForm
         Me.Panel1.AutoSize = True
         Me.Panel1.BackgroundImage = CType(resources.GetObject("Panel1.BackgroundImage"), System.Drawing.Image)
         Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.Panel1.Controls.Add(Me.CutLabel)
+        Me.Panel1.Controls.Add(Me.lblCut)
         Me.Panel1.Controls.Add(Me.lblData)
-        Me.Panel1.Controls.Add(Me.HtmlLabel)
-        Me.Panel1.Controls.Add(Me.CabLabel)
-        Me.Panel1.Controls.Add(Me.OkLabel)
+        Me.Panel1.Controls.Add(Me.lblHTML)
+        Me.Panel1.Controls.Add(Me.lblCab)
+        Me.Panel1.Controls.Add(Me.lblOK)
         Me.Panel1.Location = New System.Drawing.Point(13, 145)
         Me.Panel1.Margin = New System.Windows.Forms.Padding(4)
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Size = New System.Drawing.Size(650, 106)
         Me.Panel1.TabIndex = 7
         '
-        'CutLabel
+        'lblCut
         '
-        Me.CutLabel.BackColor = System.Drawing.Color.Transparent
-        Me.CutLabel.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.CutLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.19469!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.CutLabel.ForeColor = System.Drawing.Color.White
-        Me.CutLabel.Location = New System.Drawing.Point(5, 70)
-        Me.CutLabel.Margin = New System.Windows.Forms.Padding(5)
-        Me.CutLabel.Name = "CutLabel"
-        Me.CutLabel.Size = New System.Drawing.Size(124, 28)
-        Me.CutLabel.TabIndex = 7
-        Me.CutLabel.Text = "章节分割 》"
-        Me.CutLabel.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.lblCut.BackColor = System.Drawing.Color.Transparent
+        Me.lblCut.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblCut.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.19469!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblCut.ForeColor = System.Drawing.Color.White
+        Me.lblCut.Location = New System.Drawing.Point(5, 70)
+        Me.lblCut.Margin = New System.Windows.Forms.Padding(5)
+        Me.lblCut.Name = "lblCut"
+        Me.lblCut.Size = New System.Drawing.Size(124, 28)
+        Me.lblCut.TabIndex = 7
+        Me.lblCut.Text = "章节分割 》"
+        Me.lblCut.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         '
         'lblData
         '
@@ -98,47 +98,47 @@ Partial Class ProgressForm
         Me.lblData.Text = "收集信息 》"
         Me.lblData.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         '
-        'HtmlLabel
+        'lblHTML
         '
-        Me.HtmlLabel.BackColor = System.Drawing.Color.Transparent
-        Me.HtmlLabel.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.HtmlLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.19469!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.HtmlLabel.ForeColor = System.Drawing.Color.White
-        Me.HtmlLabel.Location = New System.Drawing.Point(263, 70)
-        Me.HtmlLabel.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
-        Me.HtmlLabel.Name = "HtmlLabel"
-        Me.HtmlLabel.Size = New System.Drawing.Size(124, 28)
-        Me.HtmlLabel.TabIndex = 8
-        Me.HtmlLabel.Text = "章节标记 》"
-        Me.HtmlLabel.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.lblHTML.BackColor = System.Drawing.Color.Transparent
+        Me.lblHTML.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblHTML.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.19469!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblHTML.ForeColor = System.Drawing.Color.White
+        Me.lblHTML.Location = New System.Drawing.Point(263, 70)
+        Me.lblHTML.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
+        Me.lblHTML.Name = "lblHTML"
+        Me.lblHTML.Size = New System.Drawing.Size(124, 28)
+        Me.lblHTML.TabIndex = 8
+        Me.lblHTML.Text = "章节标记 》"
+        Me.lblHTML.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         '
-        'CabLabel
+        'lblCab
         '
-        Me.CabLabel.BackColor = System.Drawing.Color.Transparent
-        Me.CabLabel.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.CabLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.19469!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.CabLabel.ForeColor = System.Drawing.Color.White
-        Me.CabLabel.Location = New System.Drawing.Point(391, 70)
-        Me.CabLabel.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
-        Me.CabLabel.Name = "CabLabel"
-        Me.CabLabel.Size = New System.Drawing.Size(124, 28)
-        Me.CabLabel.TabIndex = 9
-        Me.CabLabel.Text = "生成打包 》"
-        Me.CabLabel.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.lblCab.BackColor = System.Drawing.Color.Transparent
+        Me.lblCab.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblCab.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.19469!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblCab.ForeColor = System.Drawing.Color.White
+        Me.lblCab.Location = New System.Drawing.Point(391, 70)
+        Me.lblCab.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
+        Me.lblCab.Name = "lblCab"
+        Me.lblCab.Size = New System.Drawing.Size(124, 28)
+        Me.lblCab.TabIndex = 9
+        Me.lblCab.Text = "生成打包 》"
+        Me.lblCab.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         '
-        'OkLabel
+        'lblOK
         '
-        Me.OkLabel.BackColor = System.Drawing.Color.Transparent
-        Me.OkLabel.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.OkLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.19469!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.OkLabel.ForeColor = System.Drawing.Color.White
-        Me.OkLabel.Location = New System.Drawing.Point(520, 70)
-        Me.OkLabel.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
-        Me.OkLabel.Name = "OkLabel"
-        Me.OkLabel.Size = New System.Drawing.Size(124, 28)
-        Me.OkLabel.TabIndex = 10
-        Me.OkLabel.Text = "完成 !"
-        Me.OkLabel.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.lblOK.BackColor = System.Drawing.Color.Transparent
+        Me.lblOK.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblOK.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.19469!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblOK.ForeColor = System.Drawing.Color.White
+        Me.lblOK.Location = New System.Drawing.Point(520, 70)
+        Me.lblOK.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
+        Me.lblOK.Name = "lblOK"
+        Me.lblOK.Size = New System.Drawing.Size(124, 28)
+        Me.lblOK.TabIndex = 10
+        Me.lblOK.Text = "完成 !"
+        Me.lblOK.TextAlign = System.Drawing.ContentAlignment.BottomCenter
         '
         'FormProgress
         '
@@ -161,10 +161,10 @@ Partial Class ProgressForm
     Friend WithEvents pgbSub As System.Windows.Forms.ProgressBar
     Friend WithEvents lblInfo As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents CutLabel As System.Windows.Forms.Label
+    Friend WithEvents lblCut As System.Windows.Forms.Label
     Friend WithEvents lblData As System.Windows.Forms.Label
-    Friend WithEvents HtmlLabel As System.Windows.Forms.Label
-    Friend WithEvents CabLabel As System.Windows.Forms.Label
-    Friend WithEvents OkLabel As System.Windows.Forms.Label
+    Friend WithEvents lblHTML As System.Windows.Forms.Label
+    Friend WithEvents lblCab As System.Windows.Forms.Label
+    Friend WithEvents lblOK As System.Windows.Forms.Label
 End Class
 End Namespace

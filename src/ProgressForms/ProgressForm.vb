@@ -4,7 +4,7 @@ Public Class ProgressForm
 
     Private Sub Form_TeraCopyProgress_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Marks the first stage, chapter splitting, as active when the form loads.
-        CutLabel.BackColor = Color.Green
+        lblCut.BackColor = Color.Green
         lblInfo.Text = "现在开始处理文档……"
     End Sub
 

@@ -30,6 +30,7 @@ Public Class BookMetadata
     Public Property SortKey As String
     Public Property Editor As String
     Public Property Version As String
+    Public Property Pages As String
     Public Property IsFixedLayout As Boolean
     Public Property IsEdited As Boolean
     Public Property IsLocked As Boolean
