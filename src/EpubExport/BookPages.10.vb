@@ -317,7 +317,7 @@ Partial Module BookPages
     Public Sub UpdateSavePaths()
         Dim trimPath As String
 
-        trimPath = Trim(My.Forms.ExportSettingsForm.tbPathSave.Text)                       '@since 2013-5-6
+        trimPath = Trim(My.Forms.CssDiyForm.tbPathSave.Text)                       '@since 2013-5-6
 
 
         ' A path without a backslash leaves both OutputFolder and BookFileName empty.

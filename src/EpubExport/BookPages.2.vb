@@ -38,7 +38,7 @@ Partial Module BookPages
 
         rowHeaders = Regex.Split(Localization.UiLocalizer.Resources.GetString("DataGridViewBookRowHeader", Localization.UiLocalizer.UiCulture), ",")
         For i = 0 To rowHeaders.Length - 1
-            With My.Forms.ExportSettingsForm.DataGridViewBook
+            With My.Forms.CssDiyForm.DataGridViewBook
                 If Localization.UiLocalizer.Initialized Then
                     ' Rows are added only when the localizer is initialized. Otherwise the grid
                     ' must already hold at least as many rows as there are headers, or Rows(i)
@@ -51,7 +51,7 @@ Partial Module BookPages
         Next
 
         'DataGridViewMaking
-        With My.Forms.ExportSettingsForm.DataGridViewMaking
+        With My.Forms.CssDiyForm.DataGridViewMaking
             s1 = Localization.UiLocalizer.Resources.GetString("DataGridViewMakingRowHeader", Localization.UiLocalizer.UiCulture)
             rowHeaders = Regex.Split(s1, ",")
             For i = 0 To rowHeaders.Length - 1
@@ -79,10 +79,10 @@ Partial Module BookPages
             .Item(0, 14).ToolTipText = Localization.UiLocalizer.Resources.GetString("DataGridViewMakingToolTipText14", Localization.UiLocalizer.UiCulture)
         End With
 
-        My.Forms.ExportSettingsForm.InitializeLayout()
+        My.Forms.CssDiyForm.InitializeLayout()
         'Load styles.xml
         LoadStylesXml()
-        My.Forms.ExportSettingsForm.TabPageCover.ToolTipText = Localization.UiLocalizer.Resources.GetString("TabPageCoverToolTipText", Localization.UiLocalizer.UiCulture)
+        My.Forms.CssDiyForm.TabPageCover.ToolTipText = Localization.UiLocalizer.Resources.GetString("TabPageCoverToolTipText", Localization.UiLocalizer.UiCulture)
 
         If My.Computer.FileSystem.FileExists(TemplateEpubXmlPath) Then
             ' The template overwrites the working file on every start, so edits saved to
@@ -92,7 +92,7 @@ Partial Module BookPages
             s1 = Localization.UiLocalizer.Resources.GetString("PromptEpubxmlres", Localization.UiLocalizer.UiCulture)
             MsgBox(s1, MsgBoxStyle.Exclamation, System.Windows.Forms.Application.ProductName)
             HtmlExport.DocumentExporter.ReleaseWordObjects()
-            My.Forms.ExportSettingsForm.Close()
+            My.Forms.CssDiyForm.Close()
         End If
 
         If My.Computer.FileSystem.FileExists(EpubXmlPath) Then
@@ -103,11 +103,11 @@ Partial Module BookPages
             s1 = Localization.UiLocalizer.Resources.GetString("PromptEpubxml", Localization.UiLocalizer.UiCulture)
             MsgBox(s1 & vbCrLf & EpubXmlPath, MsgBoxStyle.Exclamation, System.Windows.Forms.Application.ProductName)
             HtmlExport.DocumentExporter.ReleaseWordObjects()
-            My.Forms.ExportSettingsForm.Close()
+            My.Forms.CssDiyForm.Close()
         End If
         BookTable = BookDataSet.Tables("epub")
 
-        With My.Forms.ExportSettingsForm.DataGridViewBookList
+        With My.Forms.CssDiyForm.DataGridViewBookList
             .Visible = False
             .Visible = True
         End With
@@ -115,7 +115,7 @@ Partial Module BookPages
         LoadBookDetails()
 
         Dim p As String
-        With My.Forms.ExportSettingsForm.DataGridViewBook
+        With My.Forms.CssDiyForm.DataGridViewBook
             ' Rows 0 to 12 are filled, so the book header string must yield at least 13 entries.
             .Rows(0).Cells(0).Value = ReadConfigValue("Bookinfo", "Title", Nothing)
             .Rows(1).Cells(0).Value = ReadConfigValue("Bookinfo", "Author", Nothing)
@@ -136,7 +136,7 @@ Partial Module BookPages
             .Rows(12).Cells(0).Value = IIf(p = "", Localization.UiLocalizer.Resources.GetString("strNoticeText", Localization.UiLocalizer.UiCulture), p)
         End With
 
-        With My.Forms.ExportSettingsForm.DataGridViewMaking
+        With My.Forms.CssDiyForm.DataGridViewMaking
             .Rows(0).Cells(0).Value = ReadConfigValue("Options", "TocDepth", Nothing)
             .Rows(1).Cells(0).Value = ReadConfigValue("Options", "CutDepth", Nothing)
             .Rows(2).Cells(0).Value = ReadConfigValue("Options", "CutParagraphs", Nothing)
@@ -175,7 +175,7 @@ Partial Module BookPages
         ' once the source kind is known.
         RefreshView()
 
-        With My.Forms.ExportSettingsForm
+        With My.Forms.CssDiyForm
             .ComboBoxCssDiyPageUp.Text = ReadConfigValue("diy", "bodyMargin-top", Nothing)
             .ComboBoxCssDiyPageRight.Text = ReadConfigValue("diy", "bodyMargin-right", Nothing)
             .ComboBoxCssDiyPageBottom.Text = ReadConfigValue("diy", "bodyMargin-bottom", Nothing)
@@ -195,11 +195,11 @@ Partial Module BookPages
 
         ' This index must be below the item count that LoadStylesXml put in the combo box, or
         ' setting SelectedIndex throws. That is why it runs after LoadStylesXml.
-        My.Forms.ExportSettingsForm.ComboBoxCssSelect.SelectedIndex = ReadConfigValue("Style", "DefaultID", Nothing)
+        My.Forms.CssDiyForm.ComboBoxCssSelect.SelectedIndex = ReadConfigValue("Style", "DefaultID", Nothing)
         coverWidth = ReadConfigValue("Cover", "Width", Nothing)
         coverHeight = ReadConfigValue("Cover", "Height", Nothing)
-        My.Forms.ExportSettingsForm.DomainUpDownCoverWidth.Text = CStr(coverWidth)
-        My.Forms.ExportSettingsForm.DomainUpDownCoverHeight.Text = CStr(coverHeight)
+        My.Forms.CssDiyForm.DomainUpDownCoverWidth.Text = CStr(coverWidth)
+        My.Forms.CssDiyForm.DomainUpDownCoverHeight.Text = CStr(coverHeight)
         FitCoverPadToPanel(coverWidth, coverHeight)
         '设置封面背景色
         coverColor = ReadConfigValue("Cover", "Color", Nothing)
@@ -207,7 +207,7 @@ Partial Module BookPages
         ' gives an opaque colour, but six digits such as "336699" give alpha 0, which is fully
         ' transparent.
         padColor = Color.FromArgb(Val("&H" & coverColor))
-        My.Forms.ExportSettingsForm.PanelCoverPad.BackColor = padColor
+        My.Forms.CssDiyForm.PanelCoverPad.BackColor = padColor
         RefreshCoverPreview()
         '======
         'Word源文件支持判断
@@ -216,13 +216,13 @@ Partial Module BookPages
             'Word检测通过
             '初始化为Word to Epub
             CurrentSourceKind = ExportMode.Doc
-            My.Forms.ExportSettingsForm.ToolStripStatusLabelEpubMod.Text = "Word to Epub"
+            My.Forms.CssDiyForm.ToolStripStatusLabelEpubMod.Text = "Word to Epub"
         Else
             'Word环境检测不通过
             s2 = Localization.UiLocalizer.Resources.GetString("PromptWordsetup", Localization.UiLocalizer.UiCulture)
             MsgBox(s2, MsgBoxStyle.Information)
             CurrentSourceKind = ExportMode.Txt
-            My.Forms.ExportSettingsForm.ToolStripStatusLabelEpubMod.Text = "Text to Epub"
+            My.Forms.CssDiyForm.ToolStripStatusLabelEpubMod.Text = "Text to Epub"
         End If
         '==================
         '程序初始化时新建对象
@@ -230,7 +230,7 @@ Partial Module BookPages
         ' A new object is made on each load, so values from an earlier load are dropped.
         BookInfo = New Ebook.Metadata.BookMetadata
         '将DataGridViewBook的数据放入BookInfo中
-        For Each bookRow In My.Forms.ExportSettingsForm.DataGridViewBook.Rows
+        For Each bookRow In My.Forms.CssDiyForm.DataGridViewBook.Rows
             ' Rows are matched by header text, and the headers come from the localized resource
             ' string. Only these Chinese labels are matched, so under another UI culture no case
             ' fires and BookInfo keeps the defaults of a new object.
@@ -283,7 +283,7 @@ Partial Module BookPages
     ''' 启用app支持的语言
     ''' </summary>
     Sub UpdateLanguageMenus()
-        With My.Forms.ExportSettingsForm
+        With My.Forms.CssDiyForm
             Select Case Edition.Level
                 ' bdINI disables every language item. The other listed levels enable them all, and
                 ' any level not listed leaves them as they are.
@@ -317,9 +317,9 @@ Partial Module BookPages
     Sub UpdateFeatureMenus()
         ' Each IIf here equals Not (Edition.Level = CssItem.bdINI); these items are disabled only
         ' in the bdINI edition.
-        My.Forms.ExportSettingsForm.ToolStripMenuItemWallpaper.Enabled = IIf(Edition.Level = CssItem.bdINI, False, True)
-        My.Forms.ExportSettingsForm.ToolStripMenuItemSaveINI.Enabled = IIf(Edition.Level = CssItem.bdINI, False, True)
-        My.Forms.ExportSettingsForm.ToolStripMenuItemDefault.Enabled = IIf(Edition.Level = CssItem.bdINI, False, True)
+        My.Forms.CssDiyForm.ToolStripMenuItemWallpaper.Enabled = IIf(Edition.Level = CssItem.bdINI, False, True)
+        My.Forms.CssDiyForm.ToolStripMenuItemSaveINI.Enabled = IIf(Edition.Level = CssItem.bdINI, False, True)
+        My.Forms.CssDiyForm.ToolStripMenuItemDefault.Enabled = IIf(Edition.Level = CssItem.bdINI, False, True)
     End Sub
 
     ''' <summary>
@@ -362,7 +362,7 @@ Partial Module BookPages
     ''' 最终执行转换格式代码分拆
     ''' </summary>
     Sub RefreshView()
-        My.Forms.ExportSettingsForm.RefreshExportFormatChecks() '同步菜单
+        My.Forms.CssDiyForm.RefreshExportFormatChecks() '同步菜单
         UpdateFormatRow() '同步设定变量
         UpdateStatusLabel() '同步状态栏
         UpdateSavePath() '同步路径
@@ -374,7 +374,7 @@ Partial Module BookPages
     Sub UpdateFormatRow()
         ' The numeric enum value is stored, in the same form that the ExportFormat option is read
         ' back in LoadProjectSettings.
-        My.Forms.ExportSettingsForm.DataGridViewMaking.Rows(14).Cells(0).Value = Val(ExportFormat)
+        My.Forms.CssDiyForm.DataGridViewMaking.Rows(14).Cells(0).Value = Val(ExportFormat)
     End Sub
 
     ''' <summary>
@@ -407,7 +407,7 @@ Partial Module BookPages
             Case ExportFormat2.Mobi6, ExportFormat2.Mobi8
                 t2 = "Mobi"
         End Select
-        My.Forms.ExportSettingsForm.ToolStripStatusLabelEpubMod.Text = t1 & " to " & t2
+        My.Forms.CssDiyForm.ToolStripStatusLabelEpubMod.Text = t1 & " to " & t2
     End Sub
 
     ''' <summary>
@@ -422,13 +422,13 @@ Partial Module BookPages
             Case ExportFormat2.Mobi6, ExportFormat2.Mobi8
                 t1 = "mobi"
         End Select
-        t2 = My.Forms.ExportSettingsForm.tbPathSave.Text.Trim
+        t2 = My.Forms.CssDiyForm.tbPathSave.Text.Trim
         ' The pattern matches the run after the last dot or path separator, so "C:\Books\a.epub"
         ' becomes "C:\Books\a.mobi". A name with no dot, such as "C:\Books\name", has its whole
         ' file name replaced and becomes "C:\Books\mobi". A path ending in a dot or separator is
         ' left as it is, and an empty box stays empty.
         t2 = IIf(t2 = "", "", Regex.Replace(t2, "[^\.\\/:*?""<>|\r\n]+$", t1))
-        My.Forms.ExportSettingsForm.tbPathSave.Text = t2.Trim
+        My.Forms.CssDiyForm.tbPathSave.Text = t2.Trim
     End Sub
 
     ''' <summary>
@@ -436,13 +436,13 @@ Partial Module BookPages
     ''' </summary>
     Sub SetToolTips()
         With ToolTipHelper
-            .SetToolTip(My.Forms.ExportSettingsForm.ComboBoxCssSelect, Localization.UiLocalizer.Resources.GetString("ComboBoxCssSelectToolTipText", Localization.UiLocalizer.UiCulture))
-            .SetToolTip(My.Forms.ExportSettingsForm.TextBoxCssSelectFile, Localization.UiLocalizer.Resources.GetString("TextBoxCssSelectFileToolTipText", Localization.UiLocalizer.UiCulture))
-            .SetToolTip(My.Forms.ExportSettingsForm.ButtonCSSDowndoad, Localization.UiLocalizer.Resources.GetString("ButtonCSSDowndoadToolTipText", Localization.UiLocalizer.UiCulture))
-            .SetToolTip(My.Forms.ExportSettingsForm.ButtonCssAdd, Localization.UiLocalizer.Resources.GetString("ButtonCssAddToolTipText", Localization.UiLocalizer.UiCulture))
-            .SetToolTip(My.Forms.ExportSettingsForm.ToolStripAD, Localization.UiLocalizer.Resources.GetString("ToolStripADToolTipText", Localization.UiLocalizer.UiCulture))
-            .SetToolTip(My.Forms.ExportSettingsForm.ComboBoxCssDiyTextIndentOld, Localization.UiLocalizer.Resources.GetString("ComboBoxCssDiyTextIndentOldToolTipText", Localization.UiLocalizer.UiCulture))
-            .SetToolTip(My.Forms.ExportSettingsForm.PictureBoxCover, Localization.UiLocalizer.Resources.GetString("PictureBoxCoverToolTipText", Localization.UiLocalizer.UiCulture))
+            .SetToolTip(My.Forms.CssDiyForm.ComboBoxCssSelect, Localization.UiLocalizer.Resources.GetString("ComboBoxCssSelectToolTipText", Localization.UiLocalizer.UiCulture))
+            .SetToolTip(My.Forms.CssDiyForm.TextBoxCssSelectFile, Localization.UiLocalizer.Resources.GetString("TextBoxCssSelectFileToolTipText", Localization.UiLocalizer.UiCulture))
+            .SetToolTip(My.Forms.CssDiyForm.ButtonCSSDowndoad, Localization.UiLocalizer.Resources.GetString("ButtonCSSDowndoadToolTipText", Localization.UiLocalizer.UiCulture))
+            .SetToolTip(My.Forms.CssDiyForm.ButtonCssAdd, Localization.UiLocalizer.Resources.GetString("ButtonCssAddToolTipText", Localization.UiLocalizer.UiCulture))
+            .SetToolTip(My.Forms.CssDiyForm.ToolStripAD, Localization.UiLocalizer.Resources.GetString("ToolStripADToolTipText", Localization.UiLocalizer.UiCulture))
+            .SetToolTip(My.Forms.CssDiyForm.ComboBoxCssDiyTextIndentOld, Localization.UiLocalizer.Resources.GetString("ComboBoxCssDiyTextIndentOldToolTipText", Localization.UiLocalizer.UiCulture))
+            .SetToolTip(My.Forms.CssDiyForm.PictureBoxCover, Localization.UiLocalizer.Resources.GetString("PictureBoxCoverToolTipText", Localization.UiLocalizer.UiCulture))
             .SetToolTip(My.Forms.AboutBox.LabelCopyright, CopyrightText)
             .SetToolTip(My.Forms.AboutBox.LabelCompanyName, Localization.UiLocalizer.Resources.GetString("AboutLabelCompanyNameToolTip", Localization.UiLocalizer.UiCulture))
             .SetToolTip(My.Forms.AboutBox.TextBoxDescription, Localization.UiLocalizer.Resources.GetString("AboutTextBoxDescriptionToolTip", Localization.UiLocalizer.UiCulture))
@@ -468,7 +468,7 @@ Partial Module BookPages
             Dim s = Localization.UiLocalizer.Resources.GetString("PromptFileErrer", Localization.UiLocalizer.UiCulture)
             MsgBox(s & vbCrLf & AppDirectory & "\styles.xml", MsgBoxStyle.Exclamation, System.Windows.Forms.Application.ProductName)
             HtmlExport.DocumentExporter.ReleaseWordObjects()
-            My.Forms.ExportSettingsForm.Close()
+            My.Forms.CssDiyForm.Close()
         End If
 
         '读取控件状态，放到内存
@@ -483,9 +483,9 @@ Partial Module BookPages
         ' The current choice is captured before Items.Clear, which resets the index to -1, so
         ' repopulating keeps the selection. When nothing is selected yet, the saved default is
         ' used.
-        Dim selectedIndex As Integer = My.Forms.ExportSettingsForm.ComboBoxCssSelect.SelectedIndex
+        Dim selectedIndex As Integer = My.Forms.CssDiyForm.ComboBoxCssSelect.SelectedIndex
         If selectedIndex < 0 Then selectedIndex = ReadConfigValue("Style", "DefaultID", Nothing)
-        My.Forms.ExportSettingsForm.ComboBoxCssSelect.Items.Clear()
+        My.Forms.CssDiyForm.ComboBoxCssSelect.Items.Clear()
         '作者、时间、自定义、版本
         Dim authorInfo, itemText As String
         authorInfo = Nothing : itemText = Nothing
@@ -504,11 +504,11 @@ Partial Module BookPages
                 authorInfo = " (" & dr("cssauthor") & "," & dr("cssdate") & ")"
                 itemText = dr("cssname") & " " & dr("cssver") & authorInfo
             End If
-            My.Forms.ExportSettingsForm.ComboBoxCssSelect.Items.Add(itemText)
+            My.Forms.CssDiyForm.ComboBoxCssSelect.Items.Add(itemText)
         Next
         ' The index must be below the number of rows in StyleTable, since one item is added per
         ' row.
-        My.Forms.ExportSettingsForm.ComboBoxCssSelect.SelectedIndex = selectedIndex
+        My.Forms.CssDiyForm.ComboBoxCssSelect.SelectedIndex = selectedIndex
     End Sub
 
 #End Region

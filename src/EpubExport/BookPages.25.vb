@@ -269,7 +269,7 @@ Partial Module BookPages
         textBrush = New SolidBrush(Color.DarkMagenta)
         ' The dialog is preset with the default font and colour. Cancel keeps those defaults, and
         ' any other result takes the user's choice.
-        With My.Forms.ExportSettingsForm
+        With My.Forms.CssDiyForm
             .FontDialog1.ShowColor = True
             .FontDialog1.Font = textFont
             .FontDialog1.Color = textBrush.Color
@@ -286,7 +286,7 @@ Partial Module BookPages
         text = BookInfo.Language + "　著"
         textFont = New Font("楷体", 16, FontStyle.Bold)
         textBrush = New SolidBrush(Color.Tomato)
-        With My.Forms.ExportSettingsForm
+        With My.Forms.CssDiyForm
             .FontDialog1.ShowColor = True
             .FontDialog1.Font = textFont
             .FontDialog1.Color = textBrush.Color
@@ -304,7 +304,7 @@ Partial Module BookPages
         text = BookInfo.Identifier + "　译"
         textFont = New Font("楷体", 16)
         textBrush = New SolidBrush(Color.Crimson)
-        With My.Forms.ExportSettingsForm
+        With My.Forms.CssDiyForm
             .FontDialog1.ShowColor = True
             .FontDialog1.Font = textFont
             .FontDialog1.Color = textBrush.Color
@@ -320,7 +320,7 @@ Partial Module BookPages
         text = BookInfo.Subject
         textFont = New Font("黑体", 16)
         textBrush = New SolidBrush(Color.DarkOrchid)
-        With My.Forms.ExportSettingsForm
+        With My.Forms.CssDiyForm
             .FontDialog1.ShowColor = True
             .FontDialog1.Font = textFont
             .FontDialog1.Color = textBrush.Color
@@ -336,7 +336,7 @@ Partial Module BookPages
         text = BookInfo.Relation
         textFont = New Font("宋体", 16)
         textBrush = New SolidBrush(Color.BlueViolet)
-        With My.Forms.ExportSettingsForm
+        With My.Forms.CssDiyForm
             .FontDialog1.ShowColor = True
             .FontDialog1.Font = textFont
             .FontDialog1.Color = textBrush.Color
@@ -352,7 +352,7 @@ Partial Module BookPages
         text = BookInfo.SeriesIndex + "　制作"
         textFont = New Font("楷体", 10.5)
         textBrush = New SolidBrush(Color.Turquoise)
-        With My.Forms.ExportSettingsForm
+        With My.Forms.CssDiyForm
             .FontDialog1.ShowColor = True
             .FontDialog1.Font = textFont
             .FontDialog1.Color = textBrush.Color
@@ -368,7 +368,7 @@ Partial Module BookPages
         text = "By " + GeneratorName + " " + GeneratorVersion + " " + BookInfo.Editor
         textFont = New Font("arial", 10.5)
         textBrush = New SolidBrush(Color.DarkGray)
-        With My.Forms.ExportSettingsForm
+        With My.Forms.CssDiyForm
             .FontDialog1.ShowColor = True
             .FontDialog1.Font = textFont
             .FontDialog1.Color = textBrush.Color

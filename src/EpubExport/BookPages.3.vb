@@ -239,8 +239,8 @@ Partial Module BookPages
         Call FitCoverPadToPanel(coverW, coverH)
         ' The setting is read as hexadecimal ARGB, so the first two digits are alpha. A six-digit
         ' value such as "336699" gives alpha 0.
-        My.Forms.ExportSettingsForm.PanelCoverPad.BackColor = Color.FromArgb(Val("&H" & backColor))
-        My.Forms.ExportSettingsForm.TextBoxCoverLogoText.Text = ReadConfigValue("Cover", "LogoText", Nothing)
+        My.Forms.CssDiyForm.PanelCoverPad.BackColor = Color.FromArgb(Val("&H" & backColor))
+        My.Forms.CssDiyForm.TextBoxCoverLogoText.Text = ReadConfigValue("Cover", "LogoText", Nothing)
         '显示LogoText和Logo
         Dim LabelText As String = ""
         Dim LabelStyle As String = ""
@@ -250,50 +250,50 @@ Partial Module BookPages
         Select Case Edition.Level
             Case 0
                 LabelText = "EpubST☆R"
-                My.Forms.ExportSettingsForm.DomainUpDownCoverWidth.Enabled = False
-                My.Forms.ExportSettingsForm.DomainUpDownCoverHeight.Enabled = False
+                My.Forms.CssDiyForm.DomainUpDownCoverWidth.Enabled = False
+                My.Forms.CssDiyForm.DomainUpDownCoverHeight.Enabled = False
             Case 1
                 LabelText = ReadConfigValue("Cover", "LogoText", Nothing)
-                My.Forms.ExportSettingsForm.DomainUpDownCoverWidth.Enabled = False
-                My.Forms.ExportSettingsForm.DomainUpDownCoverHeight.Enabled = False
+                My.Forms.CssDiyForm.DomainUpDownCoverWidth.Enabled = False
+                My.Forms.CssDiyForm.DomainUpDownCoverHeight.Enabled = False
             Case 2, 3
                 LabelText = ReadConfigValue("Cover", "LogoText", Nothing)
-                My.Forms.ExportSettingsForm.DomainUpDownCoverWidth.Enabled = True
-                My.Forms.ExportSettingsForm.DomainUpDownCoverHeight.Enabled = True
+                My.Forms.CssDiyForm.DomainUpDownCoverWidth.Enabled = True
+                My.Forms.CssDiyForm.DomainUpDownCoverHeight.Enabled = True
         End Select
         LabelStyle = ReadConfigValue("Cover", "Logo", Nothing)
-        Call ApplyLabelStyle(My.Forms.ExportSettingsForm.LabelCoverLogo, LabelText, LabelStyle)
+        Call ApplyLabelStyle(My.Forms.CssDiyForm.LabelCoverLogo, LabelText, LabelStyle)
         '''''Covercontent'''''
         LabelText = BookInfo.Publisher
         ' The same text is repeated ten times to fill the background label. An empty value leaves
         ' the label empty.
         LabelText = LabelText + LabelText + LabelText + LabelText + LabelText + LabelText + LabelText + LabelText + LabelText + LabelText
         LabelStyle = ReadConfigValue("Cover", "Backgroud", Nothing)
-        Call ApplyLabelStyle(My.Forms.ExportSettingsForm.LabelCoverBackgroud, LabelText, LabelStyle)
+        Call ApplyLabelStyle(My.Forms.CssDiyForm.LabelCoverBackgroud, LabelText, LabelStyle)
         LabelText = BookInfo.Title
         LabelStyle = ReadConfigValue("Cover", "BookName", Nothing)
-        Call ApplyLabelStyle(My.Forms.ExportSettingsForm.LabelCoverBookname, LabelText, LabelStyle)
+        Call ApplyLabelStyle(My.Forms.CssDiyForm.LabelCoverBookname, LabelText, LabelStyle)
         ' An empty field gives an empty label, so no suffix is shown alone. Otherwise a full-width
         ' space and the suffix are added.
         LabelText = IIf(BookInfo.Language = "", "", BookInfo.Language & "　著")
         LabelStyle = ReadConfigValue("Cover", "Author", Nothing)
-        Call ApplyLabelStyle(My.Forms.ExportSettingsForm.LabelCoverAuthor, LabelText, LabelStyle)
+        Call ApplyLabelStyle(My.Forms.CssDiyForm.LabelCoverAuthor, LabelText, LabelStyle)
         LabelText = IIf(BookInfo.Identifier = "", "", BookInfo.Identifier & "　译")
         LabelStyle = ReadConfigValue("Cover", "Translator", Nothing)
-        Call ApplyLabelStyle(My.Forms.ExportSettingsForm.LabelCoverTranslator, LabelText, LabelStyle)
+        Call ApplyLabelStyle(My.Forms.CssDiyForm.LabelCoverTranslator, LabelText, LabelStyle)
         LabelText = IIf(BookInfo.Subject = "", "", BookInfo.Subject)
         LabelStyle = ReadConfigValue("Cover", "Publisher", Nothing)
-        Call ApplyLabelStyle(My.Forms.ExportSettingsForm.LabelCoverPublisher, LabelText, LabelStyle)
+        Call ApplyLabelStyle(My.Forms.CssDiyForm.LabelCoverPublisher, LabelText, LabelStyle)
         LabelText = IIf(BookInfo.Relation = "", "", BookInfo.Relation)
         LabelStyle = ReadConfigValue("Cover", "Pubdate", Nothing)
-        Call ApplyLabelStyle(My.Forms.ExportSettingsForm.LabelCoverPubdate, LabelText, LabelStyle)
+        Call ApplyLabelStyle(My.Forms.CssDiyForm.LabelCoverPubdate, LabelText, LabelStyle)
         LabelText = IIf(BookInfo.SeriesIndex = "", "", BookInfo.SeriesIndex & "　制作")
         LabelStyle = ReadConfigValue("Cover", "Contributor", Nothing)
-        Call ApplyLabelStyle(My.Forms.ExportSettingsForm.LabelCoverContributor, LabelText, LabelStyle)
+        Call ApplyLabelStyle(My.Forms.CssDiyForm.LabelCoverContributor, LabelText, LabelStyle)
         ' This label always has text, even when Editor is empty.
         LabelText = "By " & GeneratorName & " " & GeneratorVersion & " " & BookInfo.Editor
         LabelStyle = ReadConfigValue("Cover", "Maker", Nothing)
-        Call ApplyLabelStyle(My.Forms.ExportSettingsForm.LabelCoverMaker, LabelText, LabelStyle)
+        Call ApplyLabelStyle(My.Forms.CssDiyForm.LabelCoverMaker, LabelText, LabelStyle)
     End Sub
 
 End Module

@@ -182,6 +182,19 @@ Partial Module BookPages
         Float = 1
         NoFloat = 2
     End Enum
+    ' The book-list and options panes of the View menu.
+    Public ToolStripModeList As Boolean
+    Public ToolStripModeOptions As Boolean
+    Public ImageNoteStyle As DisplayStyle
+    Public ImageDivOpen As Boolean
+    Public WordTemplatePath As String
+    Public AboutText As String
+    Public ContentFileCount As Integer
+    Public LastCssRowIndex As Integer
+    Public BetaNumber As String
+    Public LanguageResources As System.Resources.ResourceManager
+    ' The owner of the registration in use; empty while the copy is unregistered.
+    Public RegisteredOwner As String = ""
 #End Region
 #End Region
 

@@ -19,7 +19,7 @@ Partial Module BookPages
     ''' </summary>
     ''' <remarks>20110924</remarks>
     Public Sub InitializeCssSelector()
-        With My.Forms.ExportSettingsForm.ListViewCssDiySelector
+        With My.Forms.CssDiyForm.ListViewCssDiySelector
             .Clear()
             .View = View.Details
             .HeaderStyle = ColumnHeaderStyle.None
@@ -188,7 +188,7 @@ Partial Module BookPages
         strNew = myFileRead.ReadToEnd
         myFileRead.Close()
         If Microsoft.VisualBasic.FileIO.FileSystem.FileExists(strSaveLocation) = True Then System.IO.File.Delete(strSaveLocation)
-        With My.Forms.ExportSettingsForm.ToolStripStatusLabelVersion
+        With My.Forms.CssDiyForm.ToolStripStatusLabelVersion
             Debug.Print("myVerNum =[{0}]" & ControlChars.NewLine & "newVerNum=[{1}]", strNewVerNum, strNew)
             If strNewVerNum <> strNew Then
                 .IsLink = True
@@ -252,22 +252,22 @@ Partial Module BookPages
         strAllmsg = "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsg & "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsgNoUp & ControlChars.NewLine & UiLocalizer.Resources.GetString("PromptLoadCss", UiLocalizer.UiCulture)
         MsgBox(strAllmsg)
         LoadStyleMetadataAndUpdate() '-載入列表
-        Dim tempreloadnum As Integer = My.Forms.ExportSettingsForm.ComboBoxCssSelect.SelectedIndex
+        Dim tempreloadnum As Integer = My.Forms.CssDiyForm.ComboBoxCssSelect.SelectedIndex
         Dim strTempCss1 As String = Nothing
         Dim strTempCss2 As String = Nothing
         Dim boolNotFirst As Integer = 0
         For Each dtrCSS As DataRow In StyleTable.Rows  '自動更新css表的列表
-            My.Forms.ExportSettingsForm.ComboBoxCssSelect.Items.RemoveAt(boolNotFirst)
+            My.Forms.CssDiyForm.ComboBoxCssSelect.Items.RemoveAt(boolNotFirst)
             If FileEncodings.ContainsToken(Trim(dtrCSS.Item("cssname")), UiLocalizer.Resources.GetString("strCssDiy", UiLocalizer.UiCulture) & ",自定义,自訂,EpubSTAR-DIY") = True Then
                 strTempCss1 = UiLocalizer.Resources.GetString("strCssDiy", UiLocalizer.UiCulture)
             Else
                 strTempCss2 = "(" & dtrCSS.Item("cssauthor") & "," & dtrCSS.Item("cssdate") & ")"
                 strTempCss1 = dtrCSS.Item("cssname") & dtrCSS.Item("cssver") & strTempCss2
             End If
-            My.Forms.ExportSettingsForm.ComboBoxCssSelect.Items.Insert(boolNotFirst, strTempCss1)
+            My.Forms.CssDiyForm.ComboBoxCssSelect.Items.Insert(boolNotFirst, strTempCss1)
             boolNotFirst = boolNotFirst + 1
         Next
-        My.Forms.ExportSettingsForm.ComboBoxCssSelect.SelectedIndex = tempreloadnum
+        My.Forms.CssDiyForm.ComboBoxCssSelect.SelectedIndex = tempreloadnum
 
     End Sub
     Public Sub UpdateCssFiles()
@@ -319,9 +319,9 @@ Partial Module BookPages
         strAllmsg = "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsg & "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsgNoUp & ControlChars.NewLine & UiLocalizer.Resources.GetString("PromptLoadCss", UiLocalizer.UiCulture)
         MsgBox(strAllmsg)
         LoadStyleMetadataAndUpdate() '-載入列表
-        Dim tempreloadnum As Integer = My.Forms.ExportSettingsForm.ComboBoxCssSelect.SelectedIndex
+        Dim tempreloadnum As Integer = My.Forms.CssDiyForm.ComboBoxCssSelect.SelectedIndex
         PopulateCssList()    '20110720，增加的。如何修改ComboBoxCssSelect，去掉重複的選項
-        My.Forms.ExportSettingsForm.ComboBoxCssSelect.SelectedIndex = tempreloadnum
+        My.Forms.CssDiyForm.ComboBoxCssSelect.SelectedIndex = tempreloadnum
 
     End Sub
     '增加更多CSS到列表
@@ -397,7 +397,7 @@ Partial Module BookPages
 
                     CssDataSet.WriteXml(CssIndexFile)
                     Dim cbo As ComboBox
-                    cbo = My.Forms.ExportSettingsForm.ComboBoxCssSelect
+                    cbo = My.Forms.CssDiyForm.ComboBoxCssSelect
                     Dim idx As Integer = cbo.SelectedIndex                      'ok 先記住，一會還原回來
                     Dim strTempCss1 As String = Nothing
                     Dim strTempCss2 As String = Nothing

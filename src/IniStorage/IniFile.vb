@@ -207,7 +207,7 @@ Public Module IniFile
 
         appForm = "选项"
         keyName = "目录层级"
-        value = Trim(My.Forms.ExportSettingsForm.cbShowDepth.Text)
+        value = Trim(My.Forms.CssDiyForm.cbShowDepth.Text)
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "图片编号"
         ' This value and the chapter split below are always written as fixed values, not taken
@@ -218,41 +218,41 @@ Public Module IniFile
         value = "2"
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "章节前缀"
-        value = Trim(My.Forms.ExportSettingsForm.cbCutPrefix.Text)
+        value = Trim(My.Forms.CssDiyForm.cbCutPrefix.Text)
         WriteIniValue(fileName, appForm, keyName, value)
 
         appForm = "书籍信息"
         keyName = "书名"
-        value = Trim(My.Forms.ExportSettingsForm.tbBookName.Text)
+        value = Trim(My.Forms.CssDiyForm.tbBookName.Text)
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "作者"
-        value = Trim(My.Forms.ExportSettingsForm.tbAuthor.Text)
+        value = Trim(My.Forms.CssDiyForm.tbAuthor.Text)
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "译者"
-        value = Trim(My.Forms.ExportSettingsForm.tbTranslator.Text)
+        value = Trim(My.Forms.CssDiyForm.tbTranslator.Text)
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "出版社"
-        value = Trim(My.Forms.ExportSettingsForm.tbPublisher.Text)
+        value = Trim(My.Forms.CssDiyForm.tbPublisher.Text)
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "出版日期"
-        value = Trim(My.Forms.ExportSettingsForm.tbPubDate.Text)
+        value = Trim(My.Forms.CssDiyForm.tbPubDate.Text)
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "类别"
-        value = Trim(My.Forms.ExportSettingsForm.tbBookType.Text)
+        value = Trim(My.Forms.CssDiyForm.tbBookType.Text)
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "简介"
-        value = Trim(My.Forms.ExportSettingsForm.tbDescription.Text)
+        value = Trim(My.Forms.CssDiyForm.tbDescription.Text)
         WriteIniValue(fileName, appForm, keyName, value)
 
         appForm = "制作选项"
         keyName = "制作者"
-        value = Trim(My.Forms.ExportSettingsForm.tbCreator.Text)
+        value = Trim(My.Forms.CssDiyForm.tbCreator.Text)
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "编校团队"
-        value = Trim(My.Forms.ExportSettingsForm.tbTeam.Text)
+        value = Trim(My.Forms.CssDiyForm.tbTeam.Text)
         WriteIniValue(fileName, appForm, keyName, value)
         keyName = "制作版本"
-        value = Trim(My.Forms.ExportSettingsForm.tbBookVer.Text)
+        value = Trim(My.Forms.CssDiyForm.tbBookVer.Text)
         WriteIniValue(fileName, appForm, keyName, value)
 
         appForm = "书籍选项"

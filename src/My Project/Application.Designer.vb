@@ -32,14 +32,4 @@ Namespace My
         End Sub
     End Class
 
-    ' The main window is reached under the name the export code gives it.
-    Partial Friend Class MyProject
-        Partial Friend Class MyForms
-            Public ReadOnly Property ExportSettingsForm() As Global.BookMaker.CssDiyForm
-                Get
-                    Return CssDiyForm
-                End Get
-            End Property
-        End Class
-    End Class
 End Namespace

@@ -191,7 +191,7 @@ Public Class RegistrationForm
         ' "China Standard Time" is the Windows time zone ID for UTC+8 with no daylight saving,
         ' e.g. 02:00 UTC becomes 10:00. FindSystemTimeZoneById throws if the ID is missing from
         ' the system.
-        Dim chinaTimeZone As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById("China Standard Time")
+        Dim chinaTimeZone As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById(IIf(Environment.OSVersion.Platform = PlatformID.Win32NT, "China Standard Time", "Asia/Shanghai"))
         Dim localTime As Date = TimeZoneInfo.ConvertTimeFromUtc(utcTime, chinaTimeZone)
         ' Date.ToString uses the current culture, so the time text written to the file varies with
         ' the user's regional settings.

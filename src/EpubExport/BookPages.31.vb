@@ -1,0 +1,79 @@
+Imports System.IO
+Imports Localization
+
+Namespace EpubExport
+Partial Module BookPages
+
+#Region "版本控制"
+    ''' <summary>
+    ''' Fills Edition from the user record at path. A record is used only when
+    ''' CheckEpubSTARSuiFile accepts it; otherwise the copy is the unregistered edition, with the
+    ''' lowest value of every level.
+    ''' </summary>
+    Public Sub LoadUserInfo(ByVal path As String)
+        Edition = New CoverOptions
+        Edition.Mode = CssItem.Unregistered
+        Edition.epubstar_versionType = ""
+        Edition.epubstar_subAppVer = "0"
+        RegisteredOwner = ""
+        If File.Exists(path) AndAlso CheckEpubSTARSuiFile(path) Then UseEpubSTARSuiFile(path)
+    End Sub
+
+    Public Function GetEditionName(ByVal level As CssItem) As String
+        Dim name As String = My.Application.Info.ProductName
+        If Edition.Mode = CssItem.Unregistered Then Return name & " (" & UiLocalizer.Resources.GetString("PromptUnregister", UiLocalizer.UiCulture) & ")"
+        Return name & " " & level.ToString
+    End Function
+
+    ''' <summary>
+    ''' Applies what the edition allows to the main window: the gates read Edition themselves, so
+    ''' only the title and the donation notice follow here.
+    ''' </summary>
+    Public Sub ApplyEditionSettings()
+        SuppressNotice = (Edition.Mode = CssItem.Unregistered)
+        My.Forms.CssDiyForm.Text = GeneratorName
+    End Sub
+
+    ''' <summary>
+    ''' A returned registration file is signed with the vendor's key, which this program does not
+    ''' hold, so no file can be verified and every one is refused.
+    ''' </summary>
+    Public Function CheckEpubSTARSuiFile(ByVal path As String) As Boolean
+        If path <> "" Then MsgBox(UiLocalizer.Resources.GetString("PromptRegistryErrer", UiLocalizer.UiCulture), MsgBoxStyle.Exclamation, GeneratorName)
+        Return False
+    End Function
+
+    Public Sub UseEpubSTARSuiFile(ByVal path As String)
+        LoadUserInfo(UserSurPath)
+    End Sub
+
+    ''' <summary>
+    ''' Writes the registration request, one field a line, to path.
+    ''' </summary>
+    Public Sub WriteEpubSTARRegisterInfoTo(ByVal owner As String, ByVal paymentType As String, ByVal accountNum As String,
+            ByVal orderNumber As String, ByVal amountOfMoney As String, ByVal appName As String, ByVal appVer As String,
+            ByVal verDiscription As String, ByVal price As String, ByVal copies As String, ByVal hid As String,
+            ByVal email As String, ByVal dtUtc As String, ByVal dtLocal As String, ByVal path As String)
+        Dim lines() As String = {"Owner=" & owner, "PaymentType=" & paymentType, "AccountNum=" & accountNum,
+            "OrderNumber=" & orderNumber, "AmountofMoney=" & amountOfMoney, "AppName=" & appName, "AppVer=" & appVer,
+            "VerDiscription=" & verDiscription, "Price=" & price, "Copies=" & copies, "HID=" & hid,
+            "Email=" & email, "UTC=" & dtUtc, "LocalTime=" & dtLocal}
+        File.WriteAllLines(path, lines, System.Text.Encoding.UTF8)
+    End Sub
+
+    ''' <summary>
+    ''' A stable id of this machine's disk: the first volume id the system lists, or the machine id
+    ''' where it lists none.
+    ''' </summary>
+    Public Function GetDiskSerialNumber() As String
+        If Directory.Exists("/dev/disk/by-uuid") AndAlso Directory.GetFileSystemEntries("/dev/disk/by-uuid").Length > 0 Then
+            Dim ids() As String = Directory.GetFileSystemEntries("/dev/disk/by-uuid")
+            Array.Sort(ids)
+            Return Path.GetFileName(ids(0)).ToUpper
+        End If
+        Return File.ReadAllText("/etc/machine-id").Trim.ToUpper
+    End Function
+#End Region
+
+End Module
+End Namespace
