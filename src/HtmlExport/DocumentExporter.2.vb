@@ -139,7 +139,7 @@ Partial Module DocumentExporter
 
             Dim isSingleFile As Boolean
 
-            BookPages.ReportStepProgress(worker, False, UiLocalizer.Resources.GetString("PromptMPreCheckHeadings", UiLocalizer.UiCulture))
+            BookPages.ReportStepProgress(worker, False, UiLocalizer.Resources.GetString("PromptMPreCheckheadings", UiLocalizer.UiCulture))
             ' The split prompt appears only when the check returns False; OK carries on with the
             ' export and Cancel stops it.
             isSingleFile = CheckSingleFile()

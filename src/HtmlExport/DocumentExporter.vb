@@ -153,7 +153,7 @@ Partial Module DocumentExporter
             BookPages.ReportStepProgress(by, True, UiLocalizer.Resources.GetString("PromptMPreObjects", UiLocalizer.UiCulture))
 
             'Step 13 Split Word Chapter
-            BookPages.ReportStepProgress(by, False, UiLocalizer.Resources.GetString("PromptMPreCheckHeadings", UiLocalizer.UiCulture))
+            BookPages.ReportStepProgress(by, False, UiLocalizer.Resources.GetString("PromptMPreCheckheadings", UiLocalizer.UiCulture))
             ' With no chapter headings, OK continues without a chapter split and Cancel aborts the
             ' export.
             If HasChapterHeadings() = False Then
