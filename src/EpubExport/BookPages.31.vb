@@ -73,6 +73,26 @@ Partial Module BookPages
         End If
         Return File.ReadAllText("/etc/machine-id").Trim.ToUpper
     End Function
+
+    ''' <summary>
+    ''' Writes Text\backcover.xhtml, which the NCX, the landmarks and the OPF link, when the
+    ''' manuscript has no back cover of its own: the title, the author and the description.
+    ''' </summary>
+    Public Sub WriteBackcover()
+        If HasBackCover Then Exit Sub
+        Dim strHeadingBackcover As String = UiLocalizer.Resources.GetString("strHeadingBackcover", UiLocalizer.UiCulture)
+        Dim objSW As StreamWriter = File.CreateText(OutputFolder3 + "\backcover.xhtml")
+        objSW.WriteLine(GetXhtmlHeader())
+        objSW.WriteLine("<head>" + vbCrLf + "  <title>" + strHeadingBackcover + "</title>" + vbCrLf & _
+                "  <link href=""" + StylesheetFolder + "/" + StylesheetName + """ rel=""stylesheet"" type=""text/css"" />" + vbCrLf + "</head>" + vbCrLf + vbCrLf + "<body>")
+        objSW.WriteLine("  <div class=""backcover"">")
+        objSW.WriteLine("  <p class=""bookname"">" & IIf(BookInfo.Title = "", DefaultTitle, BookInfo.Title) & "</p>")
+        If BookInfo.Language <> "" Then objSW.WriteLine("  <p class=""bookauthor"">" & BookInfo.Language & "</p>")
+        If BookInfo.Publisher <> "" Then objSW.WriteLine("  <p>" & EscapeHtml(BookInfo.Publisher) & "</p>")
+        objSW.WriteLine("  </div>")
+        objSW.WriteLine(GetXhtmlFooter())
+        objSW.Close()
+    End Sub
 #End Region
 
 End Module

@@ -115,12 +115,12 @@ Partial Module DocumentExporter
 
             ' 6    Change   SoftReturn
             BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreSoftReturn", UiLocalizer.UiCulture))
-            ReplaceSoftReturns(BookPages.WordDocument.Range(System.Reflection.Missing.Value, System.Reflection.Missing.Value))
+            ReplaceLineBreaks(BookPages.WordDocument.Range(System.Reflection.Missing.Value, System.Reflection.Missing.Value))
 
             ' 7    Change   HyperLinks
             If Left(My.Application.Info.Version.ToString, 3) = "3.0" Then
                 BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreHyperLinks", UiLocalizer.UiCulture))
-                ConvertHyperlinks(worker)
+                ResetHyperlinks(worker)
                 ' 3.1 增加  List的处理
                 BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreList", UiLocalizer.UiCulture))
                 WrapListMarkup(BookPages.WordDocument.Range(System.Reflection.Missing.Value, System.Reflection.Missing.Value), worker)
@@ -142,7 +142,7 @@ Partial Module DocumentExporter
             BookPages.ReportStepProgress(worker, False, UiLocalizer.Resources.GetString("PromptMPreCheckheadings", UiLocalizer.UiCulture))
             ' The split prompt appears only when the check returns False; OK carries on with the
             ' export and Cancel stops it.
-            isSingleFile = CheckSingleFile()
+            isSingleFile = Not HasChapterHeadings()
             If Not isSingleFile Then
                 Dim style As MsgBoxStyle ' 设置MsgBox的按钮。
                 style = MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical

@@ -82,16 +82,16 @@ Partial Module DocumentExporter
             If Len(par1.Range.Text) = 1 Then par1.Range.Text = BookPages.DefaultTitle
             If par1.OutlineLevel = TextWraps.TextWrap.BodyText Then par1.OutlineLevel = TextWraps.TextWrap.Level2
             par1 = Nothing
-            CheckHeadings(BookPages.WordDocument)
+            HasChapterHeadings()
             BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreCleanSeprators", UiLocalizer.UiCulture))
             ReplaceFormattingMarks(BookPages.WordDocument.Range())
             BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreEscape", UiLocalizer.UiCulture))
             ReplaceEntities(BookPages.WordDocument.Range())
             BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreSoftReturn", UiLocalizer.UiCulture))
-            ReplaceSoftReturns(BookPages.WordDocument.Range())
+            ReplaceLineBreaks(BookPages.WordDocument.Range())
             If Left(My.Application.Info.Version.ToString(), 3) = "3.0" Then
                 BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreHyperLinks", UiLocalizer.UiCulture))
-                ConvertHyperlinks(worker)
+                ResetHyperlinks(worker)
                 BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreList", UiLocalizer.UiCulture))
                 WrapListMarkup(BookPages.WordDocument.Range(), worker)
                 BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreTextBox", UiLocalizer.UiCulture))

@@ -191,7 +191,7 @@ Partial Module DocumentExporter
         BookPages.ReportStepProgress(worker, False, UiLocalizer.Resources.GetString("PromptMSplit", UiLocalizer.UiCulture))
 
         Dim sngReply As MsgBoxResult
-        Dim booUseHeadings As Boolean = CheckUseHeadings()
+        Dim booUseHeadings As Boolean = HasChapterHeadings()
 
         If booUseHeadings = False Then
             sngReply = MsgBox(UiLocalizer.Resources.GetString("PromptSplitFileWord", UiLocalizer.UiCulture), MsgBoxStyle.Exclamation + MsgBoxStyle.OkCancel, BookPages.GeneratorName)

@@ -131,7 +131,7 @@ Partial Module DocumentExporter
 
             'Setp 6 Soft Return
             BookPages.ReportStepProgress(by, True, UiLocalizer.Resources.GetString("PromptMPreSoftReturn", UiLocalizer.UiCulture))
-            ReplaceSoftReturns(BookPages.WordDocument.Range())
+            ReplaceLineBreaks(BookPages.WordDocument.Range())
 
             'Setp 7 Reset the hyperlink
             BookPages.ReportStepProgress(by, True, UiLocalizer.Resources.GetString("PromptMPreHyperLinks", UiLocalizer.UiCulture))

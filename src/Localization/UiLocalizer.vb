@@ -340,7 +340,7 @@ Module UiLocalizer
         ' This runs before RefreshGridHeaders, so the indent cells are written into whatever rows
         ' already exist at this point.
         ApplyIndentSettings()
-        BookPages.RefreshOptions()
+        BookPages.RefreshView()
         ' The flag is passed on as cx. True appends grid rows, so a full pass (False) relies on
         ' rows that already exist.
         RefreshGridHeaders(MultiLingualTempIni)
