@@ -147,6 +147,11 @@ x:
                 utf8dec.GetCharCount(fileBytes, 0, fileBytes.Length, True)
                 Return System.Text.Encoding.UTF8
             Catch ex2 As System.Text.DecoderFallbackException
+                ' Chinese code pages next, GBK before Big5. Mono's decoders for them write '?' for a
+                ' bad byte instead of throwing, so a code page fits when it adds no '?'.
+                For Each cp As Integer In {936, 950}
+                    If System.Text.Encoding.GetEncoding(cp).GetString(fileBytes).Split("?"c).Length = Array.FindAll(fileBytes, Function(b) b = 63).Length + 1 Then Return System.Text.Encoding.GetEncoding(cp)
+                Next
                 Dim be As System.Text.Decoder = System.Text.Encoding.BigEndianUnicode.GetDecoder
                 be.Fallback = New System.Text.DecoderExceptionFallback
                 Try
@@ -259,12 +264,12 @@ x:
     End Function
 
     ''' <summary>
-    ''' Changes the process-wide current drive and directory. Left(…, 2) assumes each path starts
+    ''' Changes the process-wide current drive and directory. The drive changes only for a path that starts
     ''' with a drive letter and colon. Afterwards it returns to AppDirectory, not the prior
     ''' directory. Blocks until the tool exits and returns the exited Process.
     ''' </summary>
     Public Function Unzip(ByVal inputfile As String, ByVal outputdir As String)
-        ChDrive(Left(EpubExport.BookPages.TempDirectory, 2))
+        If Left(EpubExport.BookPages.TempDirectory, 2) Like "[A-Za-z]:" Then ChDrive(Left(EpubExport.BookPages.TempDirectory, 2))
         ChDir(EpubExport.BookPages.TempDirectory)
 
         Dim psi As New ProcessStartInfo(EpubExport.BookPages.AppDirectory & "\unzip")
@@ -277,7 +282,7 @@ x:
         Dim p As Process = Process.Start(psi)
         p.WaitForExit()
 
-        ChDrive(Left(EpubExport.BookPages.AppDirectory, 2))
+        If Left(EpubExport.BookPages.AppDirectory, 2) Like "[A-Za-z]:" Then ChDrive(Left(EpubExport.BookPages.AppDirectory, 2))
         ChDir(EpubExport.BookPages.AppDirectory)
 
         Return p
