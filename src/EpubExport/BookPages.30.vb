@@ -193,8 +193,13 @@ Partial Module BookPages
     Public LastCssRowIndex As Integer
     Public BetaNumber As String
     Public LanguageResources As System.Resources.ResourceManager
-    ' The owner of the registration in use; empty while the copy is unregistered.
-    Public RegisteredOwner As String = ""
+    ' The registration in use; its owner is empty while the copy is unregistered.
+    Public Structure RegisteredUser
+        Public Owner As String
+        Public Email As String
+        Public AccountNumber As String
+    End Structure
+    Public UserInfo As RegisteredUser
 #End Region
 #End Region
 

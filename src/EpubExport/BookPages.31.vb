@@ -15,7 +15,7 @@ Partial Module BookPages
         Edition.Mode = CssItem.Unregistered
         Edition.epubstar_versionType = ""
         Edition.epubstar_subAppVer = "0"
-        RegisteredOwner = ""
+        UserInfo = New RegisteredUser
         If File.Exists(path) AndAlso CheckEpubSTARSuiFile(path) Then UseEpubSTARSuiFile(path)
     End Sub
 
