@@ -1,4 +1,3 @@
-Namespace App.UI
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class AboutBox
     Inherits System.Windows.Forms.Form
@@ -282,4 +281,3 @@ Partial Class AboutBox
     Friend WithEvents OKButton As System.Windows.Forms.Button
 
 End Class
-End Namespace

@@ -1,7 +1,6 @@
 Imports EpubExport
 Imports Localization
 
-Namespace App.UI
 ''' <summary>
 ''' About box (VB port of AboutBox.cs): product name, version, copyright, company, description and
 ''' the registered owner, with the unregistered prompt when there is no owner.
@@ -37,4 +36,3 @@ Public NotInheritable Class AboutBox
     End Sub
 
 End Class
-End Namespace
