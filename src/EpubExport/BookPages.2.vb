@@ -13,8 +13,8 @@ Partial Module BookPages
     '组件声明
     '------------------------------
     Public CopyrightText As String
-    Public ToolTipHelper As System.Windows.Forms.ToolTip
-    Public BookDataSet As DataSet
+    Public ToolTipHelper As New System.Windows.Forms.ToolTip
+    Public BookDataSet As New DataSet
     ''' <summary>
     ''' 变量：目标电子书格式
     ''' </summary>

@@ -64,8 +64,8 @@ Partial Module BookPages
     ''' <summary>
     ''' Parallel to SectionValues; FindDefaultStyle adds to both together.
     ''' </summary>
-    Public SectionKeys As ArrayList
-    Public SectionValues As ArrayList
+    Public SectionKeys As New ArrayList
+    Public SectionValues As New ArrayList
 
     ''' <summary>
     ''' Writes every factory default to the settings file, one row of section, key and value at a

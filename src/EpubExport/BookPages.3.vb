@@ -38,7 +38,7 @@ Partial Module BookPages
                 End If
             Next
             ' The whole CSS data set is written once, after every row has been read.
-            CssDataSet.WriteXml(CssDataFile)
+            CssDataSet.WriteXml(StylesXmlPath)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -69,7 +69,7 @@ Partial Module BookPages
                     dr = UiLocalizer.LocalizeCssRow(dr)
                 End If
             Next
-            CssDataSet.WriteXml(CssDataFile)
+            CssDataSet.WriteXml(StylesXmlPath)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

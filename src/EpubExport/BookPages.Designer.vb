@@ -11,7 +11,7 @@ Partial Module BookPages
     Public TempDirectory As String
     Public NewCssRow As DataRow
     Public Edition As CoverOptions
-    Public CssDataSet As DataSet
+    Public CssDataSet As New DataSet
     Public StyleTable As DataTable
 
     ''' <summary>
@@ -395,7 +395,7 @@ Partial Module BookPages
                         Exit Sub
                     End If
 
-                    CssDataSet.WriteXml(CssIndexFile)
+                    CssDataSet.WriteXml(StylesXmlPath)
                     Dim cbo As ComboBox
                     cbo = My.Forms.CssDiyForm.ComboBoxCssSelect
                     Dim idx As Integer = cbo.SelectedIndex                      'ok 先記住，一會還原回來

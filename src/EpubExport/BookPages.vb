@@ -89,10 +89,10 @@ Partial Module BookPages
     Public CurrentSourceKind As ExportMode
     Public SuppressNotice As Boolean
 
-    Public ChapterItems As Collection
-    Public TocEntries As Collection
+    Public ChapterItems As New Collection
+    Public TocEntries As New Collection
     Public BookInfo As BookMetadata
-    Public BookInfoItems As Collection
+    Public BookInfoItems As New Collection
     Public BookTable As DataTable
 
 #End Region
@@ -582,6 +582,8 @@ Partial Module BookPages
             ' harmless after MkDir.
             My.Computer.FileSystem.CreateDirectory(TempDirectory)
 
+            ' Only Windows folders carry these access rules.
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Exit Sub
             UserName = Environment.UserName
 
             ' Because of InheritOnly, this rule and the next one grant full control to the current
