@@ -91,7 +91,7 @@ Partial Module BookPages
 
     Public ChapterItems As New Collection
     Public TocEntries As New Collection
-    Public BookInfo As BookMetadata
+    Public BookInfo As New BookMetadata
     Public BookInfoItems As New Collection
     Public BookTable As DataTable
 
