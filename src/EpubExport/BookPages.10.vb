@@ -128,7 +128,7 @@ Partial Module BookPages
         Dim trimStartStr As String
         Dim ext_StartAt As Integer          '获取到最后一个"\"的位置
         trimStartStr = Trim(s)
-        ext_StartAt = InStrRev(trimStartStr, "\")
+        ext_StartAt = Math.Max(InStrRev(trimStartStr, "\"), InStrRev(trimStartStr, "/"))
         If ext_StartAt = 0 Then
             Return ""
         Else
@@ -145,7 +145,7 @@ Partial Module BookPages
         Dim trimStartStr As String
         Dim ext_StartAt As Integer          '获取到最后一个"\"的位置
         trimStartStr = Trim(s)
-        ext_StartAt = InStrRev(trimStartStr, "\")
+        ext_StartAt = Math.Max(InStrRev(trimStartStr, "\"), InStrRev(trimStartStr, "/"))
         If ext_StartAt = 0 Then
             Return ""
         Else
@@ -163,7 +163,7 @@ Partial Module BookPages
         Dim ext_StartAt_from4left As Integer          '获取到最后一个"\"的位置
         Dim ext_StartAt_from4right As Integer          '获取到扩展名的起始位置
         trimStartStr = Trim(s)
-        ext_StartAt_from4left = InStrRev(trimStartStr, "\")
+        ext_StartAt_from4left = Math.Max(InStrRev(trimStartStr, "\"), InStrRev(trimStartStr, "/"))
         ext_StartAt_from4right = InStrRev(trimStartStr, ".")
         If ext_StartAt_from4right = 0 Then
             Return ""

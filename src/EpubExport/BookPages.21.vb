@@ -431,12 +431,12 @@ Partial Module BookPages
         ' whatever ExportFormat2 member is 0.
         ExportFormat = CType(Val(BookTable.Rows(CurrentRowIndex)("ExportFormat")), ExportFormat2)
         Select Case ExportFormat
-            ' Both EPUB variants share WriteContentOpf.
-            Case ExportFormat2.Epub, ExportFormat2.Epub3
+            ' EPUB 2 and the Kindle formats share the 2.0 package of WriteContentOpf.
+            Case ExportFormat2.Epub, ExportFormat2.Mobi, ExportFormat2.Azw3
                 WriteContentOpf()
-            ' All Kindle-type formats go through WriteContentOpf2. Any other value writes no
-            ' package file.
-            Case ExportFormat2.Mobi, ExportFormat2.Azw3, ExportFormat2.Kindle
+            ' EPUB 3 and EPUB 3.2 go through the 3.0 package of WriteContentOpf2. Any other value
+            ' writes no package file.
+            Case ExportFormat2.Epub3, ExportFormat2.Kindle
                 WriteContentOpf2()
         End Select
     End Sub

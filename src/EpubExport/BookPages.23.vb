@@ -132,7 +132,7 @@ Partial Module BookPages
         dblglManifestIbooks = ""
         ' Val yields 0 for a non-numeric cell, and that 0 is then treated as a format value.
         ExportFormat = Val(BookTable.Rows(CurrentRowIndex).Item("ExportFormat"))
-        If ExportFormat = ExportFormat2.epub2 Then
+        If ExportFormat = ExportFormat2.epub2 Or ExportFormat = ExportFormat2.azw3f Then
             dblglManifestIbooks = Indent & Indent & "<item id=""ncx"" href=""toc.ncx"" media-type=""application/x-dtbncx+xml""/>" & vbCrLf
         End If
         Dim dblglManifestCss As String

@@ -180,7 +180,7 @@ Partial Module BookPages
 
         ' ChDir does not change the current drive, so the drive is switched first from the first
         ' two characters of the path. For example, "D:\Books\x" gives "D:".
-        ChDrive(Microsoft.VisualBasic.Left(BookDirectory, 2))
+        If Mid(BookDirectory, 2, 1) = ":" Then ChDrive(Microsoft.VisualBasic.Left(BookDirectory, 2))
         ChDir(BookDirectory)
         Dim r As Object
         r = StartHiddenProcess(BookDirectory + "\epubcab.bat")
@@ -197,7 +197,7 @@ Partial Module BookPages
         End If
         ' Puts the process back in AppDirectory, because later relative paths and tool runs assume
         ' it.
-        ChDrive(Microsoft.VisualBasic.Left(AppDirectory, 2))
+        If Mid(AppDirectory, 2, 1) = ":" Then ChDrive(Microsoft.VisualBasic.Left(AppDirectory, 2))
         ChDir(AppDirectory)
     End Sub
     Public Sub BuildEpubZipProcess()
@@ -215,13 +215,13 @@ Partial Module BookPages
         sw.WriteLine(shellepubcab)
         sw.Close()
 
-        ChDrive(Microsoft.VisualBasic.Left(BookDirectory, 2))
+        If Mid(BookDirectory, 2, 1) = ":" Then ChDrive(Microsoft.VisualBasic.Left(BookDirectory, 2))
         ChDir(BookDirectory)
         Dim objProcess As System.Diagnostics.Process
         ' StartHiddenProcess blocks until the batch exits, so the label is updated only after
         ' zipping has finished.
         objProcess = StartHiddenProcess(BookDirectory + "\epubcab.bat")
-        If objProcess Is Nothing Then
+        If objProcess.ExitCode <> 0 Then
             ProgressForm.lblInfo.BackColor = System.Drawing.Color.LightYellow
             ProgressForm.lblInfo.Height = 126
             ProgressForm.lblInfo.TextAlign = ContentAlignment.MiddleCenter
@@ -232,7 +232,7 @@ Partial Module BookPages
             ProgressForm.lblInfo.TextAlign = ContentAlignment.MiddleCenter
             ProgressForm.lblInfo.Text = BookFileName & "已成功生成，谢谢使用！" & vbCrLf & "请点我退出。"
         End If
-        ChDrive(Microsoft.VisualBasic.Left(AppDirectory, 2))
+        If Mid(AppDirectory, 2, 1) = ":" Then ChDrive(Microsoft.VisualBasic.Left(AppDirectory, 2))
         ChDir(AppDirectory)
     End Sub
     Public Sub BuildKindleBook()
@@ -275,7 +275,7 @@ Partial Module BookPages
 
         Dim objProcess As System.Diagnostics.Process
         objProcess = StartHiddenProcess(strBatFileName)
-        If objProcess Is Nothing Then
+        If objProcess.ExitCode <> 0 Then
             MsgBox("打包不成功！抱歉，请重新生成epub文件。")
         Else
             Dim sourceFilePath As String
@@ -297,7 +297,9 @@ Partial Module BookPages
     End Sub
     Private Function StartHiddenProcess(ByVal appPath As String) As Object
         'Start the application.
-        Dim proc_info As New System.Diagnostics.ProcessStartInfo(appPath)
+        ' Outside Windows the batch lines run through sh, without the byte-order mark and with
+        ' "\" separators read as "/".
+        Dim proc_info As New System.Diagnostics.ProcessStartInfo(IIf(Environment.OSVersion.Platform = PlatformID.Win32NT, appPath, "sh"), IIf(Environment.OSVersion.Platform = PlatformID.Win32NT, "", "-c ""sed '1s/^\xef\xbb\xbf//' '" & appPath.Replace("\", "/") & "' | tr '\\' / | sh"""))
         ' CreateNoWindow only takes effect when UseShellExecute is False.
         proc_info.UseShellExecute = False
         proc_info.CreateNoWindow = True
@@ -329,7 +331,7 @@ Partial Module BookPages
         sw.Close()
 
         '启动批处理文件
-        ChDrive(Microsoft.VisualBasic.Left(epubDirectory, 2))
+        If Mid(epubDirectory, 2, 1) = ":" Then ChDrive(Microsoft.VisualBasic.Left(epubDirectory, 2))
         ChDir(epubDirectory)
 
         Dim r As Object

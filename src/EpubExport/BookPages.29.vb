@@ -357,8 +357,8 @@ exit_label:
                 ' Vertical text uses corner brackets in place of quotes; the curly single quotes
                 ' become the double-corner forms.
                 If PageProgression = WritingDirection.Vertical Then
-                    sText = Regex.Replace(sText, Chr(-24144), "「")
-                    sText = Regex.Replace(sText, Chr(-24143), "」")
+                    sText = Regex.Replace(sText, ChrW(&H201C), "「")
+                    sText = Regex.Replace(sText, ChrW(&H201D), "」")
                     sText = Regex.Replace(sText, "‘", "『")
                     sText = Regex.Replace(sText, "’", "』")
 
@@ -392,8 +392,8 @@ exit_label:
 
                 PageProgression = Val(BookTable.Rows(CurrentRowIndex)("WritingMode"))
                 If PageProgression = WritingDirection.Vertical Then
-                    sText = sText.Replace(Chr(-24144), "「")
-                    sText = sText.Replace(Chr(-24143), "」")
+                    sText = sText.Replace(ChrW(&H201C), "「")
+                    sText = sText.Replace(ChrW(&H201D), "」")
                     sText = sText.Replace("‘", "『")
                     sText = sText.Replace("’", "』")
 

@@ -322,15 +322,13 @@ Partial Module BookPages
 
     ''' <summary>
     ''' Order matters here: state is reset and temporary files are removed before Word objects are
-    ''' released and the forms are closed.
+    ''' released.
     ''' </summary>
     Public Sub CleanupSession()
         ResetState()
         DeleteTempDirectory()
         If FileIO.FileSystem.FileExists(EpubXmlPath) Then File.Delete(EpubXmlPath)
         DocumentExporter.ReleaseWordObjects()
-        ExportSettingsForm.Dispose()
-        ExportSettingsForm.Close()
     End Sub
 
     ''' <summary>

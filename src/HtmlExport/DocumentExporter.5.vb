@@ -47,8 +47,8 @@ Partial Module DocumentExporter
         ' Val returns 0 for empty or non-numeric text, so only a WritingMode of exactly 1 triggers
         ' the corner-bracket swap.
         If BookPages.PageProgression = 1 Then
-            docRange.Find.Execute(Chr(-24144), , , , , , , , , "「", RowAlignments.RowAlignment.Right)
-            docRange.Find.Execute(Chr(-24143), , , , , , , , , "」", RowAlignments.RowAlignment.Right)
+            docRange.Find.Execute(ChrW(&H201C), , , , , , , , , "「", RowAlignments.RowAlignment.Right)
+            docRange.Find.Execute(ChrW(&H201D), , , , , , , , , "」", RowAlignments.RowAlignment.Right)
             docRange.Find.Execute("‘", , , , , , , , , "『", RowAlignments.RowAlignment.Right)
             docRange.Find.Execute("’", , , , , , , , , "』", RowAlignments.RowAlignment.Right)
         End If

@@ -14,7 +14,7 @@ Public Class MainWindowTests
         Dim styles As Integer = p.Ui(Function() p.Form.ComboBoxCssSelect.Items.Count)
         Assert.True(bookRows >= 13)
         Assert.Equal(BookPages.StyleTable.Rows.Count, styles)
-        Assert.Contains(p.Ui(Function() CStr(p.Form.ComboBoxCssSelect.Items(0))), "Oxen")
+        Assert.Contains("Oxen", p.Ui(Function() CStr(p.Form.ComboBoxCssSelect.Items(0))))
     End Sub
 
     <Fact>

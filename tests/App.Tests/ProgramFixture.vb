@@ -24,10 +24,11 @@ Public Class ProgramFixture
         uiThread.SetApartmentState(ApartmentState.STA)
         uiThread.IsBackground = True
         uiThread.Start()
-        If Not ready.Wait(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("The main window did not open.")
+        If Not ready.Wait(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("The main window did not open.")
     End Sub
 
     Private Sub RunUi()
+        AddHandler Application.ThreadException, Sub(o, e) Console.Error.WriteLine(e.Exception.ToString())
         BookPages.InitializeFilePaths()
         Localization.UiLocalizer.InitializeCulture()
         Form = My.Forms.CssDiyForm
