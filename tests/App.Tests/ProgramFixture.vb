@@ -45,6 +45,41 @@ Public Class ProgramFixture
         Form.Invoke(a)
     End Sub
 
+    ''' <summary>
+    ''' Picks source (a file named fileName holding content) and output as the file dialogs do,
+    ''' chooses the format as its menu item does ("epub2", "epub3", "epub32", "mobi6", "mobi8"),
+    ''' and runs the conversion as the form's worker does. Returns the book's path.
+    ''' </summary>
+    Public Function MakeBook(ByVal fileName As String, ByVal content As Byte(), ByVal format As String) As String
+        Dim source As String = Path.Combine(WorkDirectory, fileName)
+        File.WriteAllBytes(source, content)
+        Dim book As String = Path.Combine(WorkDirectory, Path.GetFileNameWithoutExtension(fileName) & If(format.StartsWith("mobi"), ".mobi", ".epub"))
+        If File.Exists(book) Then File.Delete(book)
+        Dim ok As Boolean = Ui(Function()
+                                   BookPages.SourceFilePath = source
+                                   BookPages.SourceFileName = BookPages.GetFileNameWithExtension(source)
+                                   BookPages.DefaultTitle = BookPages.GetFileNameWithoutExtension(source).Trim
+                                   Form.tbSource.Text = source
+                                   Form.tbPathSave.Text = book
+                                   BookPages.SetExportFormat(format)
+                                   BookPages.SaveBookSettings(BookPages.CurrentRowIndex)
+                                   Dim worker As New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True, .WorkerSupportsCancellation = True}
+                                   Return BookPages.RunConversion(worker)
+                               End Function)
+        Assert.True(ok, "RunConversion returned False")
+        Return book
+    End Function
+
+    Public Function MakeBook(ByVal name As String, ByVal text As String, ByVal format As String) As String
+        Return MakeBook(name & ".md", System.Text.Encoding.UTF8.GetBytes(text), format)
+    End Function
+
+    Public Shared Function Entry(ByVal zip As System.IO.Compression.ZipArchive, ByVal name As String) As String
+        Using r As New StreamReader(zip.GetEntry(name).Open())
+            Return r.ReadToEnd()
+        End Using
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
             Ui(Sub() Form.Close())
