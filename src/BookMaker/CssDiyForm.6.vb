@@ -579,14 +579,13 @@ Partial Public Class CssDiyForm
 
     '设置->简易模式
     Private Sub ToggleSidebarClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemViewNewbie.Click
-        ' The Newbie and Expert items both flip the same flag, so either one switches to the other
-        ' view.
-        BookPages.ViewModNewbie = Not BookPages.ViewModNewbie
+        ' The Newbie and Expert items set the same flag, each to its own view.
+        BookPages.ViewModNewbie = True
         SwitchViewMode()
     End Sub
 
     Private Sub ToggleSidebarMenuClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemViewExpert.Click
-        BookPages.ViewModNewbie = Not BookPages.ViewModNewbie
+        BookPages.ViewModNewbie = False
         SwitchViewMode()
     End Sub
 

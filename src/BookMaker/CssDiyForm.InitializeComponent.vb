@@ -2594,12 +2594,12 @@ Partial Class CssDiyForm
         'ToolStripMenuItemEpubModMarkdown
         '
         Me.ToolStripMenuItemEpubModMarkdown.Name = "ToolStripMenuItemEpubModMarkdown"
-        Me.ToolStripMenuItemEpubModMarkdown.Text = "ToolStripMenuItemEpubModMarkdown"
+        Me.ToolStripMenuItemEpubModMarkdown.Text = "Markdown to EPUB"
         '
         'ToolStripMenuItemEpubModHtml
         '
         Me.ToolStripMenuItemEpubModHtml.Name = "ToolStripMenuItemEpubModHtml"
-        Me.ToolStripMenuItemEpubModHtml.Text = "ToolStripMenuItemEpubModHtml"
+        Me.ToolStripMenuItemEpubModHtml.Text = "HTML to EPUB"
         '
         'ToolStripSeparator2
         '
@@ -2608,27 +2608,27 @@ Partial Class CssDiyForm
         'ToolStripMenuItemExportFormatEpub2
         '
         Me.ToolStripMenuItemExportFormatEpub2.Name = "ToolStripMenuItemExportFormatEpub2"
-        Me.ToolStripMenuItemExportFormatEpub2.Text = "ToolStripMenuItemExportFormatEpub2"
+        Me.ToolStripMenuItemExportFormatEpub2.Text = "EPUB 2"
         '
         'ToolStripMenuItemExportFormatEpub3
         '
         Me.ToolStripMenuItemExportFormatEpub3.Name = "ToolStripMenuItemExportFormatEpub3"
-        Me.ToolStripMenuItemExportFormatEpub3.Text = "ToolStripMenuItemExportFormatEpub3"
+        Me.ToolStripMenuItemExportFormatEpub3.Text = "EPUB 3"
         '
         'ToolStripMenuItemExportFormatEpub32
         '
         Me.ToolStripMenuItemExportFormatEpub32.Name = "ToolStripMenuItemExportFormatEpub32"
-        Me.ToolStripMenuItemExportFormatEpub32.Text = "ToolStripMenuItemExportFormatEpub32"
+        Me.ToolStripMenuItemExportFormatEpub32.Text = "EPUB 3.2"
         '
         'ToolStripMenuItemExportFormatMobi6
         '
         Me.ToolStripMenuItemExportFormatMobi6.Name = "ToolStripMenuItemExportFormatMobi6"
-        Me.ToolStripMenuItemExportFormatMobi6.Text = "ToolStripMenuItemExportFormatMobi6"
+        Me.ToolStripMenuItemExportFormatMobi6.Text = "MOBI 6"
         '
         'ToolStripMenuItemExportFormatMobi8
         '
         Me.ToolStripMenuItemExportFormatMobi8.Name = "ToolStripMenuItemExportFormatMobi8"
-        Me.ToolStripMenuItemExportFormatMobi8.Text = "ToolStripMenuItemExportFormatMobi8"
+        Me.ToolStripMenuItemExportFormatMobi8.Text = "MOBI 8"
         '
         'ToolStripDropDownButtonOptionBook
         '

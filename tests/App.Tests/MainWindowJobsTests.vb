@@ -1,0 +1,106 @@
+Imports System.IO.Compression
+Imports System.Threading
+Imports System.Windows.Forms
+Imports EpubExport
+
+<Collection("Program")>
+Public Class MainWindowJobsTests
+    Private ReadOnly p As ProgramFixture
+
+    Public Sub New(ByVal fixture As ProgramFixture)
+        p = fixture
+    End Sub
+
+    Private Const Manuscript As String =
+        "# Part One" & vbLf & vbLf & "Opening words." & vbLf & vbLf &
+        "## First Scene" & vbLf & vbLf & "Scene text." & vbLf & vbLf &
+        "# Part Two" & vbLf & vbLf & "Closing words." & vbLf
+
+    ''' <summary>
+    ''' Edits a cell as the user does: the Options menu shows the grid's tab, then begin, type, end.
+    ''' Returns what EndEdit returned, and counts the message boxes validation showed; this thread
+    ''' closes them as the user would.
+    ''' </summary>
+    Private Function TypeInto(ByVal grid As DataGridView, ByVal row As Integer, ByVal text As String, Optional ByRef prompts As Integer = 0) As Boolean
+        p.Ui(Sub() If grid Is p.Form.DataGridViewBook Then p.Form.ToolStripMenuItemBookInfo.PerformClick() Else p.Form.ToolStripMenuItemMakingInfo.PerformClick())
+        Dim edit As IAsyncResult = p.Form.BeginInvoke(New Func(Of Boolean)(Function()
+                                                                              grid.CurrentCell = grid.Item(0, row)
+                                                                              grid.BeginEdit(True)
+                                                                              grid.EditingControl.Text = text
+                                                                              Return grid.EndEdit()
+                                                                          End Function))
+        Dim deadline As Date = Now.AddSeconds(30)
+        Do Until edit.IsCompleted OrElse Now > deadline
+            Thread.Sleep(100)
+            prompts += p.Ui(Function()
+                                Dim boxes = Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot p.Form AndAlso f.Modal).ToList()
+                                boxes.ForEach(Sub(f) f.Close())
+                                Return boxes.Count
+                            End Function)
+        Loop
+        Return CBool(p.Form.EndInvoke(edit))
+    End Function
+
+    <Fact>
+    Public Sub GridValuesReachTheBook()
+        Assert.True(TypeInto(p.Form.DataGridViewBook, 0, "Jobs Title"))
+        Assert.True(TypeInto(p.Form.DataGridViewBook, 1, "Jobs Author"))
+        Assert.True(TypeInto(p.Form.DataGridViewMaking, 5, "Jobs Maker"))
+        Assert.Equal("Jobs Title", p.Ui(Function() p.Form.tbBookName.Text))
+        Try
+            Dim book As String = p.MakeBook("jobsbook", Manuscript, "epub2")
+            Using zip As ZipArchive = ZipFile.OpenRead(book)
+                Dim opf As String = ProgramFixture.Entry(zip, "OEBPS/content.opf")
+                Assert.Contains("<dc:title>Jobs Title</dc:title>", opf)
+                Assert.Contains(">Jobs Author</dc:creator>", opf)
+                Assert.Contains(">Jobs Maker</dc:contributor>", opf)
+                ' Split at the grid's depth 2 (h1 and h2); the unregistered edition keeps the depth rows locked.
+                Assert.Equal(3, zip.Entries.Where(Function(e) e.FullName.StartsWith("OEBPS/Text/chapter")).Count())
+                Assert.True(p.Ui(Function() p.Form.DataGridViewMaking.Rows(1).ReadOnly))
+                Assert.Equal("2", p.Ui(Function() CStr(BookPages.BookTable.Rows(BookPages.CurrentRowIndex)("cutDepth"))))
+            End Using
+        Finally
+            p.Ui(Sub() p.Form.ToolStripMenuItemViewNewbie.PerformClick())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GridsRefuseMissingTitleAndOutOfRangeDepth()
+        Dim prompts As Integer
+        Dim indent As String = p.Ui(Function() CStr(p.Form.DataGridViewMaking.Item(0, 9).Value))
+        Assert.False(TypeInto(p.Form.DataGridViewBook, 0, "", prompts))
+        Assert.Equal(1, prompts)
+        Assert.NotEqual("", p.Ui(Function() p.Form.DataGridViewBook.Rows(0).ErrorText))
+        p.Ui(Sub() p.Form.DataGridViewBook.CancelEdit())
+        prompts = 0
+        Assert.False(TypeInto(p.Form.DataGridViewMaking, 9, "7", prompts))
+        Assert.Equal(1, prompts)
+        p.Ui(Sub() p.Form.DataGridViewMaking.CancelEdit())
+        Assert.Equal(indent, p.Ui(Function() CStr(p.Form.DataGridViewMaking.Item(0, 9).Value)))
+        p.Ui(Sub() p.Form.ToolStripMenuItemViewNewbie.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub MenusSwitchPanesAndTabs()
+        Dim f = p.Form
+        Try
+            p.Ui(Sub() f.ToolStripMenuItemViewExpert.PerformClick())
+            Assert.True(p.Ui(Function() f.DataGridViewBookList.Visible AndAlso f.TabControlBook.Visible))
+            p.Ui(Sub() f.ToolStripMenuItemViewBookList.PerformClick())
+            Assert.False(p.Ui(Function() f.DataGridViewBookList.Visible))
+            Assert.True(p.Ui(Function() f.ToolStripMenuItemViewNewbie.Checked))
+            p.Ui(Sub() f.ToolStripMenuItemSelectorTag.PerformClick())
+            Assert.Equal(2, p.Ui(Function() f.TabControlBook.SelectedIndex))
+            p.Ui(Sub() f.ToolStripMenuItemViewBookOptions.PerformClick())
+            Assert.False(p.Ui(Function() f.TabControlBook.Visible))
+            p.Ui(Sub() f.ButtonBookMakingMore.PerformClick())
+            Assert.True(p.Ui(Function() f.TabControlBook.Visible))
+            Assert.Equal(1, p.Ui(Function() f.TabControlBook.SelectedIndex))
+            p.Ui(Sub() f.ToolStripMenuItemViewExpert.PerformClick())
+            Assert.True(p.Ui(Function() f.DataGridViewBookList.Visible AndAlso f.ToolStripMenuItemViewExpert.Checked))
+        Finally
+            p.Ui(Sub() f.ToolStripMenuItemViewNewbie.PerformClick())
+        End Try
+        Assert.False(p.Ui(Function() f.DataGridViewBookList.Visible OrElse f.TabControlBook.Visible))
+    End Sub
+End Class
