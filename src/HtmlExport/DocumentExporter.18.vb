@@ -14,10 +14,43 @@ Namespace HtmlExport
             Return False
         End Function
 
+        ''' <summary>
+        ''' Each hyperlink with an address becomes an a element around its text; the text was
+        ''' escaped by ReplaceEntities already.
+        ''' </summary>
         Public Sub ResetHyperlinks(ByVal worker As System.ComponentModel.BackgroundWorker)
+            For Each h As Object In BookPages.WordDocument.Hyperlinks
+                If h.Address <> "" Then h.Range.Text = "<a href=""" & BookPages.EscapeHtml(h.Address, True) & """>" & h.Range.Text & "</a>"
+            Next
         End Sub
 
+        ''' <summary>
+        ''' Lists the styles of the source document, as Word names them, in css\WordStyle.xml
+        ''' (DataStore holding StyleTable) and css\WordStyle.txt, one name a line.
+        ''' </summary>
         Public Sub WriteWordStyleClass()
+            If Not FileIO.FileSystem.FileExists(BookPages.SourceFilePath) Then Exit Sub
+            Dim app As Object = CreateObject("Word.Application")
+            Dim doc As Object
+            Try
+                doc = app.Documents.Open(BookPages.SourceFilePath)
+            Catch ex As Exception
+                app.Quit()
+                Exit Sub
+            End Try
+            StyleTable = New DataTable("WordStyle")
+            StyleTable.Columns.Add("NameLocal")
+            Dim txt As String = ""
+            For Each st As Object In doc.Styles
+                StyleTable.Rows.Add(st.NameLocal)
+                txt = txt & st.NameLocal & vbCrLf
+            Next
+            doc.Close()
+            app.Quit()
+            DataStore = New DataSet("WordStyles")
+            DataStore.Tables.Add(StyleTable)
+            DataStore.WriteXml(BookPages.CssDirectory & "\WordStyle.xml")
+            BookPages.WriteTextFile("WordStyle.txt", BookPages.CssDirectory, txt)
         End Sub
 
     End Module

@@ -260,7 +260,7 @@ Partial Module DocumentExporter
                     ' the shape itself is kept.
                     Dim html As String = ExtractHtml(textRange, worker)
                     .Anchor.Paragraphs(1).Range.MoveEnd(Alignments2.ParagraphAlignment.Center, -1)
-                    .Anchor.Paragraphs(1).Range.InsertAfter(openTag & html & closeTag)
+                    .Anchor.Paragraphs(1).Range.InsertAfter(openTag & html & closeTag & vbCr)
                 End If
             End With
         Next

@@ -95,7 +95,7 @@ Partial Module DocumentExporter
         Dim xx As Integer
         If FileIO.FileSystem.FileExists(strPath) Then
             Dim Image1 As System.Drawing.Image
-            Image1 = System.Drawing.Image.FromFile(strPath)
+            Image1 = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(strPath)))
             xx = CInt(EpubExport.BookPages.ReadConfigValue("Options", "ImageBasicPixel", Nothing))
             If xx < 0 Then xx = 5
             ' Both sides must be below the limit: with a limit of 5, a 4x4 picture is tiny but a
