@@ -158,8 +158,8 @@ Partial Module DocumentExporter
             p = para.Range
             ' Runs once per list level, so a level-3 item ends up inside three <li> pairs. MoveEnd
             ' keeps the tags ahead of the paragraph mark.
+            p.MoveEnd(Alignments2.ParagraphAlignment.Center, -1)
             For j As Long = 1 To p.ListFormat.ListLevelNumber
-                p.MoveEnd(Alignments2.ParagraphAlignment.Center, -1)
                 p.InsertBefore("<li>")
                 p.InsertAfter("</li>")
             Next j
