@@ -100,7 +100,7 @@ Namespace Interop
         End Function
 
         Friend Function TaggedInMain(Of T)() As List(Of T)
-            Return Main.Tags.OfType(Of T).ToList
+            Return Main.AllTags.OfType(Of T).ToList
         End Function
 
         Public ReadOnly Property Paragraphs As Global.Paragraphs.IParagraphCollection

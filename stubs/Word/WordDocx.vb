@@ -112,7 +112,7 @@ Namespace Interop
                 Dim row As New WordRow
                 For Each tc As W.TableCell In tr.Elements(Of W.TableCell)()
                     Blocks(tc, st, True)
-                    If st.Length = 0 OrElse st.Tags(st.Length - 1) Is Nothing OrElse TypeOf st.Tags(st.Length - 1) IsNot WordParaProps Then
+                    If st.Length = 0 OrElse st.TagAt(st.Length - 1) Is Nothing OrElse TypeOf st.TagAt(st.Length - 1) IsNot WordParaProps Then
                         st.Append(vbCr, New WordParaProps With {.Style = Doc.NormalStyle})
                     End If
                     Dim c As New WordCell(tb)

@@ -1,5 +1,5 @@
 ' Word stand-in: the in-memory document behind the Word interfaces. Each story (the main text, a
-' footnote, a text box) is one string of Word's own character codes with one tag per character:
+' footnote, a text box) is one string of Word's own character codes, some of them tagged:
 ' a paragraph mark (13) carries the paragraph's properties, 1 an inline picture, 2 a footnote
 ' reference, 7 (after a 13) the end of a table cell or row. Ranges are live: an edit moves every
 ' range that is still held, as Word does.
@@ -19,7 +19,9 @@ Namespace Interop
         Friend ReadOnly Doc As WordDocument
         Friend ReadOnly Kind As Integer
         Friend Text As String = ""
-        Friend Tags As New List(Of Object)
+        ' The tagged characters: positions in ascending order, and their tags.
+        Private MarkPos As New List(Of Integer)
+        Private MarkTag As New List(Of Object)
         Friend Version As Integer
         Private ReadOnly Live As New List(Of WeakReference(Of WordRange))
         Private ReadOnly Where As New Dictionary(Of Object, Integer)
@@ -32,17 +34,26 @@ Namespace Interop
 
         Friend ReadOnly Property Length As Integer
             Get
-                Return Tags.Count
+                Return If(Building Is Nothing, Text.Length, Building.Length)
             End Get
         End Property
+
+        Friend ReadOnly Property AllTags As List(Of Object)
+            Get
+                Return MarkTag
+            End Get
+        End Property
+
+        Friend Function TagAt(i As Integer) As Object
+            Dim k As Integer = MarkPos.BinarySearch(i)
+            Return If(k < 0, Nothing, MarkTag(k))
+        End Function
 
         ' Loading: text is appended, the tag goes on its last character.
         Friend Sub Append(s As String, Optional tag As Object = Nothing)
             If Building Is Nothing Then Building = New StringBuilder(Text)
             Building.Append(s)
-            For i As Integer = 1 To s.Length
-                Tags.Add(If(i = s.Length, tag, Nothing))
-            Next
+            If tag IsNot Nothing Then MarkPos.Add(Building.Length - 1) : MarkTag.Add(tag)
         End Sub
 
         Friend Sub EndLoad()
@@ -58,8 +69,8 @@ Namespace Interop
         Friend Function PosOf(tag As Object) As Integer
             If WhereVersion <> Version Then
                 Where.Clear()
-                For i As Integer = 0 To Tags.Count - 1
-                    If Tags(i) IsNot Nothing Then Where(Tags(i)) = i
+                For k As Integer = 0 To MarkPos.Count - 1
+                    Where(MarkTag(k)) = MarkPos(k)
                 Next
                 WhereVersion = Version
             End If
@@ -76,7 +87,7 @@ Namespace Interop
 
         Friend Function PropsAt(p As Integer) As WordParaProps
             Dim i As Integer = MarkAt(p)
-            Return If(If(i < 0, Nothing, TryCast(Tags(i), WordParaProps)), New WordParaProps With {.Style = Doc.NormalStyle})
+            Return If(If(i < 0, Nothing, TryCast(TagAt(i), WordParaProps)), New WordParaProps With {.Style = Doc.NormalStyle})
         End Function
 
         ' Returns the length of the text put in.
@@ -93,30 +104,33 @@ Namespace Interop
         ' before a range starting there.
         Friend Sub Edit(reps As List(Of WordEdit), acting As WordRange)
             If reps.Count = 0 Then Return
-            Dim newTags As New List(Of List(Of Object))
+            Dim np As New List(Of Integer)(MarkPos.Count + 16)
+            Dim nt As New List(Of Object)(MarkPos.Count + 16)
+            Dim sb As New StringBuilder(Text.Length + 16)
+            Dim m As Integer = 0, shift As Integer = 0, last As Integer = 0
             For Each r As WordEdit In reps
                 r.Text = r.Text.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)   ' a line feed becomes a paragraph mark, as in Word
-                Dim tl As New List(Of Object)
                 Dim props As WordParaProps = If(r.Text.Contains(vbCr), PropsAt(r.Start), Nothing)
-                For Each c As Char In r.Text
-                    tl.Add(If(c = vbCr, props.Clone(), Nothing))
+                Do While m < MarkPos.Count AndAlso MarkPos(m) < r.Start
+                    np.Add(MarkPos(m) + shift) : nt.Add(MarkTag(m)) : m += 1
+                Loop
+                Do While m < MarkPos.Count AndAlso MarkPos(m) < r.Start + r.Length
+                    m += 1
+                Loop
+                For k As Integer = 0 To r.Text.Length - 1
+                    If r.Text(k) = vbCr Then np.Add(r.Start + shift + k) : nt.Add(props.Clone())
                 Next
-                newTags.Add(tl)
-            Next
-            Dim sb As New StringBuilder(Text.Length + 16)
-            Dim tg As New List(Of Object)(Tags.Count + 16)
-            Dim last As Integer = 0
-            For k As Integer = 0 To reps.Count - 1
-                Dim r As WordEdit = reps(k)
                 sb.Append(Text, last, r.Start - last).Append(r.Text)
-                tg.AddRange(Tags.GetRange(last, r.Start - last))
-                tg.AddRange(newTags(k))
                 last = r.Start + r.Length
+                shift += r.Text.Length - r.Length
             Next
+            Do While m < MarkPos.Count
+                np.Add(MarkPos(m) + shift) : nt.Add(MarkTag(m)) : m += 1
+            Loop
             sb.Append(Text, last, Text.Length - last)
-            tg.AddRange(Tags.GetRange(last, Tags.Count - last))
             Text = sb.ToString
-            Tags = tg
+            MarkPos = np
+            MarkTag = nt
             Version += 1
             Dim keep As New List(Of WeakReference(Of WordRange))
             For Each w As WeakReference(Of WordRange) In Live
@@ -148,7 +162,7 @@ Namespace Interop
             Dim lst As New List(Of Object)
             Dim i As Integer = Text.IndexOf(vbCr, Math.Min(s, Text.Length))
             Do While i >= 0
-                lst.Add(New WordParagraph(Me, Tags(i)))
+                lst.Add(New WordParagraph(Me, TagAt(i)))
                 If i >= e - 1 Then Exit Do
                 i = Text.IndexOf(vbCr, i + 1)
             Loop
@@ -249,7 +263,7 @@ Namespace Interop
             For n As Integer = 1 To If(WordArgs.Given(Count), CInt(Count), 1)
                 Dim i As Integer = Story.Text.IndexOf(vbCr, DirectCast(p, WordParagraph).Mark() + 1)
                 If i < 0 Then Return Nothing
-                p = New WordParagraph(Story, Story.Tags(i))
+                p = New WordParagraph(Story, Story.TagAt(i))
             Next
             Return p
         End Function
@@ -260,7 +274,7 @@ Namespace Interop
                 Dim s As Integer = StartOf(DirectCast(p, WordParagraph).Mark())
                 If s = 0 Then Return Nothing
                 Dim i As Integer = Story.Text.LastIndexOf(vbCr, s - 1)
-                p = New WordParagraph(Story, Story.Tags(i))
+                p = New WordParagraph(Story, Story.TagAt(i))
             Next
             Return p
         End Function
@@ -329,7 +343,7 @@ Namespace Interop
             Set(value As String)
                 value = If(value, "")
                 Dim e2 As Integer = E
-                If E - S >= 2 AndAlso TypeOf Story.Tags(E - 1) Is WordCellMark Then
+                If E - S >= 2 AndAlso TypeOf Story.TagAt(E - 1) Is WordCellMark Then
                     e2 -= 2                                ' a cell keeps its end-of-cell mark
                 ElseIf E = Story.Length AndAlso E > S Then
                     e2 -= 1                                ' the story keeps its last paragraph mark

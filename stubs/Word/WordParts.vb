@@ -21,7 +21,7 @@ Namespace Interop
 
         Friend Sub New(st As WordStory)
             Story = st
-            Before = If(st.Length = 0, Nothing, st.Tags(st.Length - 1))
+            Before = If(st.Length = 0, Nothing, st.TagAt(st.Length - 1))
         End Sub
 
         Friend ReadOnly Property StartPos As Integer
