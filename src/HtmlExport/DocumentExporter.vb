@@ -112,7 +112,7 @@ Partial Module DocumentExporter
             ' A length of 1 means the paragraph holds only its paragraph mark. An empty first
             ' paragraph gets the default title so the book does not start with a blank heading.
             If Len(eerr.Range.Text) = 1 Then
-                eerr.Range.Text = BookPages.DefaultTitle
+                eerr.Range.Text = BookPages.DefaultTitle & vbCr
             End If
             ' A first paragraph left as body text is raised to outline level 2, so the document
             ' always opens with an outline heading.

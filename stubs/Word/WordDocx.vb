@@ -21,7 +21,9 @@ Namespace Interop
 
         Friend Shared Sub Load(doc As WordDocument, path As String)
             If Not File.Exists(path) AndAlso File.Exists(path.Replace("\"c, "/"c)) Then path = path.Replace("\"c, "/"c)
-            Using ms As New MemoryStream(File.ReadAllBytes(path)), pkg As WordprocessingDocument = WordprocessingDocument.Open(ms, False)
+            Dim bytes As Byte() = File.ReadAllBytes(path)
+            If bytes.Length < 2 OrElse bytes(0) <> &H50 OrElse bytes(1) <> &H4B Then Throw New NotSupportedException("The Word stand-in opens .docx documents only: " & path)
+            Using ms As New MemoryStream(bytes), pkg As WordprocessingDocument = WordprocessingDocument.Open(ms, False)
                 Dim r As New WordDocx(doc)
                 r.Part = pkg.MainDocumentPart
                 r.ReadStyles()
