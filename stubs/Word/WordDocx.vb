@@ -102,7 +102,7 @@ Namespace Interop
                     Paragraph(DirectCast(el, W.Paragraph), st)
                 ElseIf TypeOf el Is W.Table AndAlso Not inTable Then
                     Table(DirectCast(el, W.Table), st)
-                ElseIf Not TypeOf el Is W.SectionProperties AndAlso Not TypeOf el Is W.TableProperties AndAlso Not TypeOf el Is W.TableCellProperties Then
+                ElseIf Not TypeOf el Is W.SectionProperties AndAlso Not TypeOf el Is W.TableProperties AndAlso Not TypeOf el Is W.TableCellProperties AndAlso Not TypeOf el Is AlternateContentFallback Then
                     Blocks(el, st, inTable)
                 End If
             Next
@@ -157,7 +157,7 @@ Namespace Interop
                     Dim id As String = DirectCast(el, W.Hyperlink).Id?.Value
                     Dim rel As HyperlinkRelationship = Part.HyperlinkRelationships.FirstOrDefault(Function(h) h.Id = id)
                     If rel IsNot Nothing AndAlso st.Length > s Then Doc.LinkList.Add(New WordHyperlink With {.Address = rel.Uri.OriginalString, .Range = New WordRange(st, s, st.Length)})
-                ElseIf Not TypeOf el Is W.ParagraphProperties AndAlso Not TypeOf el Is W.DeletedRun Then
+                ElseIf Not TypeOf el Is W.ParagraphProperties AndAlso Not TypeOf el Is W.DeletedRun AndAlso Not TypeOf el Is AlternateContentFallback Then
                     Inline(el, st, props)
                 End If
             Next
@@ -177,6 +177,10 @@ Namespace Interop
                     End Select
                 ElseIf TypeOf el Is W.CarriageReturn Then
                     st.Append(ChrW(11))
+                ElseIf TypeOf el Is W.NoBreakHyphen Then
+                    st.Append(ChrW(30))
+                ElseIf TypeOf el Is W.SoftHyphen Then
+                    st.Append(ChrW(31))
                 ElseIf TypeOf el Is W.FootnoteReference Then
                     Dim fn As New WordFootnote(Doc)
                     Dim id As String = DirectCast(el, W.FootnoteReference).Id.Value.ToString
