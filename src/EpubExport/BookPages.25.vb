@@ -94,7 +94,7 @@ Partial Module BookPages
 
         ' A failed save only shows a message, and the objects are still disposed below.
         Try
-            cover.Save(path, Imaging.ImageFormat.Jpeg)
+            cover.Save(Replace(path, "\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
 
         Catch ex As Exception
             MsgBox("Cover creating Err...Please Insert your Cover image to try again.")
