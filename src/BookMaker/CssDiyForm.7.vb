@@ -139,6 +139,7 @@ Partial Public Class CssDiyForm
         Call ShowCreatingState()
         ' The current row's edits are saved first so the conversion works from the latest values.
         Call BookPages.SaveBookSettings(BookPages.CurrentRowIndex)
+        ProgressForm.Show()
         Call BookPages.StartRowWorkers()
     End Sub
 
@@ -343,7 +344,9 @@ Partial Public Class CssDiyForm
         ' to the Result property of the DoWorkEventArgs
         ' object. This is will be available to the
         ' RunWorkerCompleted eventhandler.
-        e.Result = BookPages.RunConversion(worker)
+        ' The conversion reaches this window and the progress window through their default
+        ' instances, which belong to the UI thread, so it runs there.
+        e.Result = Me.Invoke(New Func(Of Boolean)(Function() BookPages.RunConversion(worker)))
 
         'Check for cancellation pending. if there ,set cancel to true
         If worker.CancellationPending Then

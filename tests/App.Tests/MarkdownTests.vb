@@ -50,4 +50,25 @@ Public Class MarkdownTests
             Assert.Null(zip.GetEntry("OEBPS/toc.ncx"))
         End Using
     End Sub
+    <Fact>
+    Public Sub CreateWithoutSourceFileStartsNothing()
+        Dim busy As Boolean = p.Ui(Function()
+                                       p.Form.tbSource.Text = ""
+                                       p.Form.butOneClick.PerformClick()
+                                       Return p.Form.BackgroundWorker1.IsBusy
+                                   End Function)
+        Assert.False(busy)
+    End Sub
+
+    <Fact>
+    Public Sub MarkdownBecomesMobi8AndMobi6()
+        For Each kind As String In {"mobi8", "mobi6"}
+            Dim book As String = p.MakeBook("mdmobi" & kind, Manuscript, kind)
+            Dim head(67) As Byte
+            Using f As FileStream = File.OpenRead(book)
+                f.Read(head, 0, head.Length)
+            End Using
+            Assert.Equal("BOOKMOBI", System.Text.Encoding.ASCII.GetString(head, 60, 8))
+        Next
+    End Sub
 End Class
