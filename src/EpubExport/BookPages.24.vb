@@ -137,9 +137,9 @@ Partial Module BookPages
         sw.Close()
     End Sub
     Public Sub WriteMimetype()
-        Dim sw As New System.IO.StreamWriter(BookDirectory + "\mimetype", False, System.Text.Encoding.Default)
+        Dim sw As New System.IO.StreamWriter(BookDirectory + "\mimetype", False, System.Text.Encoding.ASCII)
         ' Write, not WriteLine, so the file holds exactly the media type with no trailing newline.
-        ' The text is plain ASCII, so Encoding.Default gives the same bytes in any ANSI code page.
+        ' The text is plain ASCII, written with no byte-order mark.
         sw.Write("application/epub+zip")
         sw.Close()
     End Sub
