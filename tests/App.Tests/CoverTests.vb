@@ -29,6 +29,7 @@ Public Class CoverTests
     <Fact>
     Public Sub CoverIsDrawnFromTheBookRow()
         Dim old As Object() = p.Ui(Function() BookPages.BookTable.Rows(BookPages.CurrentRowIndex).ItemArray)
+        Dim oldTitle As Object = p.Ui(Function() p.Form.DataGridViewBook.Rows(0).Cells(0).Value)
         Try
             p.Ui(Sub()
                      Dim dr As DataRow = BookPages.BookTable.Rows(BookPages.CurrentRowIndex)
@@ -51,7 +52,10 @@ Public Class CoverTests
                 Assert.True(inked > 100, "title pixels: " & inked)
             End Using
         Finally
-            p.Ui(Sub() BookPages.BookTable.Rows(BookPages.CurrentRowIndex).ItemArray = old)
+            p.Ui(Sub()
+                     BookPages.BookTable.Rows(BookPages.CurrentRowIndex).ItemArray = old
+                     p.Form.DataGridViewBook.Rows(0).Cells(0).Value = oldTitle
+                 End Sub)
         End Try
     End Sub
 
