@@ -117,15 +117,15 @@ Partial Module BookPages
             Dim pattern_1 As String = "(?<pre>/\*(样式名称|樣式名稱|Css Name|CSS Name|Css name|Name|name))\s*(：|:)\s*(?<mid>.*)(?<end>\*/)"
             ' The value is built into a replacement pattern, so a "$" in the stored text is read
             ' as a substitution token.
-            Dim newcssname As String = "${pre}" & rowdata("cssname") & "${end}"
+            Dim newcssname As String = "${pre}: " & rowdata("cssname") & "${end}"
             Dim pattern_2 As String = "(?<pre>/\*(样式作者|樣式作者|Css Author|CSS Author|Css author|Author|author))\s*(：|:)\s*(?<mid>.*)(?<end>\*/)"
-            Dim newcssauthor As String = "${pre}" & rowdata("cssauthor") & "${end}"
+            Dim newcssauthor As String = "${pre}: " & rowdata("cssauthor") & "${end}"
             Dim pattern_3 As String = "(?<pre>/\*(样式版本|樣式版本|Css Version|CSS Version|Css version|Css Ver|CSS Ver|Css ver|Version|version|Ver|ver))\s*(：|:)\s*(?<mid>.*)(?<end>\*/)"
-            Dim newcssver As String = "${pre}" & rowdata("cssver") & "${end}"
+            Dim newcssver As String = "${pre}: " & rowdata("cssver") & "${end}"
             Dim pattern_4 As String = "(?<pre>/\*(样式日期|樣式日期|Css Date|CSS Date|Css date|Date|date))\s*(：|:)\s*(?<mid>.*)(?<end>\*/)"
-            Dim newcssdate As String = "${pre}" & rowdata("cssdate") & "${end}"
+            Dim newcssdate As String = "${pre}: " & rowdata("cssdate") & "${end}"
             Dim pattern_5 As String = "(?<pre>/\*(样式说明|樣式說明|Css Note|CSS Note|Css note|Note|note))\s*(：|:)\s*(?<mid>.*)(?<end>\*/)"
-            Dim newcssnote As String = "${pre}" & rowdata("cssnote") & "${end}"
+            Dim newcssnote As String = "${pre}: " & rowdata("cssnote") & "${end}"
             Dim array_reg As String(,) = New String(,) { _
             {pattern_1, newcssname}, _
             {pattern_2, newcssauthor}, _

@@ -302,7 +302,7 @@ Partial Module BookPages
 
             ' Only oxen.css gets its section swapped. Any other stylesheet gets the appended
             ' heading rule below.
-            If NewCssRow.Item("cssfile") = "oxen.css" Then
+            If BookTable.Rows(rowIndex).Item("cssfile") = "oxen.css" Then
                 'replace the horizontal layout section with the vertical one
                 Dim VerticalFilename As String = CssDirectory & "\oxen_vertical.ct"
                 Dim VerticalReader As StreamReader = File.OpenText(VerticalFilename)

@@ -204,7 +204,7 @@ Partial Module BookPages
 
     '管理CSS
     Public Sub ReloadCssFiles()
-        Dim strServerRoot As String = "http://www.downloads.example/ad/"
+        Dim strServerRoot As String = ReadConfigValue("Style", "CssServer", Nothing)
         Dim strSaveLocation As String = CssDirectory
         Dim strDownloadSource As String
         Dim strDownloadLocation As String
@@ -227,10 +227,10 @@ Partial Module BookPages
             bakettheadname = dtrCSS.Item("cssname")
             bakettfilename = dtrCSS.Item("cssfile")
             bakettcsscheck = UiLocalizer.Resources.GetString("strCssDiy", UiLocalizer.UiCulture) & ",自定义,自訂,EpubSTAR-DIY"
-            If FileEncodings.ContainsToken(Trim(dtrCSS.Item("cssname")), bakettcsscheck) = True Then Exit For
+            If FileEncodings.ContainsToken(Trim(dtrCSS.Item("cssname")), bakettcsscheck) = True Then Continue For
             If Microsoft.VisualBasic.Left(bakettfilename, 4) = "oxen" Or Microsoft.VisualBasic.Left(bakettfilename, 8) = "EpubSTAR" Then '20110920修改
                 Try
-                    strDownloadSource = strServerRoot & "\" & bakettfilename  '構建下載位置
+                    strDownloadSource = strServerRoot & "/" & bakettfilename  '構建下載位置
                     strDownloadLocation = strSaveLocation & "\" & bakettfilename            '實際下載後首先放到這兒
                     myFileCopied = CssDirectory & "\~" & bakettfilename                        '備份文件緩存位置
                     oldbak = New IO.FileInfo(strDownloadLocation)                  '備份老文件
@@ -271,7 +271,7 @@ Partial Module BookPages
 
     End Sub
     Public Sub UpdateCssFiles()
-        Dim strServerRoot As String = "http://www.downloads.example/ad/"
+        Dim strServerRoot As String = ReadConfigValue("Style", "CssServer", Nothing)
         Dim strSaveLocation As String = CssDirectory
         Dim strDownloadSource As String
         Dim strDownloadLocation As String
@@ -294,10 +294,10 @@ Partial Module BookPages
             bakettheadname = dtrCSS.Item("cssname")
             bakettfilename = dtrCSS.Item("cssfile")
             bakettcsscheck = UiLocalizer.Resources.GetString("strCssDiy", UiLocalizer.UiCulture) & ",自定义,自訂,EpubSTAR-DIY"
-            If FileEncodings.ContainsToken(Trim(dtrCSS.Item("cssname")), bakettcsscheck) = True Then Exit For
+            If FileEncodings.ContainsToken(Trim(dtrCSS.Item("cssname")), bakettcsscheck) = True Then Continue For
             If Microsoft.VisualBasic.Left(bakettfilename, 4) = "oxen" Or Microsoft.VisualBasic.Left(bakettfilename, 8) = "EpubSTAR" Then '20110920修改
                 Try
-                    strDownloadSource = strServerRoot & "\" & bakettfilename  '構建下載位置
+                    strDownloadSource = strServerRoot & "/" & bakettfilename  '構建下載位置
                     strDownloadLocation = strSaveLocation & "\" & bakettfilename            '實際下載後首先放到這兒
                     myFileCopied = CssDirectory & "\~" & bakettfilename                        '備份文件緩存位置
                     oldbak = New IO.FileInfo(strDownloadLocation)                  '備份老文件
@@ -410,7 +410,8 @@ Partial Module BookPages
                         strTempCss2 = "(" & NewCssRow.Item("cssauthor") & "," & NewCssRow.Item("cssdate") & ")"
                         strTempCss1 = NewCssRow.Item("cssname") & NewCssRow.Item("cssver") & strTempCss2
                     End If
-                    If strTempID = cbo.Items.IndexOf(strTempCss1) Then '如果是aa選項。
+                    strTempID = cbo.Items.IndexOf(strTempCss1)
+                    If strTempID >= 0 Then '如果是aa選項。
                         cbo.Items.RemoveAt(strTempID)
                         cbo.Items.Insert(strTempID, strTempCss1)
                     Else

@@ -1,0 +1,173 @@
+Imports System.IO.Compression
+Imports System.Net
+Imports System.Threading
+Imports System.Windows.Forms
+Imports EpubExport
+
+<Collection("Program")>
+Public Class StyleTests
+    Private ReadOnly p As ProgramFixture
+
+    Public Sub New(ByVal fixture As ProgramFixture)
+        p = fixture
+    End Sub
+
+    Private Const Manuscript As String = "# Chapter One" & vbLf & vbLf & "Some text." & vbLf
+
+    Private Function StyleCss(ByVal name As String) As String
+        Using zip As ZipArchive = ZipFile.OpenRead(p.MakeBook(name, Manuscript, "epub2"))
+            Return ProgramFixture.Entry(zip, "OEBPS/Styles/style.css")
+        End Using
+    End Function
+
+    ''' <summary>Runs a job that opens modal windows on the UI thread, and answers each window
+    ''' the given steps expect (in order) from this thread, as a user would.</summary>
+    Private Sub RunWithDialogs(ByVal job As Action, ParamArray ByVal steps As Func(Of Form, Boolean)())
+        Dim result As IAsyncResult = p.Form.BeginInvoke(job)
+        For Each answer In steps
+            Dim done As Boolean = False
+            For i As Integer = 1 To 300
+                done = p.Ui(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot p.Form AndAlso f.Visible).Any(Function(f) answer(f)))
+                If done Then Exit For
+                Thread.Sleep(100)
+            Next
+            Assert.True(done, "a dialog did not open")
+        Next
+        p.Form.EndInvoke(result)
+    End Sub
+
+    Private Shared Function CloseMessage(ByVal f As Form) As Boolean
+        If Not f.GetType().FullName.Contains("MessageBox") Then Return False
+        f.Close()
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub ChosenStyleAndSimpleEditorValueReachStyleCss()
+        p.Ui(Sub()
+                 p.Form.ToolStripMenuItemStyles.PerformClick() ' menu: the Styles page
+                 Assert.True(p.Form.ButtonCssDiySaveSimple.Visible)
+                 p.Form.ComboBoxCssSelect.SelectedIndex = 0 ' Oxen
+                 p.Form.ComboBoxCssDiyTextFontColor.Text = "#123456"
+                 p.Form.ComboBoxCssDiyTextIndentOld.Text = "3"
+                 p.Form.ButtonCssDiySaveSimple.PerformClick()
+                 Assert.Equal("oxen.css", p.Form.TextBoxCssSelectFile.Text)
+                 Assert.Equal("#123456", BookPages.BookTable.Rows(BookPages.CurrentRowIndex)("bodycolor"))
+             End Sub)
+        Dim css As String = StyleCss("styled")
+        Assert.Contains("/*Name: Oxen*/", css)
+        Assert.Matches("body \{[^}]*color: #123456;", css)
+        Assert.Matches("p \{[^}]*text-indent: 3em;", css)
+    End Sub
+
+    <Fact>
+    Public Sub AdvancedEditorIsClosedAndDiyFileCarriesTheRowsSelectorValue()
+        Try
+            p.Ui(Sub()
+                     p.Form.ComboBoxCssSelect.SelectedIndex = 1 ' the DIY style
+                     Assert.False(p.Form.SplitContainerssCssDiyAdvance.Enabled) ' unregistered: CssMode Simple
+                     Assert.False(p.Form.RadioButtonCssDiyAdvance.Enabled)
+                     BookPages.BookTable.Rows(BookPages.CurrentRowIndex)("h2color") = "#654321"
+                 End Sub)
+            Dim css As String = StyleCss("diystyled")
+            Dim diy As String = File.ReadAllText(Path.Combine(p.Ui(Function() BookPages.CssDirectory), "EpubSTAR_diy.css"))
+            Assert.Contains("EpubSTAR-DIY", diy)
+            Assert.True(diy.IndexOf("Oxen Fonts Css") < diy.IndexOf("h2"), "fonts.css comes first")
+            Assert.Matches("h2\s*\{[^}]*color:\s*#654321", diy)
+            Assert.Matches("h2\s*\{[^}]*color:\s*#654321", css)
+        Finally
+            p.Ui(Sub() p.Form.ComboBoxCssSelect.SelectedIndex = 0)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImportedStyleJoinsStylesXmlAndTheList()
+        Dim source As String = Path.Combine(p.WorkDirectory, "plain-blue.css")
+        File.WriteAllText(source, "/*Name: Plain Blue*/" & vbLf & "/*Author: Tester*/" & vbLf & "/*Version: 2.0*/" & vbLf & "/*Date: 2020-01-02*/" & vbLf & "/*Note: n*/" & vbLf & "body { color: blue; }" & vbLf)
+        RunWithDialogs(Sub() BookPages.AddCssFiles(),
+                       Function(f)
+                           ' The file dialog: type the file's path into the name box and press Open.
+                           Dim box = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                           Dim open = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
+                           If box Is Nothing OrElse open Is Nothing Then Return False
+                           box.Text = source
+                           open.PerformClick()
+                           Return True
+                       End Function,
+                       Function(f)
+                           Dim info = TryCast(f, BookMaker.CssInfoForm)
+                           If info Is Nothing Then Return False
+                           Assert.Equal("Plain Blue", info.TextBoxCssName.Text)
+                           info.TextBoxCssNote.Text = "imported"
+                           info.ButtonOK.PerformClick()
+                           Return True
+                       End Function,
+                       AddressOf CloseMessage)
+        Dim dir As String = p.Ui(Function() BookPages.CssDirectory)
+        Try
+            Assert.Contains("<cssname>Plain Blue</cssname>", File.ReadAllText(BookPages.StylesXmlPath))
+            Assert.Contains("/*Note: imported*/", File.ReadAllText(Path.Combine(dir, "plain-blue.css")))
+            Assert.Contains("Plain Blue2.0(Tester,2020-01-02)", p.Ui(Function() p.Form.ComboBoxCssSelect.Items.Cast(Of Object).Select(Function(o) o.ToString).ToList()))
+        Finally
+            p.Ui(Sub() ForgetStyle("plain-blue.css"))
+        End Try
+    End Sub
+
+    ''' <summary>Takes a style a test added out of styles.xml, the list and css\ again.</summary>
+    Private Shared Sub ForgetStyle(ByVal file As String)
+        For Each r As DataRow In BookPages.StyleTable.Select("cssfile = '" & file & "'")
+            BookPages.StyleTable.Rows.Remove(r)
+        Next
+        BookPages.CssDataSet.WriteXml(BookPages.StylesXmlPath)
+        BookPages.PopulateCssList()
+        IO.File.Delete(Path.Combine(BookPages.CssDirectory, file))
+    End Sub
+
+    Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    <Fact>
+    Public Sub UpdateFetchesStylesFromTheConfiguredServer()
+        Dim dir As String = p.Ui(Function() BookPages.CssDirectory)
+        Dim oxen As String = File.ReadAllText(Path.Combine(dir, "oxen.css"))
+        Dim served As String = "/*Name: Oxen Later*/" & vbLf & "/*Author: Server*/" & vbLf & "body { color: red; }" & vbLf
+        Dim listener As New HttpListener()
+        Dim port As Integer = New Random().Next(20000, 40000)
+        listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
+        listener.Start()
+        Dim asked As New List(Of String)
+        Dim server As New Thread(Sub()
+                                     Try
+                                         While True
+                                             Dim ctx = listener.GetContext()
+                                             asked.Add(ctx.Request.Url.AbsolutePath)
+                                             Dim body = Text.Encoding.UTF8.GetBytes(If(ctx.Request.Url.AbsolutePath.EndsWith("/oxen.css"), oxen, served))
+                                             ctx.Response.OutputStream.Write(body, 0, body.Length)
+                                             ctx.Response.Close()
+                                         End While
+                                     Catch
+                                     End Try
+                                 End Sub) With {.IsBackground = True}
+        server.Start()
+        Try
+            p.Ui(Sub()
+                     BookPages.WriteConfigValue("Style", "CssServer", "http://127.0.0.1:" & port & "/ad")
+                     ' a style listed after the DIY row
+                     Dim row As DataRow = BookPages.StyleTable.NewRow()
+                     row("cssname") = "Oxen Later" : row("cssfile") = "oxen-later.css" : row("cssauthor") = "" : row("cssver") = "" : row("cssdate") = "" : row("cssnote") = ""
+                     BookPages.StyleTable.Rows.Add(row)
+                 End Sub)
+            RunWithDialogs(Sub() BookPages.UpdateCssFiles(), AddressOf CloseMessage)
+            Assert.Contains("/ad/oxen-later.css", asked)
+            Assert.Equal(served, File.ReadAllText(Path.Combine(dir, "oxen-later.css")))
+        Finally
+            listener.Stop()
+            p.Ui(Sub()
+                     BookPages.WriteConfigValue("Style", "CssServer", "http://www.downloads.example/ad")
+                     ForgetStyle("oxen-later.css")
+                 End Sub)
+            File.WriteAllText(Path.Combine(dir, "oxen.css"), oxen)
+        End Try
+    End Sub
+End Class
