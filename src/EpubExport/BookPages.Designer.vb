@@ -249,7 +249,7 @@ Partial Module BookPages
             End If
         Next
         Dim strAllmsg As String
-        strAllmsg = "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsg & "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsgNoUp & ControlChars.NewLine & UiLocalizer.Resources.GetString("PromptLoadCss", UiLocalizer.UiCulture)
+        strAllmsg = "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsg & "【" & UiLocalizer.Resources.GetString("PromptLoadCssFault", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsgNoUp & ControlChars.NewLine & UiLocalizer.Resources.GetString("PromptLoadCss", UiLocalizer.UiCulture)
         MsgBox(strAllmsg)
         LoadStyleMetadataAndUpdate() '-載入列表
         Dim tempreloadnum As Integer = My.Forms.CssDiyForm.ComboBoxCssSelect.SelectedIndex
@@ -316,7 +316,7 @@ Partial Module BookPages
             End If
         Next
         Dim strAllmsg As String
-        strAllmsg = "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsg & "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsgNoUp & ControlChars.NewLine & UiLocalizer.Resources.GetString("PromptLoadCss", UiLocalizer.UiCulture)
+        strAllmsg = "【" & UiLocalizer.Resources.GetString("PromptLoadCssOK", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsg & "【" & UiLocalizer.Resources.GetString("PromptLoadCssFault", UiLocalizer.UiCulture) & "】" & ControlChars.NewLine & strMsgNoUp & ControlChars.NewLine & UiLocalizer.Resources.GetString("PromptLoadCss", UiLocalizer.UiCulture)
         MsgBox(strAllmsg)
         LoadStyleMetadataAndUpdate() '-載入列表
         Dim tempreloadnum As Integer = My.Forms.CssDiyForm.ComboBoxCssSelect.SelectedIndex
