@@ -36,6 +36,18 @@ Public Class StyleTests
         p.Form.EndInvoke(result)
     End Sub
 
+    ''' <summary>Answers a file dialog: types the file's path into the name box and presses Open.</summary>
+    Private Shared Function PickFile(ByVal file As String) As Func(Of Form, Boolean)
+        Return Function(f)
+                   Dim box = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   Dim open = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
+                   If box Is Nothing OrElse open Is Nothing Then Return False
+                   box.Text = file
+                   open.PerformClick()
+                   Return True
+               End Function
+    End Function
+
     Private Shared Function CloseMessage(ByVal f As Form) As Boolean
         If Not f.GetType().FullName.Contains("MessageBox") Then Return False
         f.Close()
@@ -81,19 +93,32 @@ Public Class StyleTests
     End Sub
 
     <Fact>
+    Public Sub VerticalWritingSwapsOxensLayoutAndAppendsTheHeadingRuleToOthers()
+        Try
+            p.Ui(Sub()
+                     p.Form.DataGridViewMaking.Rows(13).Cells(0).Value = "1" ' WritingMode: vertical
+                     p.Form.ComboBoxCssSelect.SelectedIndex = 0 ' Oxen
+                 End Sub)
+            Dim oxen As String = StyleCss("verticaloxen")
+            Assert.Contains("Layout: Vertical", oxen)
+            Assert.DoesNotContain("Layout: Horizontal", oxen)
+            Assert.DoesNotContain("h1,h2,h3,h4,h5,h6 {text-align: justify;}", oxen)
+            p.Ui(Sub() p.Form.ComboBoxCssSelect.SelectedIndex = 1) ' the DIY style
+            Assert.EndsWith("h1,h2,h3,h4,h5,h6 {text-align: justify;}", StyleCss("verticaldiy"))
+        Finally
+            p.Ui(Sub()
+                     p.Form.DataGridViewMaking.Rows(13).Cells(0).Value = "0"
+                     p.Form.ComboBoxCssSelect.SelectedIndex = 0
+                 End Sub)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ImportedStyleJoinsStylesXmlAndTheList()
         Dim source As String = Path.Combine(p.WorkDirectory, "plain-blue.css")
         File.WriteAllText(source, "/*Name: Plain Blue*/" & vbLf & "/*Author: Tester*/" & vbLf & "/*Version: 2.0*/" & vbLf & "/*Date: 2020-01-02*/" & vbLf & "/*Note: n*/" & vbLf & "body { color: blue; }" & vbLf)
         RunWithDialogs(Sub() BookPages.AddCssFiles(),
-                       Function(f)
-                           ' The file dialog: type the file's path into the name box and press Open.
-                           Dim box = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                           Dim open = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
-                           If box Is Nothing OrElse open Is Nothing Then Return False
-                           box.Text = source
-                           open.PerformClick()
-                           Return True
-                       End Function,
+                       PickFile(source),
                        Function(f)
                            Dim info = TryCast(f, BookMaker.CssInfoForm)
                            If info Is Nothing Then Return False
@@ -111,6 +136,25 @@ Public Class StyleTests
         Finally
             p.Ui(Sub() ForgetStyle("plain-blue.css"))
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelledImportAddsNothing()
+        Dim source As String = Path.Combine(p.WorkDirectory, "unwanted.css")
+        File.WriteAllText(source, "/*Name: Unwanted*/" & vbLf & "body { color: red; }" & vbLf)
+        Dim rows As Integer = p.Ui(Function() BookPages.StyleTable.Rows.Count)
+        RunWithDialogs(Sub() BookPages.AddCssFiles(),
+                       PickFile(source),
+                       Function(f)
+                           Dim info = TryCast(f, BookMaker.CssInfoForm)
+                           If info Is Nothing Then Return False
+                           info.ButtonCancel.PerformClick()
+                           Return True
+                       End Function)
+        Assert.Equal(rows, p.Ui(Function() BookPages.StyleTable.Rows.Count))
+        Assert.DoesNotContain("Unwanted", File.ReadAllText(BookPages.StylesXmlPath))
+        Assert.False(File.Exists(Path.Combine(p.Ui(Function() BookPages.CssDirectory), "unwanted.css")))
+        Assert.False(File.Exists(Path.Combine(p.Ui(Function() BookPages.TempDirectory), "unwanted.css")))
     End Sub
 
     ''' <summary>Takes a style a test added out of styles.xml, the list and css\ again.</summary>
