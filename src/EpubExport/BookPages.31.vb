@@ -13,9 +13,8 @@ Partial Module BookPages
     Public Sub LoadUserInfo(ByVal path As String)
         Edition = New CoverOptions
         Edition.Mode = CssItem.Unregistered
-        Edition.epubstar_versionType = ""
-        Edition.epubstar_subAppVer = "0"
         UserInfo = New RegisteredUser
+        SuppressNotice = (Edition.Mode = CssItem.Unregistered)
         If File.Exists(path) AndAlso CheckEpubSTARSuiFile(path) Then UseEpubSTARSuiFile(path)
     End Sub
 
@@ -27,10 +26,9 @@ Partial Module BookPages
 
     ''' <summary>
     ''' Applies what the edition allows to the main window: the gates read Edition themselves, so
-    ''' only the title and the donation notice follow here.
+    ''' only the title follows here.
     ''' </summary>
     Public Sub ApplyEditionSettings()
-        SuppressNotice = (Edition.Mode = CssItem.Unregistered)
         My.Forms.CssDiyForm.Text = GeneratorName
     End Sub
 
@@ -39,12 +37,14 @@ Partial Module BookPages
     ''' hold, so no file can be verified and every one is refused.
     ''' </summary>
     Public Function CheckEpubSTARSuiFile(ByVal path As String) As Boolean
-        If path <> "" Then MsgBox(UiLocalizer.Resources.GetString("PromptRegistryErrer", UiLocalizer.UiCulture), MsgBoxStyle.Exclamation, GeneratorName)
         Return False
     End Function
 
+    ''' <summary>
+    ''' Installs a verified returned file as the user record that LoadUserInfo checks at start.
+    ''' </summary>
     Public Sub UseEpubSTARSuiFile(ByVal path As String)
-        LoadUserInfo(UserSurPath)
+        If path <> UserSurPath Then File.Copy(path, UserSurPath, True)
     End Sub
 
     ''' <summary>

@@ -236,6 +236,8 @@ Public Class RegistrationForm
         If BookPages.CheckEpubSTARSuiFile(strRegistryFileRead) = True Then
             MsgBox(UiLocalizer.Resources.GetString("PromptRegistryOK", UiLocalizer.UiCulture))
             BookPages.UseEpubSTARSuiFile(strRegistryFileRead)
+        ElseIf strRegistryFileRead <> "" Then
+            MsgBox(UiLocalizer.Resources.GetString("PromptRegErrer", UiLocalizer.UiCulture), MsgBoxStyle.Exclamation, BookPages.GeneratorName)
         End If
     End Sub
     Private Sub LinkLabelVerDiscription_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelVerDiscription.LinkClicked
