@@ -8,11 +8,12 @@ Partial Module BookPages
     ''' <summary>
     ''' Fills Edition from the user record at path. A record is used only when
     ''' CheckEpubSTARSuiFile accepts it; otherwise the copy is the unregistered edition, with the
-    ''' lowest value of every level.
+    ''' lowest value of every level (for the kind of program, Basic: the lowest kind it names).
     ''' </summary>
     Public Sub LoadUserInfo(ByVal path As String)
         Edition = New CoverOptions
         Edition.Mode = CssItem.Unregistered
+        Edition.Kind = CssItem.Basic
         UserInfo = New RegisteredUser
         SuppressNotice = (Edition.Mode = CssItem.Unregistered)
         If File.Exists(path) AndAlso CheckEpubSTARSuiFile(path) Then UseEpubSTARSuiFile(path)
