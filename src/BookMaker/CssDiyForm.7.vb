@@ -411,9 +411,6 @@ Partial Public Class CssDiyForm
                 ' An empty file list throws here. The error is shown and the method returns before
                 ' Invalidate.
                 tbSource.Text = FileLists(0).ToString
-                BookPages.SourceFilePath = tbSource.Text
-                BookPages.SourceFileName = BookPages.GetFileNameWithExtension(BookPages.SourceFilePath)
-                BookPages.DefaultTitle = BookPages.GetFileNameWithoutExtension(BookPages.SourceFilePath).Trim
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
                 Return

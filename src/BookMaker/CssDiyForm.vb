@@ -164,7 +164,10 @@ Partial Public Class CssDiyForm
     ''' Whitespace-only text counts as non-empty and still enables butObject.
     ''' </summary>
     Private Sub UpdateObjectButtons(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbSource.TextChanged
-        '
+        ' A path typed or dropped into the box is the source, as one chosen in the dialog is.
+        EpubExport.BookPages.SourceFilePath = Me.tbSource.Text
+        EpubExport.BookPages.SourceFileName = EpubExport.BookPages.GetFileNameWithExtension(Me.tbSource.Text)
+        EpubExport.BookPages.DefaultTitle = EpubExport.BookPages.GetFileNameWithoutExtension(Me.tbSource.Text).Trim
         If Me.tbSource.Text = "" Then
             Me.butObject.Enabled = False
             Me.butObject.Enabled = False

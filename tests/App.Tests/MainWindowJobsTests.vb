@@ -43,6 +43,7 @@ Public Class MainWindowJobsTests
 
     <Fact>
     Public Sub GridValuesReachTheBook()
+        Dim before() As Object = p.Ui(Function() New Object() {p.Form.DataGridViewBook.Item(0, 0).Value, p.Form.DataGridViewBook.Item(0, 1).Value, p.Form.DataGridViewMaking.Item(0, 5).Value})
         Assert.True(TypeInto(p.Form.DataGridViewBook, 0, "Jobs Title"))
         Assert.True(TypeInto(p.Form.DataGridViewBook, 1, "Jobs Author"))
         Assert.True(TypeInto(p.Form.DataGridViewMaking, 5, "Jobs Maker"))
@@ -60,12 +61,17 @@ Public Class MainWindowJobsTests
                 Assert.Equal("2", p.Ui(Function() CStr(BookPages.BookTable.Rows(BookPages.CurrentRowIndex)("cutDepth"))))
             End Using
         Finally
-            p.Ui(Sub() p.Form.ToolStripMenuItemViewNewbie.PerformClick())
+            p.Ui(Sub()
+                     p.Form.DataGridViewBook.Item(0, 0).Value = before(0)
+                     p.Form.DataGridViewBook.Item(0, 1).Value = before(1)
+                     p.Form.DataGridViewMaking.Item(0, 5).Value = before(2)
+                     p.Form.ToolStripMenuItemViewNewbie.PerformClick()
+                 End Sub)
         End Try
     End Sub
 
     <Fact>
-    Public Sub GridsRefuseMissingTitleAndOutOfRangeDepth()
+    Public Sub GridsRefuseMissingTitleAndOutOfRangeOption()
         Dim prompts As Integer
         Dim indent As String = p.Ui(Function() CStr(p.Form.DataGridViewMaking.Item(0, 9).Value))
         Assert.False(TypeInto(p.Form.DataGridViewBook, 0, "", prompts))
