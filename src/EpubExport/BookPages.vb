@@ -314,6 +314,8 @@ Partial Module BookPages
         ' CInt rounds to the nearest even number, so 12.5 percent is reported as 12.
         percent = CInt(CSng(CompletedSteps) / CSng(TotalSteps) * 100)
         worker.ReportProgress(percent)
+        ' The run holds the UI thread, so the window answers (a Cancel click) between steps.
+        System.Windows.Forms.Application.DoEvents()
     End Sub
 
 #End Region
