@@ -54,10 +54,10 @@ Partial Public Class CssDiyForm
         BookPages.AddBackCover = CheckBoxCopyrightPage.Checked
     End Sub
     Private Sub OnForumPostLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
-        System.Diagnostics.Process.Start("http://www.forum.example/forum.php?mod=viewthread&tid=2002")
+        BookPages.ShellOpen("http://www.forum.example/forum.php?mod=viewthread&tid=2002")
     End Sub
     Private Sub OnForumPageLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
-        System.Diagnostics.Process.Start("http://www.forum.example/forum.php?mod=viewthread&tid=2414&extra=page%3D1")
+        BookPages.ShellOpen("http://www.forum.example/forum.php?mod=viewthread&tid=2414&extra=page%3D1")
     End Sub
     Private Sub OnSaveConfigLinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         ' Writes the settings as they are now. The next handler writes the default values instead.
@@ -361,7 +361,7 @@ Partial Public Class CssDiyForm
             ' The path is the CSS directory, a backslash and the file name. For example, "C:\css"
             ' and "a.css" give "C:\css\a.css". If Notepad fails to start, the exception message is
             ' shown.
-            System.Diagnostics.Process.Start("notepad.exe", BookPages.CssDirectory + "\" + TextBoxCssSelectFile.Text)
+            System.Diagnostics.Process.Start("notepad.exe", """" + BookPages.CssDirectory + "\" + TextBoxCssSelectFile.Text + """")
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

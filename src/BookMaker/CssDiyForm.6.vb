@@ -699,16 +699,16 @@ Partial Public Class CssDiyForm
     ''' </summary>
     Private Sub OpenRecentFileClick(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripAD.Click
         On Error Resume Next
-        Process.Start(_sourceFiles(_selectedIndex - 1))
+        BookPages.ShellOpen(_sourceFiles(_selectedIndex - 1))
     End Sub
 
     Private Sub OpenHomepageClick(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripLabelAD.Click
         Try
             ' If starting _bookTitle fails, _bookFolder is tried instead. A failure there is not
             ' caught.
-            Process.Start(_bookTitle)
+            BookPages.ShellOpen(_bookTitle)
         Catch ex As Exception
-            Process.Start(_bookFolder)
+            If _bookFolder <> "" Then BookPages.ShellOpen(_bookFolder)
         End Try
     End Sub
 
@@ -716,7 +716,7 @@ Partial Public Class CssDiyForm
         ' Tag is an Object compared as a string. A Tag of Nothing counts as equal to "", so it
         ' falls through to ShowMessage.
         If ToolStripStatusLabelVersion.Tag <> "" Then
-            Process.Start(ToolStripStatusLabelVersion.Tag)
+            BookPages.ShellOpen(ToolStripStatusLabelVersion.Tag)
         Else
             BookPages.ShowMessage()
         End If

@@ -295,7 +295,7 @@ Partial Module BookPages
         End Select
 
         Try
-            Process.Start("notepad.exe", AppDirectory & "\" & csGuideFile)
+            Process.Start("notepad.exe", """" & AppDirectory & "\" & csGuideFile & """")
         Catch ex As Exception
             ' The message shows the bare file name, not the full path that was tried.
             MsgBox(csGuideFile & vbCrLf & UiLocalizer.Resources.GetString("PromptFileNotFoundVerDiscription", UiLocalizer.UiCulture))
@@ -319,7 +319,7 @@ Partial Module BookPages
                 csGuideFile = "readme.en.txt"
         End Select
         Try
-            Process.Start("notepad.exe", AppDirectory & "\" & csGuideFile)
+            Process.Start("notepad.exe", """" & AppDirectory & "\" & csGuideFile & """")
         Catch ex As Exception
             MsgBox(csGuideFile & vbCrLf & UiLocalizer.Resources.GetString("PromptFileNotFoundVerDiscription", UiLocalizer.UiCulture))
         End Try
@@ -343,11 +343,20 @@ Partial Module BookPages
             ' The file is opened with its associated program. The bare name is resolved against
             ' the process working directory, not AppDirectory. A missing file or no program for
             ' .xls throws and lands in the Catch.
-            Dim p As Process = Process.Start(csEditionList)
+            Dim p As Process = ShellOpen(csEditionList)
         Catch ex As Exception
             MsgBox(csEditionList & vbCrLf & UiLocalizer.Resources.GetString("PromptFileNotFoundVerDiscription", UiLocalizer.UiCulture))
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Process.Start for an address or a document. Outside Windows it goes to xdg-open, which Mono does
+    ''' not start for it; an empty target still throws as Process.Start does.
+    ''' </summary>
+    Public Function ShellOpen(ByVal target As String) As Process
+        If Environment.OSVersion.Platform = PlatformID.Win32NT OrElse target = "" Then Return Process.Start(target)
+        Return Process.Start("xdg-open", """" & target & """")
+    End Function
 End Module
 End Namespace

@@ -16,9 +16,9 @@ Namespace EpubExport
                 ' All these Chinese cultures get the Chinese page, and every other culture gets
                 ' the English one.
                 Case "zh-CN", "zh-TW", "zh-HK", "zh-MO", "zh-SG"
-                    System.Diagnostics.Process.Start("http://www.ebookstudio.example/epubstar/epubstar_cn.html")
+                    ShellOpen("http://www.ebookstudio.example/epubstar/epubstar_cn.html")
                 Case Else
-                    System.Diagnostics.Process.Start("http://www.ebookstudio.example/epubstar/epubstar_en.html")
+                    ShellOpen("http://www.ebookstudio.example/epubstar/epubstar_en.html")
             End Select
 
         End Sub
@@ -323,9 +323,9 @@ exit_label:
             Select Case UiLocalizer.UiCulture.ToString()
                 ' Only zh-CN gets the Chinese donation page.
                 Case "zh-CN"
-                    System.Diagnostics.Process.Start("http://www.ebookstudio.example/epubstar/donate.html")
+                    ShellOpen("http://www.ebookstudio.example/epubstar/donate.html")
                 Case Else
-                    System.Diagnostics.Process.Start("http://www.ebookstudio.example/epubstar/donate_en.html")
+                    ShellOpen("http://www.ebookstudio.example/epubstar/donate_en.html")
             End Select
         End Sub
         Function IsDisabled() As Boolean

@@ -178,7 +178,7 @@ Partial Module BookPages
         Dim strNewVerNum As String = My.Application.Info.Version.ToString
         Dim strNew As String = ""
         Dim strSaveLocation As String = TempDirectory & "\EpubSTARnewVer.txt"    '短期緩存的目錄，不要在ini記錄位置
-        Dim strDownloadSource As String = "http://www.downloads.example/ad/EpubSTARnewVer.txt"
+        Dim strDownloadSource As String = If(ReadConfigValue("App", "NewVerUrl", Nothing), "http://www.downloads.example/ad/EpubSTARnewVer.txt")
         Try
             My.Computer.Network.DownloadFile(strDownloadSource, strSaveLocation, "", "", False, 500, True) '片刻以後刪除
         Catch ex As Exception

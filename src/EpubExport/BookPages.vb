@@ -495,7 +495,7 @@ Partial Module BookPages
         Dim answer As DialogResult
         If IsBetaBuild AndAlso DateTime.Compare(today, BetaExpiryDate) > 0 Then
             answer = CType(MsgBox(UiLocalizer.Resources.GetString("PromptBetaExpired", UiLocalizer.UiCulture), MsgBoxStyle.OkCancel), DialogResult)
-            If answer = DialogResult.OK Then Process.Start("http://www.vendor.example/epubstar/download.html")
+            If answer = DialogResult.OK Then ShellOpen("http://www.vendor.example/epubstar/download.html")
             ' Cleanup runs whether or not the user chose OK.
             CleanupSession()
         End If

@@ -272,31 +272,31 @@ Public Class RegistrationForm
         TextBoxRegistryOrderNum.Text = TextBoxRegistryOrderNum.Text.Trim.Replace("　", "")
     End Sub
     Private Sub LinkLabelRegistryJFB_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelRegistryJFB.LinkClicked
-        System.Diagnostics.Process.Start("https://pay.ebook-shop.example/alipay")
+        BookPages.ShellOpen("https://pay.ebook-shop.example/alipay")
     End Sub
     Private Sub LinkLabelRegistryLT_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelRegistryLT.LinkClicked
-        System.Diagnostics.Process.Start("http://www.ebook-shop.example/forum.php?mod=viewthread&tid=2621&extra=page%3D1")
+        BookPages.ShellOpen("http://www.ebook-shop.example/forum.php?mod=viewthread&tid=2621&extra=page%3D1")
     End Sub
     Private Sub LinkLabelRegistryTB_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelRegistryTB.LinkClicked
-        System.Diagnostics.Process.Start("http://shop.ebook-shop.example/item.htm?id=1")
+        BookPages.ShellOpen("http://shop.ebook-shop.example/item.htm?id=1")
     End Sub
     Private Sub LinkLabelBankICBC_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelBankICBC.LinkClicked
-        System.Diagnostics.Process.Start("http://www.icbc.com.cn/")
+        BookPages.ShellOpen("http://www.icbc.com.cn/")
     End Sub
     Private Sub LinkLabelBankCCB_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelBankCCB.LinkClicked
-        System.Diagnostics.Process.Start("http://www.ccb.com/")
+        BookPages.ShellOpen("http://www.ccb.com/")
     End Sub
     Private Sub LinkLabelBankABC_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelBankABC.LinkClicked
-        System.Diagnostics.Process.Start("http://www.abchina.com/")
+        BookPages.ShellOpen("http://www.abchina.com/")
     End Sub
     Private Sub LinkLabelBankCMB_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelBankCMB.LinkClicked
-        System.Diagnostics.Process.Start("http://www.cmbchina.com/")
+        BookPages.ShellOpen("http://www.cmbchina.com/")
     End Sub
     Private Sub LinkLabelBankCGB_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelBankCGB.LinkClicked
-        System.Diagnostics.Process.Start("http://www.cgbchina.com.cn/")
+        BookPages.ShellOpen("http://www.cgbchina.com.cn/")
     End Sub
     Private Sub LinkLabelBankPayPal_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelBankPayPal.LinkClicked
-        System.Diagnostics.Process.Start("http://www.ebook-shop.example/epubstar/donate_en.html")
+        BookPages.ShellOpen("http://www.ebook-shop.example/epubstar/donate_en.html")
     End Sub
     Private Sub ButtonRegistryClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRegistryClose.Click
         Me.Close()
