@@ -25,7 +25,7 @@ Public Class HelpTests
 
     ''' <summary>
     ''' Serves answer (Nothing: 404) once on 127.0.0.1, points the config's NewVerUrl at it and runs
-    ''' the start's option loading and version label. Returns the label.
+    ''' the start's update check and version label. Returns the label.
     ''' </summary>
     Private Function CheckForNewVersionAgainst(ByVal answer As String) As ToolStripStatusLabel
         Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
@@ -46,8 +46,10 @@ Public Class HelpTests
             Try
                 p.Ui(Sub()
                          BookPages.ConfigFilePath = copy
+                         Directory.CreateDirectory(BookPages.TempDirectory) ' made at start; a conversion's cleanup removes it
                          BookPages.WriteConfigValue("App", "NewVerUrl", "http://127.0.0.1:" & port & "/EpubSTARnewVer.txt")
-                         BookPages.LoadOptionsIntoForm()
+                         ' As LoadOptionsIntoForm does at start (run again, it would reload the style list).
+                         BookPages.DefaultTemplatePath = GetType(BookPages).GetMethod("CheckForNewVersion", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
                          Localization.UiLocalizer.UpdateVersionLabel()
                      End Sub)
             Finally
@@ -81,10 +83,12 @@ Public Class HelpTests
 
     <Fact>
     Public Sub SameVersionOrNoAnswerStaysQuiet()
-        For Each answer As String In {p.Ui(Function() BookPages.GeneratorVersion), Nothing}
+        ' My.Application.Info.Version is the entry assembly's, here the test runner's.
+        Dim version As String = Reflection.Assembly.GetEntryAssembly().GetName().Version.ToString()
+        For Each answer As String In {version, Nothing}
             Dim label As ToolStripStatusLabel = CheckForNewVersionAgainst(answer)
             Assert.Null(p.Ui(Function() BookPages.DefaultTemplatePath))
-            Assert.EndsWith(p.Ui(Function() BookPages.GeneratorVersion), p.Ui(Function() label.Text))
+            Assert.EndsWith(version, p.Ui(Function() label.Text))
         Next
     End Sub
 
