@@ -30,6 +30,9 @@ Public Class ProgramFixture
     Private Sub RunUi()
         AddHandler Application.ThreadException, Sub(o, e) Console.Error.WriteLine(e.Exception.ToString())
         BookPages.InitializeFilePaths()
+        ' No call leaves this machine: the update check and the style server point here.
+        BookPages.WriteConfigValue("App", "NewVerUrl", "http://127.0.0.1:9/EpubSTARnewVer.txt")
+        BookPages.WriteConfigValue("Style", "CssServer", "http://127.0.0.1:9/ad")
         Localization.UiLocalizer.InitializeCulture()
         Form = My.Forms.CssDiyForm
         AddHandler Form.Shown, Sub() ready.Set()

@@ -208,7 +208,7 @@ Public Class StyleTests
         Finally
             listener.Stop()
             p.Ui(Sub()
-                     BookPages.WriteConfigValue("Style", "CssServer", "http://www.downloads.example/ad")
+                     BookPages.WriteConfigValue("Style", "CssServer", "http://127.0.0.1:9/ad")
                      ForgetStyle("oxen-later.css")
                  End Sub)
             File.WriteAllText(Path.Combine(dir, "oxen.css"), oxen)
