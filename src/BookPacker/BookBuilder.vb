@@ -1,8 +1,6 @@
 Imports System.ComponentModel
 Imports System.Text.RegularExpressions
 Imports EpubExport
-Imports HtmlExport
-Imports Localization
 Imports Ebook.Text
 
 Namespace BookPacker
@@ -80,180 +78,42 @@ Module BookBuilder
     End Function
 
     ''' <summary>
-    ''' Runs the full export of a .txt source, reporting each step to the worker. The source is read
-    ''' in the encoding FileEncodings.DetectEncoding finds, so GBK and Big5 texts keep their
-    ''' characters. Returns False when the source file is missing, splitting fails, heading ids fail
-    ''' or an exception is raised, as MarkdownFormatter.BuildEpub does.
+    ''' Runs the full export of a .txt source through the steps of MarkdownFormatter.BuildEpub,
+    ''' with the text read and tagged by ConvertTextFile. Returns what BuildEpub returns.
     ''' </summary>
     Public Function RunBuildWithSplit(ByVal ordWork As BackgroundWorker) As Boolean
+        Return EpubConverter.MarkdownFormatter.BuildEpub(ordWork, AddressOf ConvertTextFile)
+    End Function
 
-        Try
-            My.Forms.ProgressForm.pgbSub.Minimum = 0
-            My.Forms.ProgressForm.pgbSub.Maximum = 5
-            My.Forms.ProgressForm.pgbSub.Step = 1
-            My.Forms.ProgressForm.pgbSub.Value = 0
+    ''' <summary>
+    ''' Reads the copy of the source in the encoding FileEncodings.DetectEncoding finds, so GBK and
+    ''' Big5 texts keep their characters, and turns it into XHTML: every line a paragraph, heading
+    ''' lines h1/h2 by the patterns of BuildReplacementPatterns.
+    ''' </summary>
+    Private Function ConvertTextFile(ByVal myNewFile As String) As String
+        ' DetectEncoding reports a pass of the system code page as ASCII, so that case is read
+        ' with Encoding.Default. A byte-order mark still wins over the encoding passed here.
+        Dim enc As System.Text.Encoding = FileEncodings.DetectEncoding(myNewFile)
+        If enc Is Nothing OrElse enc Is System.Text.Encoding.ASCII Then enc = System.Text.Encoding.Default
+        Dim strNewTxt As String
+        Using reader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(myNewFile, enc)
+            strNewTxt = reader.ReadToEnd()
+        End Using
 
-            My.Forms.ProgressForm.lblCut.BackColor = Color.Transparent
-            My.Forms.ProgressForm.lblData.BackColor = Color.Transparent
-            My.Forms.ProgressForm.lblHTML.BackColor = Color.Transparent
-            My.Forms.ProgressForm.lblCab.BackColor = Color.Transparent
-            My.Forms.ProgressForm.lblOK.BackColor = Color.Transparent
-            My.Forms.ProgressForm.lblInfo.BackColor = Control.DefaultBackColor
-            My.Forms.ProgressForm.lblInfo.TextAlign = ContentAlignment.TopLeft
-            My.Forms.ProgressForm.lblInfo.Height = 68
+        Dim modelArr As String(,) = BuildReplacementPatterns()
 
-            BookPages.CompletedSteps = 0
-            BookPages.CutStepWeight = 5
-            BookPages.DataStepWeight = 1
-            BookPages.HtmlStepWeight = 2
+        ' Line ends become LF, blank lines go, and the text is escaped before any tag is added.
+        strNewTxt = Regex.Replace(strNewTxt, "\r\n?", vbLf)
+        strNewTxt = Regex.Replace(strNewTxt, "(?m)^[ \t　]*\n", "")
+        strNewTxt = BookPages.EscapeHtml(strNewTxt, True)
 
-            BookPages.CabStepWeight = 0
-            BookPages.OkStepWeight = 11
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPreIni", UiLocalizer.UiCulture))
-            BookPages.InitializeExportFolders()
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPreReaddata", UiLocalizer.UiCulture))
-            BookPages.LoadMetadataFromRow(BookPages.CurrentRowIndex)
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPreOpensource", UiLocalizer.UiCulture))
-
-            Dim myNewFile As String = BookPages.TempDirectory & "\" & BookPages.SourceFileName
-
-            If My.Computer.FileSystem.FileExists(BookPages.SourceFilePath) Then
-                FileSystem.FileCopy(BookPages.SourceFilePath, myNewFile)
-            Else
-                MsgBox(UiLocalizer.Resources.GetString("PromptFileNotFound") & vbCr & BookPages.SourceFilePath)
-
-                Return False
-            End If
-
-            ' DetectEncoding reports a pass of the system code page as ASCII, so that case is read
-            ' with Encoding.Default. A byte-order mark still wins over the encoding passed here.
-            Dim enc As System.Text.Encoding = FileEncodings.DetectEncoding(myNewFile)
-            If enc Is Nothing OrElse enc Is System.Text.Encoding.ASCII Then enc = System.Text.Encoding.Default
-            Using reader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(myNewFile, enc)
-                BookPages.CurrentBookTitle = reader.ReadToEnd()
-            End Using
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPreRegModel", UiLocalizer.UiCulture))
-            Dim modelArr As String(,) = BuildReplacementPatterns()
-
-            ' Line ends become LF, blank lines go, and the text is escaped before any tag is added.
-            Dim strNewTxt As String = Regex.Replace(BookPages.CurrentBookTitle, "\r\n?", vbLf)
-            strNewTxt = Regex.Replace(strNewTxt, "(?m)^[ \t　]*\n", "")
-            strNewTxt = BookPages.EscapeHtml(strNewTxt, True)
-
-            ' Headings first, then every line is wrapped in <p>, and the <p> around a heading is
-            ' removed again.
-            For i As Integer = 0 To modelArr.GetUpperBound(1)
-                strNewTxt = Regex.Replace(strNewTxt, modelArr(0, i), modelArr(1, i))
-            Next
-            strNewTxt = Regex.Replace(strNewTxt, "(?m)^(.+)$", "<p>$1</p>")
-            strNewTxt = Regex.Replace(strNewTxt, "<p>(<h[0-9]>[^<>]*</h[0-9]>)</p>", "$1")
-            BookPages.CurrentBookTitle = strNewTxt
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMSplit", UiLocalizer.UiCulture))
-
-            ' A result of -1 means splitting failed; the build stops without packaging.
-            Dim intBef As Integer = BookPages.SplitContentIntoFiles(strNewTxt, ordWork)
-            If intBef = -1 Then
-                Return False
-            End If
-
-            My.Forms.ProgressForm.lblData.BackColor = Color.Green
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMGetBookinfo", UiLocalizer.UiCulture))
-
-            BookPages.LoadBookMetadata()
-
-            BookPages.ReportStepProgress(ordWork, False, String.Format(UiLocalizer.Resources.GetString("PromptMTag", UiLocalizer.UiCulture) + ": " + UiLocalizer.Resources.GetString("PromptMTagFootnote", UiLocalizer.UiCulture)))
-            BookPages.ProcessFootnotes(ordWork)
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMGetTocData", UiLocalizer.UiCulture))
-
-            If Not BookPages.AddHeadingIds(ordWork) Then
-                Return False
-            End If
-
-            BookPages.BuildSpecialNavEntries()
-
-            My.Forms.ProgressForm.lblCab.BackColor = Color.Green
-
-            My.Forms.ProgressForm.pgbSub.Minimum = 0
-            My.Forms.ProgressForm.pgbSub.Maximum = 9
-            My.Forms.ProgressForm.pgbSub.Step = 1
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageCover", UiLocalizer.UiCulture))
-            BookPages.WriteCoverPage()
-
-            If My.Computer.FileSystem.FileExists(BookPages.CoverImagePath) Then
-                FileSystem.FileCopy(BookPages.CoverImagePath, BookPages.ImagesDirectory & "\cover.jpg")
-            Else
-                BookPages.SaveCoverFromTable(BookPages.ImagesDirectory & "\cover.jpg")
-            End If
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageTitle", UiLocalizer.UiCulture))
-            BookPages.WriteTitlePageXhtml()
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageCopyright", UiLocalizer.UiCulture))
-            BookPages.ApplyCopyrightClasses()
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageContents", UiLocalizer.UiCulture))
-            BookPages.RunExport()
-
-            If BookPages.AddCopyright Then
-                BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageAbout", UiLocalizer.UiCulture))
-                BookPages.CopyAboutPage()
-            End If
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageHowtoread", UiLocalizer.UiCulture))
-            BookPages.CopyHowToReadPage()
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageBackcover", UiLocalizer.UiCulture))
-            BookPages.WriteBackcover()
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageToc", UiLocalizer.UiCulture))
-            BookPages.WriteNcx()
-
-            BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageOpf", UiLocalizer.UiCulture))
-            BookPages.ExportByFormat()
-
-            Select Case BookPages.ExportFormat
-                Case BookPages.ExportFormat2.Epub2, BookPages.ExportFormat2.Epub3, BookPages.ExportFormat2.Epub3Fixed
-
-                    BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageMimetype", UiLocalizer.UiCulture))
-                    BookPages.WriteMimetype()
-
-                    BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackageContainer", UiLocalizer.UiCulture))
-                    BookPages.WriteContainerXml()
-
-                    BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackagePack", UiLocalizer.UiCulture))
-                    BookPages.BuildEpubZipProcess()
-
-                Case BookPages.ExportFormat2.Mobi, BookPages.ExportFormat2.Azw3
-                    BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPackagePack", UiLocalizer.UiCulture) + BookPages.BookFileName)
-                    BookPages.BuildKindleBook()
-            End Select
-
-            My.Forms.ProgressForm.lblOK.BackColor = Color.Green
-
-            BookPages.ResetState()
-            BookPages.DeleteTempDirectory()
-
-            Return True
-
-        Catch ex As Exception
-
-            If ordWork.CancellationPending Then
-            Else
-                MsgBox(UiLocalizer.Resources.GetString("PromptErrer", UiLocalizer.UiCulture) & vbCrLf & ex.Message & vbCrLf & ex.ToString)
-                DocumentExporter.ReleaseWordObjects()
-                My.Forms.ProgressForm.Close()
-            End If
-            Return False
-        End Try
-
+        ' Headings first, then every line is wrapped in <p>, and the <p> around a heading is
+        ' removed again.
+        For i As Integer = 0 To modelArr.GetUpperBound(1)
+            strNewTxt = Regex.Replace(strNewTxt, modelArr(0, i), modelArr(1, i))
+        Next
+        strNewTxt = Regex.Replace(strNewTxt, "(?m)^(.+)$", "<p>$1</p>")
+        Return Regex.Replace(strNewTxt, "<p>(<h[0-9]>[^<>]*</h[0-9]>)</p>", "$1")
     End Function
 
 End Module

@@ -26,7 +26,7 @@ Module MarkdownFormatter
     ''' is missing, splitting fails, heading ids fail or an exception is raised. Returns True only
     ''' after packaging and cleanup finish.
     ''' </summary>
-    Public Function BuildEpub(ByVal ordWork As BackgroundWorker) As Boolean
+    Public Function BuildEpub(ByVal ordWork As BackgroundWorker, Optional ByVal convertSource As Func(Of String, String) = Nothing) As Boolean
 
         Try
             ' The sub-bar covers the five preparation steps; it is reset to nine steps for
@@ -77,11 +77,17 @@ Module MarkdownFormatter
                 Return False
             End If
 
-            ' StreamReader prefers a byte-order mark over the Encoding.Default passed here, so a
-            ' copy starting with a UTF-8 mark is read as UTF-8.
-            Using reader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(myNewFile, System.Text.Encoding.Default)
-                BookPages.CurrentBookTitle = reader.ReadToEnd()
-            End Using
+            ' Another route (the plain-text one) hands in its own reading and conversion of the
+            ' copy; the steps before and after it are the same.
+            If convertSource IsNot Nothing Then
+                BookPages.CurrentBookTitle = convertSource(myNewFile)
+            Else
+                ' StreamReader prefers a byte-order mark over the Encoding.Default passed here, so a
+                ' copy starting with a UTF-8 mark is read as UTF-8.
+                Using reader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(myNewFile, System.Text.Encoding.Default)
+                    BookPages.CurrentBookTitle = reader.ReadToEnd()
+                End Using
+            End If
 
             BookPages.ReportStepProgress(ordWork, True, UiLocalizer.Resources.GetString("PromptMPreRegModel", UiLocalizer.UiCulture))
             Dim modelArr As String(,) = BookBuilder.BuildReplacementPatterns()
@@ -106,7 +112,7 @@ Module MarkdownFormatter
             ' Passing True keeps BookPages.CurrentBookTitle in step with the text being converted.
             ' The footnote and reference-link helpers read and trim that property directly, not
             ' the string handed to them.
-            BookPages.CurrentBookTitle = ConvertMarkdown(BookPages.CurrentBookTitle, ordWork, True)
+            If convertSource Is Nothing Then BookPages.CurrentBookTitle = ConvertMarkdown(BookPages.CurrentBookTitle, ordWork, True)
             Dim strNewTxt As String = BookPages.CurrentBookTitle
 
             BookPages.WriteTextFile("myTxt.txt", BookPages.TempDirectory, BookPages.CurrentBookTitle)
