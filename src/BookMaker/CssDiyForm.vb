@@ -59,7 +59,7 @@ Partial Public Class CssDiyForm
 
     Private Overloads Sub OnFormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' This runs on every close, including the one triggered by butExit.
-        EpubExport.BookPages.CleanupSession()
+        EpubExport.BookPages.CleanupSession(False)
     End Sub
 
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -445,7 +445,7 @@ Module MarkdownFormatter
 
             colStrAlist = BuildAttributes(mc.Groups("alist").Value)
 
-            pat = EscapeRegex(mc.Value)
+            pat = "(?m)^" + EscapeRegex(mc.Value) + "(?![^#\r\n])"
 
             repAll = "<" + colStrTag + colStrAlist + ">" + colStrText + "</" + colStrTag + ">"
             sorMWork = Regex.Replace(sorMWork, pat, repAll)
@@ -635,7 +635,7 @@ Module MarkdownFormatter
         Dim intCount As Integer
         Dim i As Integer
 
-        pat = "(?m)(?<text>^(?:^(?<marker>[\*+-]|\d+\.)(?:\s){0,3}(?![\*+-])(?<1>.+\r?\n(?<lf>\r?\n)?)(?<2>(?: *[^\r\n]+\r?\n(?<lf>\r?\n)?)*))+)(\r?\n){2}"
+        pat = "(?m)(?<text>^(?:^(?<marker>[\*+-]|\d+\.)(?:\s){0,3}(?![\*+-])(?<1>.+\r?\n(?<lf>\r?\n(?=[ \t\*+-]|\d+\.))?)(?<2>(?: *[^\r\n]+\r?\n(?<lf>\r?\n(?=[ \t\*+-]|\d+\.))?)*))+)((\r?\n){1,2}|\z)"
 
         Dim patIni As String = pat
 

@@ -113,9 +113,9 @@ Partial Module BookPages
     ''' <param name="level">顶层目录</param>
     ''' <returns>章节对象</returns>
     Public Function CreateSection(ByVal order As Integer, ByVal title As String, ByVal level As String) As NavPoint
-        ' Removes up to nine "#" marks and keeps what follows: "## Preface" becomes " Preface",
-        ' and Trim below removes the space.
-        title = Regex.Replace(title, "#{1,9}(.*)", "$1")
+        ' Removes up to nine leading "#" marks and keeps what follows: "## Preface" becomes
+        ' " Preface", and Trim below removes the space.
+        title = Regex.Replace(title, "^#{1,9}(.*)", "$1")
         ' Strips tags so markup never reaches the match: "<b>Intro</b>" becomes "Intro".
         title = Regex.Replace(title, "</?[^>]+>", "")
         CurrentItem = New NavPoint

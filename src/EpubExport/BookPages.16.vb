@@ -204,7 +204,7 @@ Partial Module BookPages
 
         text = text.Trim()
 
-        text = Regex.Replace(text, "#{1,9}(.*)", "$1")
+        text = Regex.Replace(text, "^#{1,9}(.*)", "$1")
         text = Regex.Replace(text, "<sup>\[[^[]*\]</sup>", "")
         text = Regex.Replace(text, "<\/*a[^<>]*>", "")
         text = Regex.Replace(text, "<br />", " ")

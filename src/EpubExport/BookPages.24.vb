@@ -299,7 +299,7 @@ Partial Module BookPages
         'Start the application.
         ' Outside Windows the batch lines run through sh, without the byte-order mark and with
         ' "\" separators read as "/".
-        Dim proc_info As New System.Diagnostics.ProcessStartInfo(IIf(Environment.OSVersion.Platform = PlatformID.Win32NT, appPath, "sh"), IIf(Environment.OSVersion.Platform = PlatformID.Win32NT, "", "-c ""sed '1s/^\xef\xbb\xbf//' '" & appPath.Replace("\", "/") & "' | tr '\\' / | sh"""))
+        Dim proc_info As New System.Diagnostics.ProcessStartInfo(IIf(Environment.OSVersion.Platform = PlatformID.Win32NT, appPath, "sh"), IIf(Environment.OSVersion.Platform = PlatformID.Win32NT, "", "-c ""sed '1s/^\xef\xbb\xbf//' '" & appPath.Replace("\", "/") & "' | tr '\\\\' / | sh"""))
         ' CreateNoWindow only takes effect when UseShellExecute is False.
         proc_info.UseShellExecute = False
         proc_info.CreateNoWindow = True

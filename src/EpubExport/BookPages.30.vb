@@ -87,7 +87,7 @@ Partial Module BookPages
         Totle = 5
     End Enum
     ' Values of the edition record's fields. Each field has its own names; the lowest of each
-    ' is 0, which is what an unregistered copy has.
+    ' is 0. An unregistered copy has that for every field but Kind, which is Basic (2).
     Public Enum CssItem
         None = 0
         Common = 0

@@ -83,6 +83,7 @@ Partial Module BookPages
             End If
 
             dr = Nothing
+            Edition.CurModifiedIniCount += 1
             ' The whole data set is saved, not just this row. If any assignment above throws, the
             ' values already set stay in the in-memory row but nothing is written to disk, and the
             ' error is only shown in a message box.

@@ -204,7 +204,7 @@ Partial Module BookPages
 
     '管理CSS
     Public Sub ReloadCssFiles()
-        Dim strServerRoot As String = ReadConfigValue("Style", "CssServer", Nothing)
+        Dim strServerRoot As String = If(ReadConfigValue("Style", "CssServer", Nothing), "http://www.downloads.example/ad")
         Dim strSaveLocation As String = CssDirectory
         Dim strDownloadSource As String
         Dim strDownloadLocation As String
@@ -271,7 +271,7 @@ Partial Module BookPages
 
     End Sub
     Public Sub UpdateCssFiles()
-        Dim strServerRoot As String = ReadConfigValue("Style", "CssServer", Nothing)
+        Dim strServerRoot As String = If(ReadConfigValue("Style", "CssServer", Nothing), "http://www.downloads.example/ad")
         Dim strSaveLocation As String = CssDirectory
         Dim strDownloadSource As String
         Dim strDownloadLocation As String

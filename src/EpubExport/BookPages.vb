@@ -324,13 +324,17 @@ Partial Module BookPages
 
     ''' <summary>
     ''' Order matters here: state is reset and temporary files are removed before Word objects are
-    ''' released.
+    ''' released and the forms are closed. closeForms is False where the window is closing already
+    ''' (FormClosing), so it is not closed a second time.
     ''' </summary>
-    Public Sub CleanupSession()
+    Public Sub CleanupSession(Optional ByVal closeForms As Boolean = True)
         ResetState()
         DeleteTempDirectory()
         If FileIO.FileSystem.FileExists(EpubXmlPath) Then File.Delete(EpubXmlPath)
         DocumentExporter.ReleaseWordObjects()
+        If Not closeForms Then Exit Sub
+        ExportSettingsForm.Dispose()
+        ExportSettingsForm.Close()
     End Sub
 
     ''' <summary>
@@ -632,7 +636,7 @@ Partial Module BookPages
         ExportSettingsForm.tbTranslator.Text = ReadConfigValue("Bookinfo", "Translator", Nothing)
         ExportSettingsForm.tbPublisher.Text = ReadConfigValue("Bookinfo", "Publisher", Nothing)
         ExportSettingsForm.tbPubDate.Text = ReadConfigValue("Bookinfo", "Pubdate", Nothing)
-        ExportSettingsForm.tbBookType.Text = ReadConfigValue("Bookinfo", "Price", Nothing)
+        ExportSettingsForm.tbBookType.Text = ReadConfigValue("Bookinfo", "Type", Nothing)
         ExportSettingsForm.tbDescription.Text = ReadConfigValue("Bookinfo", "Description", Nothing)
 
         ' CBool accepts "True", "False" or numeric text. An empty or missing value raises an

@@ -4,12 +4,18 @@ Imports TextWraps
 Namespace HtmlExport
     Partial Module DocumentExporter
 
+        ''' <summary>True when the route itself raised the first paragraph (the title) to level 2.</summary>
+        Public TitleRaised As Boolean
+
         ''' <summary>
-        ''' True when the document has a level-1 or level-2 heading to split chapters at.
+        ''' True when the document has a level-1 or level-2 heading to split chapters at; a title
+        ''' that the route raised does not count.
         ''' </summary>
         Public Function HasChapterHeadings() As Boolean
+            Dim skip As Boolean = TitleRaised
             For Each p As Paragraphs.IParagraph In BookPages.WordDocument.Paragraphs
-                If p.OutlineLevel = TextWrap.wdOutlineLevel1 Or p.OutlineLevel = TextWrap.wdOutlineLevel2 Then Return True
+                If (p.OutlineLevel = TextWrap.wdOutlineLevel1 Or p.OutlineLevel = TextWrap.wdOutlineLevel2) And Not skip Then Return True
+                skip = False
             Next
             Return False
         End Function

@@ -100,7 +100,8 @@ Partial Module DocumentExporter
                 ' A length of 1 means the paragraph holds only its paragraph mark.
                 If Len(.Range.Text) = 1 Then .Range.Text = BookPages.DefaultTitle
                 'check level
-                If .OutlineLevel = TextWrap.wdOutlineLevelBodyText Then .OutlineLevel = 2
+                TitleRaised = .OutlineLevel = TextWrap.wdOutlineLevelBodyText
+                If TitleRaised Then .OutlineLevel = 2
             End With
 
             ' 4    Clean  Seprators
@@ -142,7 +143,7 @@ Partial Module DocumentExporter
             BookPages.ReportStepProgress(worker, False, UiLocalizer.Resources.GetString("PromptMPreCheckheadings", UiLocalizer.UiCulture))
             ' The split prompt appears only when the check returns False; OK carries on with the
             ' export and Cancel stops it.
-            isSingleFile = Not HasChapterHeadings()
+            isSingleFile = HasChapterHeadings()
             If Not isSingleFile Then
                 Dim style As MsgBoxStyle ' 设置MsgBox的按钮。
                 style = MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical

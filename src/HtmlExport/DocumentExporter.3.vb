@@ -80,7 +80,8 @@ Partial Module DocumentExporter
             Dim par1 = BookPages.WordDocument.Paragraphs(1)
 
             If Len(par1.Range.Text) = 1 Then par1.Range.Text = BookPages.DefaultTitle
-            If par1.OutlineLevel = TextWraps.TextWrap.BodyText Then par1.OutlineLevel = TextWraps.TextWrap.Level2
+            TitleRaised = par1.OutlineLevel = TextWraps.TextWrap.BodyText
+            If TitleRaised Then par1.OutlineLevel = TextWraps.TextWrap.Level2
             par1 = Nothing
             HasChapterHeadings()
             BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreCleanSeprators", UiLocalizer.UiCulture))

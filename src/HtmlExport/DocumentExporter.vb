@@ -116,7 +116,8 @@ Partial Module DocumentExporter
             End If
             ' A first paragraph left as body text is raised to outline level 2, so the document
             ' always opens with an outline heading.
-            If eerr.OutlineLevel = TextWrap.wdOutlineLevelBodyText Then
+            TitleRaised = eerr.OutlineLevel = TextWrap.wdOutlineLevelBodyText
+            If TitleRaised Then
                 eerr.OutlineLevel = TextWrap.wdOutlineLevel2
             End If
             eerr = Nothing

@@ -11,10 +11,10 @@ Public Class HelpTests
     End Sub
 
     ''' <summary>Clicks the item and returns what the host stand-in it started wrote to the hosts log.</summary>
-    Private Function HostLineAfterClick(ByVal item As ToolStripItem) As String
+    Private Function HostLineAfterClick(ByVal item As Object) As String
         Dim log As String = Path.Combine(p.WorkDirectory, "hosts.log")
         File.Delete(log)
-        p.Ui(Sub() item.PerformClick())
+        p.Ui(Sub() ClickOn(item))
         Dim until As Date = Now.AddSeconds(20)
         While Not File.Exists(log) OrElse File.ReadAllText(log) = ""
             If Now > until Then Return Nothing
@@ -67,11 +67,35 @@ Public Class HelpTests
         Assert.True(File.Exists(Path.Combine(folder, "EpubSTARGuide.en.txt")))
     End Sub
 
+    ''' <summary>A menu item's PerformClick, or the click a user gives a label.</summary>
+    Private Shared Sub ClickOn(ByVal item As Object)
+        If TypeOf item Is ToolStripItem Then item.PerformClick() Else GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(item, {EventArgs.Empty})
+    End Sub
+
     <Fact>
-    Public Sub CreateWordHandsTheTemplateToWord()
+    Public Sub CreateWordAndEditionsHandNonEmptyFilesToTheirHosts()
         Dim template As String = p.Ui(Function() BookPages.WordTemplatePath).Replace("""", "")
         Assert.EndsWith("\EpubSTARWordTemplate.en.dot", template)
         Assert.Equal("winword.exe /t" & template, HostLineAfterClick(p.Form.ToolStripMenuItemFileCreateWord))
+        Assert.NotEqual(0, New FileInfo(template).Length)
+        Assert.Equal("xdg-open EpubSTAREditionList.en.xls", HostLineAfterClick(p.Form.ToolStripMenuItemHelpVerDescription))
+        Assert.NotEqual(0, New FileInfo(Path.Combine(p.Ui(Function() BookPages.AppDirectory), "EpubSTAREditionList.en.xls")).Length)
+    End Sub
+
+    <Fact>
+    Public Sub AboutBoxCopyrightShowsItsMessageAndCompanyOpensTheMakersAddress()
+        Dim about As AboutBox = p.Ui(Function()
+                                         My.Forms.AboutBox.Show()
+                                         Return My.Forms.AboutBox
+                                     End Function)
+        Dim seen As New List(Of String)
+        Try
+            p.RunWithDialogs(Sub() ClickOn(about.LabelCopyright), ProgramFixture.AnswerMessage(seen, "OK"))
+            Assert.Equal("xdg-open http://www.vendor.example", HostLineAfterClick(about.LabelCompanyName))
+        Finally
+            p.Ui(Sub() about.Close())
+        End Try
+        Assert.Equal({p.Ui(Function() BookPages.CopyrightText)}, seen)
     End Sub
 
     <Fact>
@@ -90,10 +114,5 @@ Public Class HelpTests
             Assert.Null(p.Ui(Function() BookPages.DefaultTemplatePath))
             Assert.EndsWith(version, p.Ui(Function() label.Text))
         Next
-    End Sub
-
-    <Fact>
-    Public Sub NewsLabelWithNothingToOpenDoesNotThrow()
-        p.Ui(Sub() p.Form.ToolStripLabelAD.PerformClick())
     End Sub
 End Class

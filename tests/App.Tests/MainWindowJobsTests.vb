@@ -109,4 +109,41 @@ Public Class MainWindowJobsTests
         End Try
         Assert.False(p.Ui(Function() f.DataGridViewBookList.Visible OrElse f.TabControlBook.Visible))
     End Sub
+
+    <Fact>
+    Public Sub SavedBookSettingsReachTheIniAndComeBackIntoTheBoxes()
+        Dim f = p.Form
+        Dim config As String = p.Ui(Function() BookPages.ConfigFilePath)
+        Dim shipped() As Byte = File.ReadAllBytes(config)
+        Dim before() As String = p.Ui(Function() {f.tbBookName.Text, f.tbBookType.Text})
+        Dim rows() As Integer = p.Ui(Function() {BookPages.BookTable.Rows.Count, BookPages.StyleTable.Rows.Count})
+        Dim seen As New List(Of String)
+        Try
+            p.Ui(Sub()
+                     f.tbBookName.Text = "Saved Title"
+                     f.tbBookType.Text = "Saved Type"
+                 End Sub)
+            ' The Settings menu is closed to the unregistered edition: this calls what its Save item calls.
+            p.RunWithDialogs(Sub() GetType(BookMaker.CssDiyForm).GetMethod("PromptSaveIni", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing),
+                             ProgramFixture.AnswerMessage(seen, "OK"))
+            Assert.Equal({"Saved Title", "Saved Type"}, p.Ui(Function() {BookPages.ReadConfigValue("Bookinfo", "Title"), BookPages.ReadConfigValue("Bookinfo", "Type")}))
+            p.Ui(Sub()
+                     f.tbBookName.Text = ""
+                     f.tbBookType.Text = ""
+                     BookPages.LoadOptionsIntoForm()
+                 End Sub)
+            Assert.Equal({"Saved Title", "Saved Type"}, p.Ui(Function() {f.tbBookName.Text, f.tbBookType.Text}))
+        Finally
+            File.WriteAllBytes(config, shipped)
+            p.Ui(Sub()
+                     ' Run again, LoadOptionsIntoForm merges the book and style lists in a second time.
+                     While BookPages.BookTable.Rows.Count > rows(0) : BookPages.BookTable.Rows.RemoveAt(rows(0)) : End While
+                     While BookPages.StyleTable.Rows.Count > rows(1) : BookPages.StyleTable.Rows.RemoveAt(rows(1)) : End While
+                     BookPages.PopulateCssList()
+                     f.tbBookName.Text = before(0)
+                     f.tbBookType.Text = before(1)
+                 End Sub)
+        End Try
+        Assert.Single(seen)
+    End Sub
 End Class

@@ -40,15 +40,37 @@ Public Class MarkdownTests
     End Sub
 
     <Fact>
-    Public Sub Epub3GetsPackage3WithNavPage()
-        Dim book As String = p.MakeBook("mdbook3", Manuscript, "epub3")
+    Public Sub ListsEndAtOneBlankLineAndChapterTenKeepsItsTitle()
+        Dim text As String = "# Chapter 1" & vbLf & vbLf & "- apple" & vbLf & "- pear" & vbLf & vbLf & "Between the lists." & vbLf & vbLf &
+            "1. one" & vbLf & "2. two" & vbLf & vbLf
+        For n As Integer = 2 To 10
+            text &= "# Chapter " & n & vbLf & vbLf & "Text " & n & "." & vbLf & vbLf
+        Next
+        Dim book As String = p.MakeBook("mdlists", text & "- last item" & vbLf, "epub2")
         Using zip As ZipArchive = ZipFile.OpenRead(book)
-            Dim opf As String = ProgramFixture.Entry(zip, "OEBPS/content.opf")
-            Assert.Contains("version=""3.0""", opf)
-            Assert.Contains("properties=""nav""", opf)
-            Assert.Contains("epub:type=""toc""", ProgramFixture.Entry(zip, "OEBPS/Text/contents.xhtml"))
-            Assert.Null(zip.GetEntry("OEBPS/toc.ncx"))
+            Dim all As String = String.Join("", zip.Entries.Where(Function(e) e.FullName.StartsWith("OEBPS/Text/chapter")).Select(Function(e) ProgramFixture.Entry(zip, e.FullName)))
+            Assert.Matches("<ul>\s*<li>apple</li>\s*<li>pear</li>\s*</ul>", all)
+            Assert.Matches("<ol>\s*<li>one</li>\s*<li>two</li>\s*</ol>", all)
+            Assert.Matches("<ul>\s*<li>last item</li>\s*</ul>", all)
+            Assert.Matches("<h1>\s*Chapter 10</h1>", all)
+            Assert.DoesNotContain("</h1>0", all)
+            Assert.Contains("<text>Chapter 10</text>", ProgramFixture.Entry(zip, "OEBPS/toc.ncx"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Epub3AndEpub32GetPackage3WithNavPage()
+        For Each kind As String In {"epub3", "epub32"}
+            Dim book As String = p.MakeBook("mdbook" & kind, Manuscript, kind)
+            Using zip As ZipArchive = ZipFile.OpenRead(book)
+                Dim opf As String = ProgramFixture.Entry(zip, "OEBPS/content.opf")
+                Assert.Contains("version=""3.0""", opf)
+                Assert.Contains("properties=""nav""", opf)
+                Assert.Contains("epub:type=""toc""", ProgramFixture.Entry(zip, "OEBPS/Text/contents.xhtml"))
+                ' EPUB 3.2 also carries the NCX.
+                Assert.Equal(kind = "epub32", zip.GetEntry("OEBPS/toc.ncx") IsNot Nothing)
+            End Using
+        Next
     End Sub
     <Fact>
     Public Sub CreateWithoutSourceFileStartsNothing()
@@ -63,12 +85,10 @@ Public Class MarkdownTests
     <Fact>
     Public Sub MarkdownBecomesMobi8AndMobi6()
         For Each kind As String In {"mobi8", "mobi6"}
-            Dim book As String = p.MakeBook("mdmobi" & kind, Manuscript, kind)
-            Dim head(67) As Byte
-            Using f As FileStream = File.OpenRead(book)
-                f.Read(head, 0, head.Length)
-            End Using
-            Assert.Equal("BOOKMOBI", System.Text.Encoding.ASCII.GetString(head, 60, 8))
+            Dim book As String = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(p.MakeBook("mdmobi" & kind, Manuscript, kind)))
+            Assert.Equal("BOOKMOBI", book.Substring(60, 8))
+            ' The KF8 part (after its BOUNDARY record) has a flow table, FDST; MOBI 6 has none.
+            Assert.Equal(kind = "mobi8", book.Contains("BOUNDARY") And book.Contains("FDST"))
         Next
     End Sub
 End Class

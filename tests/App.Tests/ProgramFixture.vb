@@ -77,6 +77,54 @@ Public Class ProgramFixture
         Return MakeBook(name & ".md", System.Text.Encoding.UTF8.GetBytes(text), format)
     End Function
 
+    ''' <summary>Runs a job that opens modal windows on the UI thread, and answers each window
+    ''' the given steps expect (in order) from this thread, as a user would.</summary>
+    Public Sub RunWithDialogs(ByVal job As Action, ParamArray ByVal steps As Func(Of Form, Boolean)())
+        Dim result As IAsyncResult = Form.BeginInvoke(job)
+        For Each answer In steps
+            Dim done As Boolean = False
+            For i As Integer = 1 To 300
+                done = Ui(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot Form AndAlso f.Visible).Any(Function(f) answer(f)))
+                If done Then Exit For
+                Thread.Sleep(100)
+            Next
+            Assert.True(done, "a dialog did not open")
+        Next
+        Form.EndInvoke(result)
+    End Sub
+
+    ''' <summary>Answers a file dialog: types the file's path into the name box and presses Open (or Save).</summary>
+    Public Shared Function PickFile(ByVal file As String) As Func(Of Form, Boolean)
+        Return Function(f)
+                   Dim box = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   Dim open = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
+                   If box Is Nothing OrElse open Is Nothing Then Return False
+                   box.Text = file
+                   open.PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    Public Shared Function CloseMessage(ByVal f As Form) As Boolean
+        If Not f.GetType().FullName.Contains("MessageBox") Then Return False
+        f.Close()
+        Return True
+    End Function
+
+    ''' <summary>Answers a message box with its button captioned answer, and notes the box's text in seen.</summary>
+    Public Shared Function AnswerMessage(ByVal seen As List(Of String), ByVal answer As String) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If Not f.GetType().FullName.Contains("MessageBox") Then Return False
+                   seen.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                   AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = answer).PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    Public Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
     Public Shared Function Entry(ByVal zip As System.IO.Compression.ZipArchive, ByVal name As String) As String
         Using r As New StreamReader(zip.GetEntry(name).Open())
             Return r.ReadToEnd()

@@ -28,40 +28,36 @@ Public Class RegistrationTests
         End Using
     End Sub
 
-    ''' <summary>The form's fields as Submit hands them on once its save dialog returns a path.</summary>
+    ''' <summary>The typed fields reach the request file through Submit and its save dialog; a
+    ''' made-up returned file imported through Import is refused.</summary>
     <Fact>
-    Public Sub RequestFileHoldsTypedOwnerAmountAndMachineId()
-        Dim request As String = Path.Combine(p.WorkDirectory, "EpubSTARuser_" & DateString & "_JaneRoe.sui")
-        Dim amount As String = p.Ui(Function()
-                                        Dim f As New PaymentRegistration.RegistrationForm
-                                        f.Show()
-                                        f.TextBoxRegistryOwner.Text = "JaneRoe"
-                                        f.TextBoxRegistryAccountNum.Text = "acct42"
-                                        f.TextBoxRegistryOrderNum.Text = "ORD7"
-                                        f.TextBoxRegistryEmail.Text = "jane@example.org"
-                                        f.NumericUpDownRegistryCopies.Value = 3
-                                        BookPages.WriteEpubSTARRegisterInfoTo(f.TextBoxRegistryOwner.Text, f.ComboBoxRegistryPaymentType.Text, f.TextBoxRegistryAccountNum.Text,
-                                            f.TextBoxRegistryOrderNum.Text, f.TextBoxRegistryAmountofMoney.Text, f.TextBoxRegistryAppName.Text, f.TextBoxRegistryAppVer.Text,
-                                            f.ComboBoxRegistryVerDiscription.Text, f.ComboBoxRegistryPrice.Text, f.NumericUpDownRegistryCopies.Value, f.TextBoxRegistryHID.Text,
-                                            f.TextBoxRegistryEmail.Text, "", "", request)
-                                        Dim a As String = f.TextBoxRegistryAmountofMoney.Text
-                                        f.Close()
-                                        Return a
-                                    End Function)
-        Assert.Equal("147", amount) ' 49 (the English price) x 3 copies
-        Dim lines() As String = File.ReadAllLines(request)
-        Assert.Contains("Owner=JaneRoe", lines)
-        Assert.Contains("AmountofMoney=147", lines)
-        Assert.Contains("HID=" & p.Ui(Function() BookPages.GetDiskSerialNumber()), lines)
-        Assert.NotEqual("HID=", lines.First(Function(l) l.StartsWith("HID=")))
-    End Sub
-
-    <Fact>
-    Public Sub MadeUpReturnedFileIsRefusedAndEditionStaysUnregistered()
+    Public Sub RequestFileFromSubmitAndRefusedImport()
+        Dim request As String = Path.Combine(p.WorkDirectory, "request.sui")
         Dim returned As String = Path.Combine(p.WorkDirectory, "EpubSTARuser.sur")
         File.WriteAllLines(returned, {"Owner=Mallory", "Edition=Enterprise", "Key=0000-1111"})
-        Assert.False(p.Ui(Function() BookPages.CheckEpubSTARSuiFile(returned)))
-        p.Ui(Sub() BookPages.LoadUserInfo(returned))
+        Dim f As PaymentRegistration.RegistrationForm = p.Ui(Function()
+                                                                 Dim r As New PaymentRegistration.RegistrationForm
+                                                                 r.Show()
+                                                                 r.TextBoxRegistryOwner.Text = "JaneRoe"
+                                                                 r.TextBoxRegistryAccountNum.Text = "acct42"
+                                                                 r.TextBoxRegistryOrderNum.Text = "ORD7"
+                                                                 r.TextBoxRegistryEmail.Text = "jane@example.org"
+                                                                 r.NumericUpDownRegistryCopies.Value = 3
+                                                                 Return r
+                                                             End Function)
+        Dim seen As New List(Of String)
+        Try
+            p.RunWithDialogs(Sub() f.ButtonRegitrySubmit.PerformClick(), ProgramFixture.PickFile(request))
+            p.RunWithDialogs(Sub() f.ButtonRegistryImport.PerformClick(), ProgramFixture.PickFile(returned), ProgramFixture.AnswerMessage(seen, "OK"))
+        Finally
+            p.Ui(Sub() f.Close())
+        End Try
+        Dim lines() As String = File.ReadAllLines(request)
+        Assert.Contains("Owner=JaneRoe", lines)
+        Assert.Contains("AmountofMoney=147", lines) ' 49 (the English price) x 3 copies
+        Assert.Contains("HID=" & p.Ui(Function() BookPages.GetDiskSerialNumber()), lines)
+        Assert.NotEqual("HID=", lines.First(Function(l) l.StartsWith("HID=")))
+        Assert.Equal({p.Ui(Function() UiLocalizer.Resources.GetString("PromptRegErrer", UiLocalizer.UiCulture))}, seen)
         Assert.Equal(BookPages.CssItem.Unregistered, p.Ui(Function() BookPages.Edition.Mode))
         Assert.Equal(0, p.Ui(Function() CInt(BookPages.Edition.Level)))
         Assert.True(String.IsNullOrEmpty(p.Ui(Function() BookPages.UserInfo.Owner)))

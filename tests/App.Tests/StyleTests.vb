@@ -20,40 +20,6 @@ Public Class StyleTests
         End Using
     End Function
 
-    ''' <summary>Runs a job that opens modal windows on the UI thread, and answers each window
-    ''' the given steps expect (in order) from this thread, as a user would.</summary>
-    Private Sub RunWithDialogs(ByVal job As Action, ParamArray ByVal steps As Func(Of Form, Boolean)())
-        Dim result As IAsyncResult = p.Form.BeginInvoke(job)
-        For Each answer In steps
-            Dim done As Boolean = False
-            For i As Integer = 1 To 300
-                done = p.Ui(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot p.Form AndAlso f.Visible).Any(Function(f) answer(f)))
-                If done Then Exit For
-                Thread.Sleep(100)
-            Next
-            Assert.True(done, "a dialog did not open")
-        Next
-        p.Form.EndInvoke(result)
-    End Sub
-
-    ''' <summary>Answers a file dialog: types the file's path into the name box and presses Open.</summary>
-    Private Shared Function PickFile(ByVal file As String) As Func(Of Form, Boolean)
-        Return Function(f)
-                   Dim box = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                   Dim open = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
-                   If box Is Nothing OrElse open Is Nothing Then Return False
-                   box.Text = file
-                   open.PerformClick()
-                   Return True
-               End Function
-    End Function
-
-    Private Shared Function CloseMessage(ByVal f As Form) As Boolean
-        If Not f.GetType().FullName.Contains("MessageBox") Then Return False
-        f.Close()
-        Return True
-    End Function
-
     <Fact>
     Public Sub ChosenStyleAndSimpleEditorValueReachStyleCss()
         p.Ui(Sub()
@@ -117,8 +83,8 @@ Public Class StyleTests
     Public Sub ImportedStyleJoinsStylesXmlAndTheList()
         Dim source As String = Path.Combine(p.WorkDirectory, "plain-blue.css")
         File.WriteAllText(source, "/*Name: Plain Blue*/" & vbLf & "/*Author: Tester*/" & vbLf & "/*Version: 2.0*/" & vbLf & "/*Date: 2020-01-02*/" & vbLf & "/*Note: n*/" & vbLf & "body { color: blue; }" & vbLf)
-        RunWithDialogs(Sub() BookPages.AddCssFiles(),
-                       PickFile(source),
+        p.RunWithDialogs(Sub() BookPages.AddCssFiles(),
+                       ProgramFixture.PickFile(source),
                        Function(f)
                            Dim info = TryCast(f, BookMaker.CssInfoForm)
                            If info Is Nothing Then Return False
@@ -127,7 +93,7 @@ Public Class StyleTests
                            info.ButtonOK.PerformClick()
                            Return True
                        End Function,
-                       AddressOf CloseMessage)
+                       AddressOf ProgramFixture.CloseMessage)
         Dim dir As String = p.Ui(Function() BookPages.CssDirectory)
         Try
             Assert.Contains("<cssname>Plain Blue</cssname>", File.ReadAllText(BookPages.StylesXmlPath))
@@ -143,8 +109,8 @@ Public Class StyleTests
         Dim source As String = Path.Combine(p.WorkDirectory, "unwanted.css")
         File.WriteAllText(source, "/*Name: Unwanted*/" & vbLf & "body { color: red; }" & vbLf)
         Dim rows As Integer = p.Ui(Function() BookPages.StyleTable.Rows.Count)
-        RunWithDialogs(Sub() BookPages.AddCssFiles(),
-                       PickFile(source),
+        p.RunWithDialogs(Sub() BookPages.AddCssFiles(),
+                       ProgramFixture.PickFile(source),
                        Function(f)
                            Dim info = TryCast(f, BookMaker.CssInfoForm)
                            If info Is Nothing Then Return False
@@ -166,10 +132,6 @@ Public Class StyleTests
         BookPages.PopulateCssList()
         IO.File.Delete(Path.Combine(BookPages.CssDirectory, file))
     End Sub
-
-    Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
 
     <Fact>
     Public Sub UpdateFetchesStylesFromTheConfiguredServer()
@@ -202,7 +164,7 @@ Public Class StyleTests
                      row("cssname") = "Oxen Later" : row("cssfile") = "oxen-later.css" : row("cssauthor") = "" : row("cssver") = "" : row("cssdate") = "" : row("cssnote") = ""
                      BookPages.StyleTable.Rows.Add(row)
                  End Sub)
-            RunWithDialogs(Sub() BookPages.UpdateCssFiles(), AddressOf CloseMessage)
+            p.RunWithDialogs(Sub() BookPages.UpdateCssFiles(), AddressOf ProgramFixture.CloseMessage)
             Assert.Contains("/ad/oxen-later.css", asked)
             Assert.Equal(served, File.ReadAllText(Path.Combine(dir, "oxen-later.css")))
         Finally

@@ -13,7 +13,7 @@ Public Class TextTests
         "前言" & vbCrLf & "这是前言的一行。" & vbCrLf & vbCrLf &
         "第一章 开始" & vbCrLf & "第一章的第一行。" & vbCrLf & "第一章的第二行。" & vbCrLf &
         "第一节 小节" & vbCrLf & "小节里的一行。" & vbCrLf &
-        "第二章 结束" & vbCrLf & "第二章的一行。" & vbCrLf
+        "第二章 Room #5" & vbCrLf & "第二章的一行。" & vbCrLf
 
     ' The preface is the first part, filed at the cut depth (chapter0_1), its heading kept as h1.
     Private Sub CheckChapters(ByVal book As String)
@@ -23,11 +23,11 @@ Public Class TextTests
             Assert.Single(files, Function(f) f.Contains("<h1>前言</h1>") And f.Contains("<p>这是前言的一行。</p>"))
             Assert.Single(files, Function(f) f.Contains("<h1>第一章 开始</h1>") And f.Contains("<p>第一章的第一行。</p>") And f.Contains("<p>第一章的第二行。</p>"))
             Assert.Single(files, Function(f) f.Contains("<h2>第一节 小节</h2>") And f.Contains("<p>小节里的一行。</p>"))
-            Assert.Single(files, Function(f) f.Contains("<h1>第二章 结束</h1>") And f.Contains("<p>第二章的一行。</p>"))
+            Assert.Single(files, Function(f) f.Contains("<h1>第二章 Room #5</h1>") And f.Contains("<p>第二章的一行。</p>"))
             Assert.False(String.Join("", files).Contains(ChrW(&HFFFD)))
             Dim ncx As String = ProgramFixture.Entry(zip, "OEBPS/toc.ncx")
             Dim contents As String = ProgramFixture.Entry(zip, "OEBPS/Text/contents.xhtml")
-            For Each title As String In {"前言", "第一章 开始", "第一节 小节", "第二章 结束"}
+            For Each title As String In {"前言", "第一章 开始", "第一节 小节", "第二章 Room #5"}
                 Assert.Contains("<text>" & title & "</text>", ncx)
                 Assert.Contains(">" & title & "</a>", contents)
             Next

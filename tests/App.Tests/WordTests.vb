@@ -82,4 +82,20 @@ Public Class WordTests
             Assert.DoesNotContain("noteref", all)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub DocxWithoutHeadingsBringsUpTheSplitPrompt()
+        Dim docx As Byte()
+        Using ms As New MemoryStream()
+            Using doc = WordprocessingDocument.Create(ms, DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
+                doc.AddMainDocumentPart().Document = New Document(New Body(Para(Nothing, T("A Plain Title")), Para(Nothing, T("Only body text."))))
+            End Using
+            docx = ms.ToArray()
+        End Using
+        Dim seen As New List(Of String)
+        Dim book As String = Nothing
+        p.RunWithDialogs(Sub() book = p.MakeBook("noheadings.docx", docx, "epub2"), ProgramFixture.AnswerMessage(seen, "OK"))
+        Assert.Equal({p.Ui(Function() Localization.UiLocalizer.Resources.GetString("PromptSplitFileWord", Localization.UiLocalizer.UiCulture))}, seen)
+        Assert.True(File.Exists(book))
+    End Sub
 End Class

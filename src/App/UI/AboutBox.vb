@@ -35,4 +35,12 @@ Public NotInheritable Class AboutBox
         My.Forms.RegistrationForm.ShowDialog()
     End Sub
 
+    Private Sub LabelCopyright_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelCopyright.Click
+        BookPages.ShowMessage()
+    End Sub
+
+    Private Sub LabelCompanyName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelCompanyName.Click
+        BookPages.ShellOpen("http://www.vendor.example")
+    End Sub
+
 End Class
