@@ -442,6 +442,7 @@ Partial Class CssDiyForm
         'SplitContainer2
         '
         Me.SplitContainer2.Panel1.Controls.Add(Me.TableLayoutPanelAddBook)
+        Me.SplitContainer2.Panel1.Controls.Add(Me.TableLayoutPanel3)
         Me.SplitContainer2.Panel2.Controls.Add(Me.TabControlBook)
         Me.SplitContainer2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SplitContainer2.Location = New System.Drawing.Point(0, 0)
@@ -522,8 +523,6 @@ Partial Class CssDiyForm
         Me.TableLayoutPanelAddBook.SetColumnSpan(Me.Label41, 3)
         Me.TableLayoutPanelAddBook.Controls.Add(Me.Label42, 0, 17)
         Me.TableLayoutPanelAddBook.SetColumnSpan(Me.Label42, 3)
-        Me.TableLayoutPanelAddBook.Controls.Add(Me.TableLayoutPanel3, 0, 18)
-        Me.TableLayoutPanelAddBook.SetColumnSpan(Me.TableLayoutPanel3, 3)
         Me.TableLayoutPanelAddBook.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanelAddBook.Location = New System.Drawing.Point(0, 0)
         Me.TableLayoutPanelAddBook.Name = "TableLayoutPanelAddBook"
@@ -765,8 +764,9 @@ Partial Class CssDiyForm
         Me.TableLayoutPanel3.Controls.Add(Me.ButtonBookMakingMore, 1, 0)
         Me.TableLayoutPanel3.Controls.Add(Me.butOneClick, 2, 0)
         Me.TableLayoutPanel3.Controls.Add(Me.butExit, 3, 0)
-        Me.TableLayoutPanel3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TableLayoutPanel3.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.TableLayoutPanel3.Name = "TableLayoutPanel3"
+        Me.TableLayoutPanel3.Size = New System.Drawing.Size(418, 32)
         Me.TableLayoutPanel3.TabIndex = 28
         '
         'ButtonBookInfoMore

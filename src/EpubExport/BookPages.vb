@@ -314,8 +314,10 @@ Partial Module BookPages
         ' CInt rounds to the nearest even number, so 12.5 percent is reported as 12.
         percent = CInt(CSng(CompletedSteps) / CSng(TotalSteps) * 100)
         worker.ReportProgress(percent)
-        ' The run holds the UI thread, so the window answers (a Cancel click) between steps.
+        ' The run holds the UI thread, so the window answers (a Cancel click) between steps. A
+        ' cancelled run ends here, through its Catch, so no later click meets it still going.
         System.Windows.Forms.Application.DoEvents()
+        If worker.CancellationPending Then Throw New OperationCanceledException()
     End Sub
 
 #End Region

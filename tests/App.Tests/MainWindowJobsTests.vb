@@ -41,6 +41,49 @@ Public Class MainWindowJobsTests
         Return CBool(p.Form.EndInvoke(edit))
     End Function
 
+    ''' <summary>
+    ''' Waits for the message box that ends a run the big button started, closes it as the user
+    ''' would and returns its text.
+    ''' </summary>
+    Private Function RunMessage() As String
+        Dim text As String = Nothing
+        Dim deadline As Date = Now.AddSeconds(60)
+        Do While text Is Nothing AndAlso Now < deadline
+            Thread.Sleep(100)
+            text = p.Ui(Function()
+                            Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot p.Form AndAlso f.Modal)
+                            If box Is Nothing Then Return Nothing
+                            box.Close()
+                            Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                        End Function)
+        Loop
+        Return text
+    End Function
+
+    <Fact>
+    Public Sub BigButtonCreatesTheBookThenCancelsTheNextRun()
+        Dim source As String = Path.Combine(p.WorkDirectory, "bigbutton.md")
+        Dim book As String = Path.Combine(p.WorkDirectory, "bigbutton.epub")
+        File.WriteAllText(source, Manuscript)
+        p.Ui(Sub()
+                 BookPages.SetExportFormat("epub2")
+                 p.Form.tbSource.Text = source
+                 p.Form.tbPathSave.Text = book
+                 p.Form.butOneClick.PerformClick()
+             End Sub)
+        Assert.Contains(p.Ui(Function() Localization.UiLocalizer.Resources.GetString("PromptCreateOK", Localization.UiLocalizer.UiCulture)), RunMessage())
+        Assert.True(File.Exists(book))
+        File.Delete(book)
+        p.Ui(Sub() p.Form.butOneClick.PerformClick())
+        ' The status bar shows the run's steps once the run lets the window answer; the click comes then.
+        Dim deadline As Date = Now.AddSeconds(60)
+        Do Until p.Ui(Function() p.Form.ToolStripStatusLabelMsg.Text <> "") OrElse Now > deadline
+        Loop
+        p.Ui(Sub() p.Form.butOneClick.PerformClick())
+        Assert.Equal(p.Ui(Function() Localization.UiLocalizer.Resources.GetString("PromptCreateCancel", Localization.UiLocalizer.UiCulture)), RunMessage())
+        Assert.False(File.Exists(book))
+    End Sub
+
     <Fact>
     Public Sub GridValuesReachTheBook()
         Dim before() As Object = p.Ui(Function() New Object() {p.Form.DataGridViewBook.Item(0, 0).Value, p.Form.DataGridViewBook.Item(0, 1).Value, p.Form.DataGridViewMaking.Item(0, 5).Value})
