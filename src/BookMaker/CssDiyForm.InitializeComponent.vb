@@ -2232,7 +2232,8 @@ Partial Class CssDiyForm
         'LabelCoverBackgroud
         '
         Me.LabelCoverBackgroud.Location = New System.Drawing.Point(10, 40)
-        Me.LabelCoverBackgroud.AutoSize = True
+        Me.LabelCoverBackgroud.AutoSize = False
+        Me.LabelCoverBackgroud.Size = New System.Drawing.Size(240, 320)
         Me.LabelCoverBackgroud.Name = "LabelCoverBackgroud"
         Me.LabelCoverBackgroud.TabIndex = 1
         Me.LabelCoverBackgroud.Text = "LabelCoverBackgroud"

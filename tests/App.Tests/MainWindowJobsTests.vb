@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.IO.Compression
 Imports System.Threading
 Imports System.Windows.Forms
@@ -82,6 +83,20 @@ Public Class MainWindowJobsTests
         p.Ui(Sub() p.Form.butOneClick.PerformClick())
         Assert.Equal(p.Ui(Function() Localization.UiLocalizer.Resources.GetString("PromptCreateCancel", Localization.UiLocalizer.UiCulture)), RunMessage())
         Assert.False(File.Exists(book))
+    End Sub
+
+    <Fact>
+    Public Sub CoverTabWithADescriptionKeepsThePadBackgroundWithinThePad()
+        Dim before As Object = p.Ui(Function() p.Form.DataGridViewBook.Item(0, 11).Value)
+        Try
+            Assert.True(TypeInto(p.Form.DataGridViewBook, 11, New String("d"c, 40)))
+            p.Ui(Sub() p.Form.ToolStripMenuItemCoverDIY.PerformClick())
+            Dim sizes() As Size = p.Ui(Function() New Size() {p.Form.LabelCoverBackgroud.Size, p.Form.PanelCoverPad.Size})
+            Assert.True(sizes(0).Width <= sizes(1).Width AndAlso sizes(0).Height <= sizes(1).Height, sizes(0).ToString() & " in " & sizes(1).ToString())
+        Finally
+            TypeInto(p.Form.DataGridViewBook, 11, CStr(before))
+            p.Ui(Sub() p.Form.ToolStripMenuItemViewNewbie.PerformClick())
+        End Try
     End Sub
 
     <Fact>
