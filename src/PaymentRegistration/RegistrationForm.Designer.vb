@@ -703,7 +703,7 @@ Partial Class RegistrationForm
 		'FormRegistry
 		'
 		Me.AutoScaleDimensions = New System.Drawing.SizeF(8!, 15!)
-		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
 		Me.ClientSize = New System.Drawing.Size(581, 638)
 		Me.Controls.Add(Me.TableLayoutPanel1)
 		Me.Icon = CType(resources.GetObject("$this.Icon"),System.Drawing.Icon)

@@ -239,7 +239,7 @@ Partial Class AboutBox
         'AboutBox1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(9.0!, 20.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.Wheat
         Me.CancelButton = Me.OKButton
         Me.ClientSize = New System.Drawing.Size(544, 347)
