@@ -406,7 +406,7 @@ Partial Class CssDiyForm
         Me.ToolStripStatusLabelMsg.AutoSize = False
         Me.ToolStripStatusLabelMsg.Name = "ToolStripStatusLabelMsg"
         Me.ToolStripStatusLabelMsg.Size = New System.Drawing.Size(600, 17)
-        Me.ToolStripStatusLabelMsg.Text = "ToolStripStatusLabelMsg"
+        Me.ToolStripStatusLabelMsg.Text = ""
         Me.ToolStripStatusLabelMsg.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'ToolStripProgressBarMain
@@ -458,11 +458,12 @@ Partial Class CssDiyForm
         Me.TableLayoutPanelAddBook.ColumnCount = 3
         Me.TableLayoutPanelAddBook.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 110!))
         Me.TableLayoutPanelAddBook.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100!))
-        Me.TableLayoutPanelAddBook.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 40!))
+        Me.TableLayoutPanelAddBook.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 80!))
         Me.TableLayoutPanelAddBook.RowCount = 19
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
+        Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 30!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
@@ -473,8 +474,7 @@ Partial Class CssDiyForm
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
-        Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
-        Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
+        Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 30!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
         Me.TableLayoutPanelAddBook.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 26!))
@@ -740,7 +740,7 @@ Partial Class CssDiyForm
         Me.Label41.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Label41.Name = "Label41"
         Me.Label41.TabIndex = 26
-        Me.Label41.Text = "Label41"
+        Me.Label41.Text = ""
         Me.Label41.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'Label42
@@ -748,7 +748,7 @@ Partial Class CssDiyForm
         Me.Label42.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Label42.Name = "Label42"
         Me.Label42.TabIndex = 27
-        Me.Label42.Text = "Label42"
+        Me.Label42.Text = ""
         Me.Label42.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'TableLayoutPanel3
@@ -966,7 +966,7 @@ Partial Class CssDiyForm
         'DataGridViewTextBoxColumn2
         '
         Me.DataGridViewTextBoxColumn2.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
-        Me.DataGridViewTextBoxColumn2.HeaderText = "DataGridViewTextBoxColumn2"
+        Me.DataGridViewTextBoxColumn2.HeaderText = ""
         Me.DataGridViewTextBoxColumn2.Name = "DataGridViewTextBoxColumn2"
         '
         'Column2
@@ -1005,7 +1005,7 @@ Partial Class CssDiyForm
         Me.TableLayoutPanel2.ColumnCount = 1
         Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100!))
         Me.TableLayoutPanel2.RowCount = 3
-        Me.TableLayoutPanel2.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 60!))
+        Me.TableLayoutPanel2.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 70!))
         Me.TableLayoutPanel2.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 30!))
         Me.TableLayoutPanel2.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100!))
         Me.TableLayoutPanel2.Controls.Add(Me.TableLayoutPanelCssSelectFileAndButton, 0, 0)
@@ -1303,7 +1303,7 @@ Partial Class CssDiyForm
         Me.Label33.Name = "Label33"
         Me.Label33.Size = New System.Drawing.Size(90, 20)
         Me.Label33.TabIndex = 3
-        Me.Label33.Text = "Label33"
+        Me.Label33.Text = ""
         '
         'ComboBoxCssDiyTextFontColor
         '
@@ -1349,7 +1349,7 @@ Partial Class CssDiyForm
         Me.Label35.Name = "Label35"
         Me.Label35.Size = New System.Drawing.Size(90, 20)
         Me.Label35.TabIndex = 9
-        Me.Label35.Text = "Label35"
+        Me.Label35.Text = ""
         '
         'ComboBoxCssDiyTextAlignOld
         '
