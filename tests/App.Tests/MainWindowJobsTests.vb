@@ -47,18 +47,13 @@ Public Class MainWindowJobsTests
     ''' would and returns its text.
     ''' </summary>
     Private Function RunMessage() As String
-        Dim text As String = Nothing
+        Dim seen As New List(Of String)
         Dim deadline As Date = Now.AddSeconds(60)
-        Do While text Is Nothing AndAlso Now < deadline
+        Do While seen.Count = 0 AndAlso Now < deadline
             Thread.Sleep(100)
-            text = p.Ui(Function()
-                            Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot p.Form AndAlso f.Modal)
-                            If box Is Nothing Then Return Nothing
-                            box.Close()
-                            Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
-                        End Function)
+            p.Ui(Function() Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot p.Form AndAlso f.Modal).Any(ProgramFixture.AnswerMessage(seen, "OK")))
         Loop
-        Return text
+        Return seen.FirstOrDefault()
     End Function
 
     <Fact>
