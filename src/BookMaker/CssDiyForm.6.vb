@@ -227,7 +227,25 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub CoverBackgroundLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverBackgroud.MouseLeave
-        LabelCoverBackgroud.BorderStyle = BorderStyle.None
+        ' Mono makes a label's window again when its BorderStyle changes, and reports a leave while
+        ' the mouse is still on it; that leave is passed over, or the frame flickers without end.
+        If Not LabelCoverBackgroud.Bounds.Contains(PanelCoverPad.PointToClient(MousePosition)) Then LabelCoverBackgroud.BorderStyle = BorderStyle.None
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the pad's background under the other cover labels. Mono restacks only labels that
+    ''' show (one with empty text does not), and puts a label whose window is made again (as a
+    ''' BorderStyle change does) on top; so the labels are raised again, last first, which keeps
+    ''' their order. Runs when the labels are filled and after the background's window is made.
+    ''' </summary>
+    Public Sub KeepCoverBackgroundBehind()
+        For Each c As Control In PanelCoverPad.Controls.Cast(Of Control)().Reverse().ToArray()
+            If c IsNot LabelCoverBackgroud Then c.BringToFront()
+        Next
+    End Sub
+
+    Private Sub CoverBackgroundCreated() Handles LabelCoverBackgroud.HandleCreated
+        BeginInvoke(New MethodInvoker(AddressOf KeepCoverBackgroundBehind))
     End Sub
 
     Private Sub CoverBookNameEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverBookname.MouseEnter
@@ -245,7 +263,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub CoverBookNameLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverBookname.MouseLeave
-        LabelCoverBookname.BorderStyle = BorderStyle.None
+        If Not LabelCoverBookname.Bounds.Contains(PanelCoverPad.PointToClient(MousePosition)) Then LabelCoverBookname.BorderStyle = BorderStyle.None
     End Sub
 
     Private Sub CoverAuthorEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverAuthor.MouseEnter

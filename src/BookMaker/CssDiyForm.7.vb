@@ -306,34 +306,34 @@ Partial Public Class CssDiyForm
         ' type here, and row 5 in DataGridViewMaking. Every keystroke also saves the current row's
         ' settings.
         DataGridViewBook.Rows(0).Cells(0).Value = tbBookName.Text.Trim()
-        Call BookPages.FillCoverLabels()
         Call BookPages.SaveBookSettings(BookPages.CurrentRowIndex)
+        Call BookPages.FillCoverLabels()
     End Sub
     Private Sub AuthorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbAuthor.TextChanged
         LabelAuthor.Text = tbAuthor.Text.Trim()
         DataGridViewBook.Rows(1).Cells(0).Value = tbAuthor.Text.Trim()
-        Call BookPages.FillCoverLabels()
         Call BookPages.SaveBookSettings(BookPages.CurrentRowIndex)
+        Call BookPages.FillCoverLabels()
     End Sub
     Private Sub PublisherChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbPublisher.TextChanged
         DataGridViewBook.Rows(3).Cells(0).Value = tbPublisher.Text.Trim()
-        Call BookPages.FillCoverLabels()
         Call BookPages.SaveBookSettings(BookPages.CurrentRowIndex)
+        Call BookPages.FillCoverLabels()
     End Sub
     Private Sub PubDateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbPubDate.TextChanged
         DataGridViewBook.Rows(4).Cells(0).Value = tbPubDate.Text.Trim()
-        Call BookPages.FillCoverLabels()
         Call BookPages.SaveBookSettings(BookPages.CurrentRowIndex)
+        Call BookPages.FillCoverLabels()
     End Sub
     Private Sub BookTypeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbBookType.TextChanged
         DataGridViewBook.Rows(10).Cells(0).Value = tbBookType.Text.Trim()
-        Call BookPages.FillCoverLabels()
         Call BookPages.SaveBookSettings(BookPages.CurrentRowIndex)
+        Call BookPages.FillCoverLabels()
     End Sub
     Private Sub CreatorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbCreator.TextChanged
         DataGridViewMaking.Rows(5).Cells(0).Value = tbCreator.Text.Trim()
-        Call BookPages.FillCoverLabels()
         Call BookPages.SaveBookSettings(BookPages.CurrentRowIndex)
+        Call BookPages.FillCoverLabels()
     End Sub
 
     'BackgroundWorker部分:

@@ -2207,7 +2207,6 @@ Partial Class CssDiyForm
         'PanelCoverPad
         '
         Me.PanelCoverPad.Controls.Add(Me.LabelCoverLogo)
-        Me.PanelCoverPad.Controls.Add(Me.LabelCoverBackgroud)
         Me.PanelCoverPad.Controls.Add(Me.LabelCoverBookname)
         Me.PanelCoverPad.Controls.Add(Me.LabelCoverAuthor)
         Me.PanelCoverPad.Controls.Add(Me.LabelCoverTranslator)
@@ -2216,6 +2215,7 @@ Partial Class CssDiyForm
         Me.PanelCoverPad.Controls.Add(Me.LabelCoverPubdate)
         Me.PanelCoverPad.Controls.Add(Me.LabelCoverContributor)
         Me.PanelCoverPad.Controls.Add(Me.LabelCoverMaker)
+        Me.PanelCoverPad.Controls.Add(Me.LabelCoverBackgroud)
         Me.PanelCoverPad.Location = New System.Drawing.Point(62, 10)
         Me.PanelCoverPad.Name = "PanelCoverPad"
         Me.PanelCoverPad.Size = New System.Drawing.Size(240, 320)

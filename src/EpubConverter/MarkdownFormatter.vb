@@ -578,7 +578,7 @@ Module MarkdownFormatter
         Dim intCount As Integer
         Dim i As Integer
 
-        patIni = "(?m)(?<text>(?:^\r?\n)?(?:^>(?: *.+)*?(?:\r?\n)(?:.*\r?\n)*?(?:\r?\n)?)+)(?:\r?\n)"
+        patIni = "(?m)(?<text>(?:^>(?: *.+)*?(?:\r?\n)(?:.*\r?\n)*?(?:\r?\n)?)+)(?=\r?\n)"
         pat = patIni
 
         mcs = Regex.Matches(sorMWork, patIni)

@@ -217,7 +217,7 @@ Partial Module BookPages
 
     Public Sub BuildSpecialNavEntries()
 
-        Dim backCoverTitle As String = ""
+        Dim backCoverTitle As String = UiLocalizer.Resources.GetString("strHeadingBackcover", UiLocalizer.UiCulture)
         Dim hasAbout, hasFootnotes, hasBackCover, hasHowToRead As Boolean
 
         For Each c As Ebook.Manifest.ManifestItem In TocEntries

@@ -208,6 +208,7 @@ Partial Module BookPages
                 Next
                 .LabelCoverBackgroud.Text = bookText
                 .LabelCoverMaker.Text = "By " & GeneratorName & " " & GeneratorVersion & " " & BookInfo.Editor
+                .KeepCoverBackgroundBehind()
             End With
         Catch ex As Exception
 

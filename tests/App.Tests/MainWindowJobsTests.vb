@@ -70,26 +70,40 @@ Public Class MainWindowJobsTests
         Assert.Contains(p.Ui(Function() Localization.UiLocalizer.Resources.GetString("PromptCreateOK", Localization.UiLocalizer.UiCulture)), RunMessage())
         Assert.True(File.Exists(book))
         File.Delete(book)
-        p.Ui(Sub() p.Form.butOneClick.PerformClick())
-        ' The status bar shows the run's steps once the run lets the window answer; the click comes then.
+        ' The run's end gives the button back its caption after its message is closed.
+        Dim idle As String = p.Ui(Function() Localization.UiLocalizer.Resources.GetString("butOneClick", Localization.UiLocalizer.UiCulture))
         Dim deadline As Date = Now.AddSeconds(60)
-        Do Until p.Ui(Function() p.Form.ToolStripStatusLabelMsg.Text <> "") OrElse Now > deadline
+        Do Until p.Ui(Function() p.Form.butOneClick.Text = idle) OrElse Now > deadline
         Loop
+        p.Ui(Sub() p.Form.butOneClick.PerformClick())
+        ' The worker is busy once the first click returns; the second comes before or during the run.
         p.Ui(Sub() p.Form.butOneClick.PerformClick())
         Assert.Equal(p.Ui(Function() Localization.UiLocalizer.Resources.GetString("PromptCreateCancel", Localization.UiLocalizer.UiCulture)), RunMessage())
         Assert.False(File.Exists(book))
     End Sub
 
     <Fact>
-    Public Sub CoverTabWithADescriptionKeepsThePadBackgroundWithinThePad()
-        Dim before As Object = p.Ui(Function() p.Form.DataGridViewBook.Item(0, 11).Value)
+    Public Sub CoverTabShowsTheTypedTitleAndAuthorOverThePadBackground()
+        Dim before() As Object = p.Ui(Function() New Object() {p.Form.DataGridViewBook.Item(0, 11).Value, p.Form.tbBookName.Text, p.Form.tbAuthor.Text})
         Try
             Assert.True(TypeInto(p.Form.DataGridViewBook, 11, New String("d"c, 40)))
+            p.Ui(Sub()
+                     p.Form.tbBookName.Text = "Salt and Stars"
+                     p.Form.tbAuthor.Text = "Mira Coast"
+                 End Sub)
             p.Ui(Sub() p.Form.ToolStripMenuItemCoverDIY.PerformClick())
             Dim sizes() As Size = p.Ui(Function() New Size() {p.Form.LabelCoverBackgroud.Size, p.Form.PanelCoverPad.Size})
             Assert.True(sizes(0).Width <= sizes(1).Width AndAlso sizes(0).Height <= sizes(1).Height, sizes(0).ToString() & " in " & sizes(1).ToString())
+            ' The pad shows the typed title and author, and the background lies behind the title.
+            Dim title As Label = p.Form.LabelCoverBookname
+            Assert.Equal({"Salt and Stars", "Mira Coast"}, p.Ui(Function() {title.Text, p.Form.LabelCoverAuthor.Text}))
+            Assert.Same(title, p.Ui(Function() p.Form.PanelCoverPad.GetChildAtPoint(New Point(title.Left + title.Width \ 2, title.Top + title.Height \ 2))))
         Finally
-            TypeInto(p.Form.DataGridViewBook, 11, CStr(before))
+            TypeInto(p.Form.DataGridViewBook, 11, CStr(before(0)))
+            p.Ui(Sub()
+                     p.Form.tbBookName.Text = CStr(before(1))
+                     p.Form.tbAuthor.Text = CStr(before(2))
+                 End Sub)
             p.Ui(Sub() p.Form.ToolStripMenuItemViewNewbie.PerformClick())
         End Try
     End Sub
@@ -183,7 +197,10 @@ Public Class MainWindowJobsTests
             p.Ui(Sub()
                      f.tbBookName.Text = ""
                      f.tbBookType.Text = ""
+                     ' With the options pane open, so the cover pad is fitted to the pane's real size.
+                     f.ToolStripMenuItemCoverDIY.PerformClick()
                      BookPages.LoadOptionsIntoForm()
+                     f.ToolStripMenuItemViewNewbie.PerformClick()
                  End Sub)
             Assert.Equal({"Saved Title", "Saved Type"}, p.Ui(Function() {f.tbBookName.Text, f.tbBookType.Text}))
         Finally

@@ -59,6 +59,15 @@ Public Class MarkdownTests
     End Sub
 
     <Fact>
+    Public Sub BlockquoteAfterAListStandsOnItsOwn()
+        Dim book As String = p.MakeBook("mdquote", "# Chapter 1" & vbLf & vbLf & "- a" & vbLf & "- b" & vbLf & vbLf & "> quote" & vbLf & vbLf & "After the quote." & vbLf, "epub2")
+        Using zip As ZipArchive = ZipFile.OpenRead(book)
+            Dim all As String = String.Join("", zip.Entries.Where(Function(e) e.FullName.StartsWith("OEBPS/Text/chapter")).Select(Function(e) ProgramFixture.Entry(zip, e.FullName)))
+            Assert.Matches("<li>b</li>\s*</ul>\s*<blockquote><p>[^<]*quote</p>\s*</blockquote>\s*<p>[^<]*After the quote.</p>", all)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Epub3AndEpub32GetPackage3WithNavPage()
         For Each kind As String In {"epub3", "epub32"}
             Dim book As String = p.MakeBook("mdbook" & kind, Manuscript, kind)

@@ -45,12 +45,14 @@ Public Class TextTests
     End Sub
 
     <Fact>
-    Public Sub TextWithoutHeadingsKeepsItsLines()
+    Public Sub TextWithoutHeadingsKeepsItsLinesAndNamesTheBackCover()
         Dim book As String = p.MakeBook("txtplain.txt", Encoding.UTF8.GetBytes("One line." & vbLf & "Another line." & vbLf), "epub2")
         Using zip As ZipArchive = ZipFile.OpenRead(book)
             Dim all As String = String.Join("", zip.Entries.Where(Function(e) e.FullName.StartsWith("OEBPS/Text/")).Select(Function(e) ProgramFixture.Entry(zip, e.FullName)))
             Assert.Contains("<p>One line.</p>", all)
             Assert.Contains("<p>Another line.</p>", all)
+            ' With no chapter entries, the back-cover link still carries the back-cover name.
+            Assert.Contains("backcover.xhtml"">Back Cover</a>", ProgramFixture.Entry(zip, "OEBPS/Text/contents.xhtml"))
         End Using
     End Sub
 End Class
