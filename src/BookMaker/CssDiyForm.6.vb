@@ -209,7 +209,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub CoverLogoLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverLogo.MouseLeave
-        LabelCoverLogo.BorderStyle = BorderStyle.None
+        If Not LabelCoverLogo.Bounds.Contains(PanelCoverPad.PointToClient(MousePosition)) Then LabelCoverLogo.BorderStyle = BorderStyle.None
     End Sub
 
     Private Sub CoverBackgroundEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverBackgroud.MouseEnter
@@ -281,7 +281,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub CoverAuthorLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverAuthor.MouseLeave
-        LabelCoverAuthor.BorderStyle = BorderStyle.None
+        If Not LabelCoverAuthor.Bounds.Contains(PanelCoverPad.PointToClient(MousePosition)) Then LabelCoverAuthor.BorderStyle = BorderStyle.None
     End Sub
 
     Private Sub CoverTranslatorEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverTranslator.MouseEnter
@@ -299,7 +299,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub CoverTranslatorLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverTranslator.MouseLeave
-        LabelCoverTranslator.BorderStyle = BorderStyle.None
+        If Not LabelCoverTranslator.Bounds.Contains(PanelCoverPad.PointToClient(MousePosition)) Then LabelCoverTranslator.BorderStyle = BorderStyle.None
     End Sub
 
     ''' <summary>
@@ -321,7 +321,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub CoverPublisherLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverPublisher.MouseLeave, LabelPublisher.MouseLeave
-        LabelCoverPublisher.BorderStyle = BorderStyle.None
+        If Not LabelCoverPublisher.Bounds.Contains(PanelCoverPad.PointToClient(MousePosition)) Then LabelCoverPublisher.BorderStyle = BorderStyle.None
     End Sub
 
     Private Sub CoverPubdateEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverPubdate.MouseEnter
@@ -339,7 +339,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub CoverPubdateLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverPubdate.MouseLeave
-        LabelCoverPubdate.BorderStyle = BorderStyle.None
+        If Not LabelCoverPubdate.Bounds.Contains(PanelCoverPad.PointToClient(MousePosition)) Then LabelCoverPubdate.BorderStyle = BorderStyle.None
     End Sub
 
     Private Sub CoverContributorEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverContributor.MouseEnter
@@ -357,7 +357,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub CoverContributorLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverContributor.MouseLeave
-        LabelCoverContributor.BorderStyle = BorderStyle.None
+        If Not LabelCoverContributor.Bounds.Contains(PanelCoverPad.PointToClient(MousePosition)) Then LabelCoverContributor.BorderStyle = BorderStyle.None
     End Sub
 
     Private Sub CoverMakerEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverMaker.MouseEnter
@@ -375,7 +375,7 @@ Partial Public Class CssDiyForm
     End Sub
 
     Private Sub CoverMakerLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelCoverMaker.MouseLeave
-        LabelCoverMaker.BorderStyle = BorderStyle.None
+        If Not LabelCoverMaker.Bounds.Contains(PanelCoverPad.PointToClient(MousePosition)) Then LabelCoverMaker.BorderStyle = BorderStyle.None
     End Sub
 
     Private Sub BookTabSelecting(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles TabControlBook.Selected

@@ -165,12 +165,12 @@ Partial Module BookPages
         trimStartStr = Trim(s)
         ext_StartAt_from4left = Math.Max(InStrRev(trimStartStr, "\"), InStrRev(trimStartStr, "/"))
         ext_StartAt_from4right = InStrRev(trimStartStr, ".")
-        If ext_StartAt_from4right = 0 Then
+        If ext_StartAt_from4right <= ext_StartAt_from4left Then
             Return ""
         Else
             ' The name lies between the last backslash and the last dot: "D:\books\a.b.docx" gives
             ' "a.b". Without a backslash the start is 1, so "a.docx" gives "a". A path without any
-            ' dot gives an empty string.
+            ' dot, or whose last dot stands before the last separator, gives an empty string.
             Return Mid(trimStartStr, ext_StartAt_from4left + 1, ext_StartAt_from4right - ext_StartAt_from4left - 1)
         End If
 

@@ -83,6 +83,25 @@ Public Class MainWindowJobsTests
     End Sub
 
     <Fact>
+    Public Sub SourceBoxTakesAFolderWithADotAsTypedThenMakesTheBook()
+        Dim folder As String = Path.Combine(p.WorkDirectory, "my.books")
+        Dim source As String = Path.Combine(folder, "dotted.md")
+        Dim book As String = Path.Combine(p.WorkDirectory, "dotted.epub")
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(source, Manuscript)
+        p.Ui(Sub()
+                 BookPages.SetExportFormat("epub2")
+                 ' Typed key by key, the box holds the folder and its separator before the file name.
+                 p.Form.tbSource.Text = folder & "/"
+                 p.Form.tbSource.Text = source
+                 p.Form.tbPathSave.Text = book
+                 p.Form.butOneClick.PerformClick()
+             End Sub)
+        Assert.Contains(p.Ui(Function() Localization.UiLocalizer.Resources.GetString("PromptCreateOK", Localization.UiLocalizer.UiCulture)), RunMessage())
+        Assert.True(File.Exists(book))
+    End Sub
+
+    <Fact>
     Public Sub CoverTabShowsTheTypedTitleAndAuthorOverThePadBackground()
         Dim before() As Object = p.Ui(Function() New Object() {p.Form.DataGridViewBook.Item(0, 11).Value, p.Form.tbBookName.Text, p.Form.tbAuthor.Text})
         Try
