@@ -56,10 +56,11 @@ Public Class MainWindowJobsTests
         Return seen.FirstOrDefault()
     End Function
 
-    <Fact>
-    Public Sub BigButtonCreatesTheBookThenCancelsTheNextRun()
-        Dim source As String = Path.Combine(p.WorkDirectory, "bigbutton.md")
-        Dim book As String = Path.Combine(p.WorkDirectory, "bigbutton.epub")
+    ''' <summary>
+    ''' Makes the manuscript at source into an EPUB 2 with the big button, as the user does, and
+    ''' checks the run's message and the book.
+    ''' </summary>
+    Private Sub MakeWithBigButton(ByVal source As String, ByVal book As String)
         File.WriteAllText(source, Manuscript)
         p.Ui(Sub()
                  BookPages.SetExportFormat("epub2")
@@ -69,6 +70,12 @@ Public Class MainWindowJobsTests
              End Sub)
         Assert.Contains(p.Ui(Function() Localization.UiLocalizer.Resources.GetString("PromptCreateOK", Localization.UiLocalizer.UiCulture)), RunMessage())
         Assert.True(File.Exists(book))
+    End Sub
+
+    <Fact>
+    Public Sub BigButtonCreatesTheBookThenCancelsTheNextRun()
+        Dim book As String = Path.Combine(p.WorkDirectory, "bigbutton.epub")
+        MakeWithBigButton(Path.Combine(p.WorkDirectory, "bigbutton.md"), book)
         File.Delete(book)
         ' The run's end gives the button back its caption after its message is closed.
         Dim idle As String = p.Ui(Function() Localization.UiLocalizer.Resources.GetString("butOneClick", Localization.UiLocalizer.UiCulture))
@@ -85,20 +92,10 @@ Public Class MainWindowJobsTests
     <Fact>
     Public Sub SourceBoxTakesAFolderWithADotAsTypedThenMakesTheBook()
         Dim folder As String = Path.Combine(p.WorkDirectory, "my.books")
-        Dim source As String = Path.Combine(folder, "dotted.md")
-        Dim book As String = Path.Combine(p.WorkDirectory, "dotted.epub")
         Directory.CreateDirectory(folder)
-        File.WriteAllText(source, Manuscript)
-        p.Ui(Sub()
-                 BookPages.SetExportFormat("epub2")
-                 ' Typed key by key, the box holds the folder and its separator before the file name.
-                 p.Form.tbSource.Text = folder & "/"
-                 p.Form.tbSource.Text = source
-                 p.Form.tbPathSave.Text = book
-                 p.Form.butOneClick.PerformClick()
-             End Sub)
-        Assert.Contains(p.Ui(Function() Localization.UiLocalizer.Resources.GetString("PromptCreateOK", Localization.UiLocalizer.UiCulture)), RunMessage())
-        Assert.True(File.Exists(book))
+        ' Typed key by key, the box holds the folder and its separator before the file name.
+        p.Ui(Sub() p.Form.tbSource.Text = folder & "/")
+        MakeWithBigButton(Path.Combine(folder, "dotted.md"), Path.Combine(p.WorkDirectory, "dotted.epub"))
     End Sub
 
     <Fact>
