@@ -252,7 +252,7 @@ Partial Public Class CssDiyForm
                 Case 9
                     If IsNumeric(e.FormattedValue) = False Then
                         .Rows(e.RowIndex).ErrorText = UiLocalizer.Resources.GetString("PromptDataGridViewMakingIndentStyle", UiLocalizer.UiCulture) + ChrW(13) + ChrW(10) + UiLocalizer.Resources.GetString("DataGridViewMakingToolTipText9", UiLocalizer.UiCulture)
-                        MsgBox(UiLocalizer.Resources.GetString("PromptDataGridViewMakingIndentStylel", UiLocalizer.UiCulture) + ChrW(13) + ChrW(10) + UiLocalizer.Resources.GetString("DataGridViewMakingToolTipText9", UiLocalizer.UiCulture))
+                        MsgBox(UiLocalizer.Resources.GetString("PromptDataGridViewMakingIndentStyle", UiLocalizer.UiCulture) + ChrW(13) + ChrW(10) + UiLocalizer.Resources.GetString("DataGridViewMakingToolTipText9", UiLocalizer.UiCulture))
                         e.Cancel = True
                     ElseIf e.FormattedValue Is Nothing = False AndAlso (e.FormattedValue < 0 Or e.FormattedValue > 3) Then
                         .Rows(e.RowIndex).ErrorText = UiLocalizer.Resources.GetString("PromptDataGridViewMakingIndentStyleNum", UiLocalizer.UiCulture) + ChrW(13) + ChrW(10) + UiLocalizer.Resources.GetString("DataGridViewMakingToolTipText9", UiLocalizer.UiCulture)
