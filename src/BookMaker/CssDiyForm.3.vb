@@ -87,6 +87,7 @@ Partial Public Class CssDiyForm
         Dim i As Integer
         Dim tmpmsgfile As Boolean
         Dim myBitmap As Bitmap
+        Dim oldImage As System.Drawing.Image
         BookPages.ChooseCoverFile()
 
 
@@ -96,9 +97,13 @@ Partial Public Class CssDiyForm
         If tmpmsgfile Then
             PictureBoxCover.ImageLocation = BookPages.CoverImagePath
             PictureBoxCover.SizeMode = PictureBoxSizeMode.Zoom
-            myBitmap = New Bitmap(BookPages.CoverImagePath)
+            Using fileBitmap As New Bitmap(BookPages.CoverImagePath)
+                myBitmap = New Bitmap(fileBitmap)
+            End Using
             PictureBoxCover.ClientSize = New System.Drawing.Size(PictureBoxCover.Width, PictureBoxCover.Height) '设定显示控件的显示大小
+            oldImage = PictureBoxCover.Image
             PictureBoxCover.Image = myBitmap
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             ' InStrRev gives 0 when there is no "\", and "If i" then skips the assignment.
             ' Example: "C:\img\cover.jpg" gives i = 7 and the directory "C:\img".
             i = InStrRev(BookPages.CoverImagePath, "\")
