@@ -74,7 +74,9 @@ Partial Public Class CssDiyForm
         If Not ToolStripMenuItemWallpaper.Checked Then
             LabelBookName.ForeColor = Color.Black '书名字体颜色设置为黑色
             LabelAuthor.ForeColor = Color.Black '作者字体颜色设置为黑色
+            Dim imgOld As Image = TableLayoutPanelAddBook.BackgroundImage
             TableLayoutPanelAddBook.BackgroundImage = Nothing
+            If imgOld IsNot Nothing Then imgOld.Dispose()
         Else
             LabelBookName.ForeColor = Color.Yellow '书名字体颜色设置为黄色
             LabelAuthor.ForeColor = Color.White '作者字体颜色设置为白色
@@ -97,7 +99,9 @@ Partial Public Class CssDiyForm
                 End If
                 ' A Bitmap made from a file keeps that file open while the image is in use.
                 Dim bmpNew As Bitmap = New Bitmap(BookPages.Wallpaper)
+                Dim imgPrev As Image = TableLayoutPanelAddBook.BackgroundImage
                 TableLayoutPanelAddBook.BackgroundImage = bmpNew
+                If imgPrev IsNot Nothing Then imgPrev.Dispose()
                 ' InStrRev gives a 1-based position, or 0 when there is no backslash.
                 ' "C:\pics\a.jpg" gives 8, and the folder kept is "C:\pics". Without a backslash
                 ' the old folder stays.
