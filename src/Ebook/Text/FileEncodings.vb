@@ -30,10 +30,12 @@ Module FileEncodings
             Return System.Text.Encoding.UTF8
         ElseIf bs(0) = 254 And bs(1) = 255 Then
             Return System.Text.Encoding.BigEndianUnicode
+        ElseIf bs(0) = 255 And bs(1) = 254 AndAlso bs.Length >= 4 AndAlso bs(2) = 0 AndAlso bs(3) = 0 Then
+            Return System.Text.Encoding.UTF32
         ElseIf bs(0) = 255 And bs(1) = 254 Then
             Return System.Text.Encoding.Unicode
         ElseIf bs(0) = 0 And bs(1) = 0 And bs(2) = 254 And bs(3) = 255 Then
-            Return System.Text.Encoding.UTF32
+            Return New System.Text.UTF32Encoding(True, True)
         ElseIf bs(0) = 254 And bs(1) = 255 And bs(2) = 0 And bs(3) = 0 Then
             Return System.Text.Encoding.UTF32
         Else
@@ -76,7 +78,11 @@ err:
         End If
 
         Dim filebyte() As Byte = File.ReadAllBytes(TheFile)
-        Dim TXT As String = System.Text.Encoding.UTF8.GetString(filebyte)
+        Dim srcEnc As System.Text.Encoding = If(IsStrictUtf8(filebyte), System.Text.Encoding.UTF8, System.Text.Encoding.Default)
+        Dim TXT As String
+        Using sr As New StreamReader(New MemoryStream(filebyte), srcEnc, True)
+            TXT = sr.ReadToEnd()
+        End Using
         Dim utf8 As Object = CreateObject("ADODB.Stream")
 
         With utf8
@@ -96,7 +102,8 @@ x:
     End Sub
 
     ''' <summary>
-    ''' Reads with the system ANSI code page. StreamWriter(path) then writes UTF-8 without a BOM,
+    ''' Reads as UTF-8 when the bytes are valid UTF-8, else with the system ANSI code page.
+    ''' StreamWriter(path) then writes UTF-8 without a BOM,
     ''' replacing the file.
     ''' </summary>
     Public Sub ReencodeToUtf8(ByVal TheFile As String)
@@ -106,7 +113,7 @@ x:
         End If
         Dim s As String = ""
 
-        Using sr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(TheFile, System.Text.Encoding.Default)
+        Using sr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(TheFile, If(IsStrictUtf8(File.ReadAllBytes(TheFile)), System.Text.Encoding.UTF8, System.Text.Encoding.Default))
             s = sr.ReadToEnd()
         End Using
 
@@ -130,6 +137,10 @@ x:
             MsgBox(Localization.UiLocalizer.Resources.GetString("PromptFileNotFound") + Chr(13) + TheFile)
             Return Nothing
         End Try
+
+        If Array.Exists(fileBytes, Function(b) b >= &H80) AndAlso IsStrictUtf8(fileBytes) Then
+            Return System.Text.Encoding.UTF8
+        End If
 
         Dim asciidec As System.Text.Decoder = System.Text.Encoding.Default.GetDecoder
         ' An exception fallback makes invalid bytes throw instead of becoming '?', which is what
@@ -236,15 +247,15 @@ x:
     End Sub
 
     ''' <summary>
-    ''' The tzi argument is always overwritten, and pdt is treated as UTC. For example, 12:00
-    ''' becomes 20:00, since China Standard Time is UTC+8 with no daylight saving.
+    ''' The tzi argument is always overwritten, and pdt is read as Pacific time. For example, 12:00
+    ''' PST becomes 04:00 the next day, since China Standard Time is UTC+8 with no daylight saving.
     ''' </summary>
     Public Function ToChinaTime(ByVal pacificTime As String, ByVal tzi As String) As Date
         Dim pdt As DateTime = CDate("#" & pacificTime & "#")
 
         tzi = "China Standard Time"
         Dim tziestern As TimeZoneInfo = TimeZoneInfo.FindSystemTimeZoneById(tzi)
-        Dim utc As DateTime = TimeZoneInfo.ConvertTimeFromUtc(pdt, tziestern)
+        Dim utc As DateTime = TimeZoneInfo.ConvertTime(pdt, TimeZoneInfo.FindSystemTimeZoneById("Pacific Standard Time"), tziestern)
 
         Return utc
     End Function
@@ -312,6 +323,16 @@ x:
         sb.Append("\"c, backslashes * 2)
         sb.Append(""""c)
         Return sb.ToString()
+    End Function
+
+    Private Function IsStrictUtf8(ByVal bytes() As Byte) As Boolean
+        Try
+            Dim strictUtf8 As New System.Text.UTF8Encoding(False, True)
+            strictUtf8.GetCharCount(bytes)
+            Return True
+        Catch ex As System.Text.DecoderFallbackException
+            Return False
+        End Try
     End Function
 
     ''' <summary>
