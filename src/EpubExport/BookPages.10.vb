@@ -200,7 +200,7 @@ Partial Module BookPages
 
             d = WordApp.Documents
 
-            vfile = ChooseSourceFile()
+            vfile = sourcePath
             ' Type.Missing fills each optional parameter of Open, so Word applies its own defaults
             ' for them.
             WordDocument = d.Open( _
