@@ -22,10 +22,8 @@ Partial Module BookPages
                 Dim line As String = lines(i)
                 line = line.Trim
                 '行の中で、「：」があるか調べる？
-                Dim pos As Integer = InStrRev(line, "／")
-                If pos = 0 Then pos = InStrRev(line, "/")
-                If pos = 0 Then pos = InStrRev(line, "：")
-                If pos = 0 Then pos = InStrRev(line, ":")
+                Dim sep As Match = Regex.Match(line, "[／/：:]")
+                Dim pos As Integer = If(sep.Success, sep.Index + 1, 0)
                 If pos <> 0 Then
                     ' Uppercasing makes English labels match in any case ("isbn:" matches "ISBN").
                     ' Chinese labels are unchanged by it.
