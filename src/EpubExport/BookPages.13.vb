@@ -65,19 +65,19 @@ Partial Module BookPages
                     tailRange.InsertAfter("</h6>")
 
                 Case "标题 7"
-                    .Range.InsertBefore("<h7>")
+                    .Range.InsertBefore("<h6>")
                     tailRange = ActiveDocument.Range(.Range.Start, .Range.End - 1)
-                    tailRange.InsertAfter("</h7>")
+                    tailRange.InsertAfter("</h6>")
 
                 Case "标题 8"
-                    .Range.InsertBefore("<h8>")
+                    .Range.InsertBefore("<h6>")
                     tailRange = ActiveDocument.Range(.Range.Start, .Range.End - 1)
-                    tailRange.InsertAfter("</h8>")
+                    tailRange.InsertAfter("</h6>")
 
                 Case "标题 9"
-                    .Range.InsertBefore("<h9>")
+                    .Range.InsertBefore("<h6>")
                     tailRange = ActiveDocument.Range(.Range.Start, .Range.End - 1)
-                    tailRange.InsertAfter("</h9>")
+                    tailRange.InsertAfter("</h6>")
 
                 Case "副标题"
                     .Range.InsertBefore("<p class = ""h2sub"">")
