@@ -4,7 +4,7 @@ Partial Module BookPages
     ''' Wraps one paragraph in an HTML tag picked by its local style name. The tags go straight into
     ''' the document text, so running this twice on the same paragraph nests a second pair of tags.
     ''' </summary>
-    Public Sub WrapParagraphByStyle(ByVal paragraph As Paragraphs.IParagraph, ByVal chapterNumber As Integer, ByVal sectionNumber As Integer, ByVal imageNumber As Integer)
+    Public Sub WrapParagraphByStyle(ByVal paragraph As Paragraphs.IParagraph, ByRef chapterNumber As Integer, ByRef sectionNumber As Integer, ByRef imageNumber As Integer)
         ' NameLocal is the style name as shown in the Word interface, so these cases only match
         ' documents using the same Chinese style names. Any other name falls to Case Else and gets
         ' a plain <p>.
@@ -45,14 +45,14 @@ Partial Module BookPages
                 paragraph.Range.InsertBefore("<h6>")
                 ActiveDocument.Range(paragraph.Range.Start, paragraph.Range.End - 1).InsertAfter("</h6>")
             Case "标题 7"
-                paragraph.Range.InsertBefore("<h7>")
-                ActiveDocument.Range(paragraph.Range.Start, paragraph.Range.End - 1).InsertAfter("</h7>")
+                paragraph.Range.InsertBefore("<h6>")
+                ActiveDocument.Range(paragraph.Range.Start, paragraph.Range.End - 1).InsertAfter("</h6>")
             Case "标题 8"
-                paragraph.Range.InsertBefore("<h8>")
-                ActiveDocument.Range(paragraph.Range.Start, paragraph.Range.End - 1).InsertAfter("</h8>")
+                paragraph.Range.InsertBefore("<h6>")
+                ActiveDocument.Range(paragraph.Range.Start, paragraph.Range.End - 1).InsertAfter("</h6>")
             Case "标题 9"
-                paragraph.Range.InsertBefore("<h9>")
-                ActiveDocument.Range(paragraph.Range.Start, paragraph.Range.End - 1).InsertAfter("</h9>")
+                paragraph.Range.InsertBefore("<h6>")
+                ActiveDocument.Range(paragraph.Range.Start, paragraph.Range.End - 1).InsertAfter("</h6>")
             Case "副标题"
                 ' Subtitles stay a paragraph with a class, so they are never counted as a heading.
                 paragraph.Range.InsertBefore("<p class = ""h2sub"">")
