@@ -49,17 +49,17 @@ Partial Module BookPages
             rng = ActiveDocument.Range(para.Range.Start, para.Range.End - 1)
             rng.InsertAfter("</h6>")
         ElseIf styleName = "标题 7" Then
-            para.Range.InsertBefore("<h7>")
+            para.Range.InsertBefore("<h6>")
             rng = ActiveDocument.Range(para.Range.Start, para.Range.End - 1)
-            rng.InsertAfter("</h7>")
+            rng.InsertAfter("</h6>")
         ElseIf styleName = "标题 8" Then
-            para.Range.InsertBefore("<h8>")
+            para.Range.InsertBefore("<h6>")
             rng = ActiveDocument.Range(para.Range.Start, para.Range.End - 1)
-            rng.InsertAfter("</h8>")
+            rng.InsertAfter("</h6>")
         ElseIf styleName = "标题 9" Then
-            para.Range.InsertBefore("<h9>")
+            para.Range.InsertBefore("<h6>")
             rng = ActiveDocument.Range(para.Range.Start, para.Range.End - 1)
-            rng.InsertAfter("</h9>")
+            rng.InsertAfter("</h6>")
         ElseIf styleName = "副标题" Then
             para.Range.InsertBefore("<p class = ""h2sub"">")
             rng = ActiveDocument.Range(para.Range.Start, para.Range.End - 1)
@@ -172,7 +172,8 @@ Partial Module BookPages
         Dim fontSize As Single
         Dim refRange As IRange
         ' With no footnotes the loop does nothing, and only the visibility toggle takes effect.
-        For Each footnote As IReferenceRange In ActiveDocument.Footnotes
+        For i As Integer = ActiveDocument.Footnotes.Count To 1 Step -1
+            Dim footnote As IReferenceRange = ActiveDocument.Footnotes(i)
             With footnote
                 ' A separate range over the reference mark, so edits below work on a copy of the
                 ' span rather than the footnote's own Reference range.
@@ -186,12 +187,12 @@ Partial Module BookPages
                     ' Read before Paste so the body font size can be put back afterwards;
                     ' otherwise the pasted text keeps the footnote's smaller size.
                     fontSize = .Font.Size
-                    .Paste()
+                    ActiveDocument.Range(.End - 1, .End - 1).Paste()
                     ' A different typeface sets the inlined note apart from the surrounding body
                     ' text.
                     .Font.Name = "楷体"
                     .Font.Size = fontSize
-                    .Font.ColorIndex = CType(255, ProtectionType)
+                    .Font.ColorIndex = ProtectionType.wdRed
                 End With
             End With
         Next
