@@ -310,6 +310,8 @@ Partial Module BookPages
                 End If
                 If entry.Index <> TocEntries.Count Then
                     nextEntry = CType(TocEntries(entry.Index + 1), ManifestItem)
+                Else
+                    nextEntry = entry
                 End If
                 If entry.Size <= MaxDepth Then
                     Dim anchor As String
@@ -516,11 +518,15 @@ Partial Module BookPages
             End If
         Next
 
-        landmarkItems = landmarkItems + Indentation(baseIndent) _
+        If HasHowToRead Then
+            landmarkItems = landmarkItems + Indentation(baseIndent) _
             + "<li><a epub:type=""howtoread"" href=""howtoread.xhtml"">" + Localization.UiLocalizer.Resources.GetString("strHeadingHowtoread", Localization.UiLocalizer.UiCulture) + "</a></li>" + vbCrLf
+        End If
 
-        landmarkItems = landmarkItems + Indentation(baseIndent) _
+        If HasCopyrightPage Then
+            landmarkItems = landmarkItems + Indentation(baseIndent) _
             + "<li><a epub:type=""copyright-page"" href=""copyright.xhtml"">" + Localization.UiLocalizer.Resources.GetString("strHeadingCopyright", Localization.UiLocalizer.UiCulture) + "</a></li>" + vbCrLf
+        End If
 
         Dim landmarksNav As String = landmarksOpen + landmarkItems + Indentation(1) + "</ol>" & vbCrLf & "</nav>"
         Dim body As String = tocNav + landmarksNav
