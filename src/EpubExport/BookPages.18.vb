@@ -100,10 +100,11 @@ Partial Module BookPages
                 If Not objNavi.Index = 1 Then
                     objOlderNavi = TocEntries.Item(i - 1) '1つ上の項目を記録していく
                 End If
-                ' On the last entry objAfterNavi is not reassigned and keeps the value from the
-                ' earlier pass.
+                ' On the last entry objAfterNavi is the entry itself.
                 If Not objNavi.Index = TocEntries.Count Then
                     objAfterNavi = TocEntries.Item(objNavi.Index + 1)
+                Else
+                    objAfterNavi = objNavi
                 End If
 
                 '指定された目次の数まで採録する
