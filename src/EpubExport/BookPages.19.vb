@@ -23,7 +23,7 @@ Partial Module BookPages
         End If
         Dim xmlHeader As String = "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbCrLf & docType & vbCrLf & "<ncx xmlns=""http://www.daisy.org/z3986/2005/ncx/"" version=""2005-1"">" & vbCrLf
         Dim headPart As String = Indent & "<head>" & vbCrLf & Indent & Indent & "<meta name=""dtb:uid"" content=""urn:uuid:" & BookInfo.Description & """/>" & vbCrLf & Indent & Indent & "<meta name=""dtb:depth"" content=""" & MaxDepth & """/>" & vbCrLf & Indent & Indent & "<meta name=""dtb:totalPageCount"" content=""0""/>" & vbCrLf & Indent & Indent & "<meta name=""dtb:maxPageNumber"" content=""0""/>" & vbCrLf & Indent & "</head>" & vbCrLf
-        Dim docTitlePart As String = Indent & "<docTitle>" & vbCrLf & Indent & Indent & "<text>" & BookInfo.Title & "</text>" & vbCrLf & Indent & "</docTitle>" & vbCrLf
+        Dim docTitlePart As String = Indent & "<docTitle>" & vbCrLf & Indent & Indent & "<text>" & System.Security.SecurityElement.Escape(BookInfo.Title) & "</text>" & vbCrLf & Indent & "</docTitle>" & vbCrLf
         Dim navPoints As String = ""
         Dim navMapStart As String = Indent & "<navMap>" & vbCrLf
         Dim baseLevel As Integer = 2
