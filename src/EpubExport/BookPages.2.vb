@@ -423,11 +423,11 @@ Partial Module BookPages
                 t1 = "mobi"
         End Select
         t2 = My.Forms.CssDiyForm.tbPathSave.Text.Trim
-        ' The pattern matches the run after the last dot or path separator, so "C:\Books\a.epub"
-        ' becomes "C:\Books\a.mobi". A name with no dot, such as "C:\Books\name", has its whole
-        ' file name replaced and becomes "C:\Books\mobi". A path ending in a dot or separator is
+        ' The pattern matches the run after the last dot, so "C:\Books\a.epub"
+        ' becomes "C:\Books\a.mobi". A name with no dot, such as "C:\Books\name", is
+        ' left as it is. A path ending in a dot or separator is
         ' left as it is, and an empty box stays empty.
-        t2 = IIf(t2 = "", "", Regex.Replace(t2, "[^\.\\/:*?""<>|\r\n]+$", t1))
+        t2 = IIf(t2 = "", "", Regex.Replace(t2, "(?<=\.)[^\.\\/:*?""<>|\r\n]+$", t1))
         My.Forms.CssDiyForm.tbPathSave.Text = t2.Trim
     End Sub
 
