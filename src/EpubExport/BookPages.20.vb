@@ -306,8 +306,9 @@ Partial Module BookPages
                     For Each r As Object In System.Text.RegularExpressions.Regex.Matches(strToc, reStr)
                         reStr = MarkdownFormatter.EscapeRegex(CStr(r.Value))
 
-                        strTmp = "${start}${sub}${end}"
-                        strToc = System.Text.RegularExpressions.Regex.Replace(strToc, reStr, strTmp)
+                        Dim m As System.Text.RegularExpressions.Match = CType(r, System.Text.RegularExpressions.Match)
+                        strTmp = m.Groups("start").Value & m.Groups("sub").Value & m.Groups("end").Value
+                        strToc = System.Text.RegularExpressions.Regex.Replace(strToc, reStr, strTmp.Replace("$", "$$"))
 
                     Next
                 Next
