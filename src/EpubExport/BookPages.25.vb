@@ -127,6 +127,8 @@ Partial Module BookPages
             ' in.
             Dim bounds As New RectangleF(x, y, coverWidth - x, coverHeight - y)
             canvas.DrawString(text, textFont, textBrush, bounds)
+            textFont.Dispose()
+            textBrush.Dispose()
             Return textSize
         Catch ex As Exception
             MsgBox(Localization.UiLocalizer.Resources.GetString("PromptErrer") & vbCrLf & ex.Message)
@@ -258,6 +260,8 @@ Partial Module BookPages
         text = BookInfo.Publisher
         text = text + text + text + text + text + text + text + text + text + text + text
 
+        textFont.Dispose()
+        textBrush.Dispose()
         textFont = New Font("微软雅黑", 12, FontStyle.Bold)
         textBrush = New SolidBrush(Color.AliceBlue)
         bounds = New RectangleF(titleLeft, titleTop, width - titleLeft, height - titleTop)
@@ -381,10 +385,13 @@ Partial Module BookPages
         bounds = New RectangleF(marginLeft, footerTop + 20, width - marginLeft, height - footerTop)
         canvas.DrawString(text, textFont, textBrush, bounds)
 
-        ' This save is not wrapped, so a failure throws to the caller, unlike SaveCoverFromTable.
-        cover.Save(path, Imaging.ImageFormat.Jpeg)
-        canvas.Dispose()
-        cover.Dispose()
+        ' This save has no Catch, so a failure throws to the caller, unlike SaveCoverFromTable.
+        Try
+            cover.Save(path, Imaging.ImageFormat.Jpeg)
+        Finally
+            canvas.Dispose()
+            cover.Dispose()
+        End Try
         Return result
     End Function
 End Module
