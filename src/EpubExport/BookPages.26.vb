@@ -43,60 +43,64 @@ Public Function RenderCoverImage(ByVal title As String, ByVal savePath As String
     ' The repeated text wraps to fill the box at (229, 306). The title is drawn later into the
     ' same box, so it lands on top of this text.
     title = title & title & title & title & title & title & title & title & title & title & title
-    font = New Font("微软雅黑", 12.0!, FontStyle.Bold)
-    solidBrush = New SolidBrush(Color.AliceBlue)
+    font.Dispose() : font = New Font("微软雅黑", 12.0!, FontStyle.Bold)
+    solidBrush.Dispose() : solidBrush = New SolidBrush(Color.AliceBlue)
     Dim rect As New RectangleF(Xwidth1, Yheight1, picWidth - Xwidth1, picHeight - Yheight1)
     objGraphics.DrawString(title, font, solidBrush, rect)
 
     title = BookInfo.Title
-    font = New Font("方正兰亭特黑长_GBK", 38.2!, FontStyle.Regular, GraphicsUnit.Point)
-    solidBrush = New SolidBrush(Color.DarkMagenta)
+    font.Dispose() : font = New Font("方正兰亭特黑长_GBK", 38.2!, FontStyle.Regular, GraphicsUnit.Point)
+    solidBrush.Dispose() : solidBrush = New SolidBrush(Color.DarkMagenta)
     rect = New RectangleF(Xwidth1, Yheight1, picWidth - Xwidth1, picHeight - Yheight1)
     objGraphics.DrawString(title, font, solidBrush, rect)
 
     title = BookInfo.Language & "　著"
-    font = New Font("楷体", 16.0!, FontStyle.Bold)
-    solidBrush = New SolidBrush(Color.Tomato)
+    font.Dispose() : font = New Font("楷体", 16.0!, FontStyle.Bold)
+    solidBrush.Dispose() : solidBrush = New SolidBrush(Color.Tomato)
     ' Each following line moves down by a fixed 30 px from 306 + 120 = 426, giving 456, 486 and
     ' 516.
     rect = New RectangleF(Xwidth1, Yheight1 + 120, picWidth - Xwidth1, picHeight - Yheight1)
     objGraphics.DrawString(title, font, solidBrush, rect)
 
     title = BookInfo.Identifier & "　译"
-    font = New Font("楷体", 16.0!)
-    solidBrush = New SolidBrush(Color.Crimson)
+    font.Dispose() : font = New Font("楷体", 16.0!)
+    solidBrush.Dispose() : solidBrush = New SolidBrush(Color.Crimson)
     rect = New RectangleF(Xwidth1, Yheight1 + 120 + 30, picWidth - Xwidth1, picHeight - Yheight1)
     objGraphics.DrawString(title, font, solidBrush, rect)
 
     title = BookInfo.Subject
-    font = New Font("黑体", 16.0!)
-    solidBrush = New SolidBrush(Color.DarkOrchid)
+    font.Dispose() : font = New Font("黑体", 16.0!)
+    solidBrush.Dispose() : solidBrush = New SolidBrush(Color.DarkOrchid)
     rect = New RectangleF(Xwidth1, Yheight1 + 120 + 30 + 30, picWidth - Xwidth1, picHeight - Yheight1)
     objGraphics.DrawString(title, font, solidBrush, rect)
 
     title = BookInfo.Relation
-    font = New Font("宋体", 16.0!)
-    solidBrush = New SolidBrush(Color.BlueViolet)
+    font.Dispose() : font = New Font("宋体", 16.0!)
+    solidBrush.Dispose() : solidBrush = New SolidBrush(Color.BlueViolet)
     rect = New RectangleF(Xwidth1, Yheight1 + 120 + 30 + 30 + 30, picWidth - Xwidth1, picHeight - Yheight1)
     objGraphics.DrawString(title, font, solidBrush, rect)
 
     title = BookInfo.SeriesIndex & "　制作"
-    font = New Font("楷体", 10.5!)
-    solidBrush = New SolidBrush(Color.Turquoise)
+    font.Dispose() : font = New Font("楷体", 10.5!)
+    solidBrush.Dispose() : solidBrush = New SolidBrush(Color.Turquoise)
     rect = New RectangleF(Xwidth2, Yheight2, picWidth - Xwidth2, picHeight - Yheight2)
     objGraphics.DrawString(title, font, solidBrush, rect)
 
     title = "By " & GeneratorName & " " & GeneratorVersion & " " & BookInfo.Editor
-    font = New Font("arial", 10.5!)
-    solidBrush = New SolidBrush(Color.DarkGray)
+    font.Dispose() : font = New Font("arial", 10.5!)
+    solidBrush.Dispose() : solidBrush = New SolidBrush(Color.DarkGray)
     rect = New RectangleF(Xwidth2, Yheight2 + 20, picWidth - Xwidth2, picHeight - Yheight2)
     objGraphics.DrawString(title, font, solidBrush, rect)
 
     ' Save must come before the Graphics and Bitmap are disposed.
-    objBmp.Save(savePath, System.Drawing.Imaging.ImageFormat.Jpeg)
-
-    objGraphics.Dispose()
-    objBmp.Dispose()
+    Try
+        objBmp.Save(savePath, System.Drawing.Imaging.ImageFormat.Jpeg)
+    Finally
+        font.Dispose()
+        solidBrush.Dispose()
+        objGraphics.Dispose()
+        objBmp.Dispose()
+    End Try
     Return FirstImg
 End Function
 
