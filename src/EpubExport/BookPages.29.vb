@@ -100,7 +100,7 @@ Namespace EpubExport
                 If Not (Left(sTitle, 2) = "　　") Then sLine = "　　"
 
             ElseIf (objTEMP = IndentStyle.gIndent2NotAlign) Then
-                If Not (Left(sTitle, 2) = "    ") Then sLine = "&#160;&#160;&#160;&#160;"
+                If Not (Left(sTitle, 4) = "    ") Then sLine = "&#160;&#160;&#160;&#160;"
 
             End If
 
@@ -123,7 +123,7 @@ Namespace EpubExport
                     ' Setting ptext-indent to "0" makes GetParagraphIndent add spaces to the text.
                     BookTable.Rows(CurrentRowIndex)("ptext-indent") = "0"
                 Case IndentStyle.gIndent2NotAlign
-                    If Not (Left(sTitle, 2) = "    ") Then sLine = "&#160;&#160;&#160;&#160;"
+                    If Not (Left(sTitle, 4) = "    ") Then sLine = "&#160;&#160;&#160;&#160;"
                     BookTable.Rows(CurrentRowIndex)("ptext-indent") = "0"
 
             End Select
