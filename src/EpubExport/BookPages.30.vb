@@ -272,7 +272,7 @@ Partial Module BookPages
                 ' From each cut point, the search moves forward to the next line that starts with
                 ' one of these block tags. The marker then opens that line and never splits inside
                 ' a tag.
-                While Not (Left(lines(i), 2).ToLower = "<h".ToLower Or
+                While i < lines.Count AndAlso Not (Left(lines(i), 2).ToLower = "<h".ToLower Or
                     Left(lines(i), 2).ToLower = "<p".ToLower Or
                     Left(lines(i), 2).ToLower = "<t".ToLower Or
                     Left(lines(i), 2).ToLower = "<d".ToLower Or
@@ -281,6 +281,7 @@ Partial Module BookPages
                     Left(lines(i), 2).ToLower = "<o".ToLower)
                     i = i + 1
                 End While
+                If i >= lines.Count Then Exit For
                 lines(i) = s + lines(i)
                 brCount = brCount + 1
 
@@ -303,7 +304,7 @@ Partial Module BookPages
             fragment = System.Text.RegularExpressions.Regex.Replace(fragment, "^(<br />\r?\n)*", "")
             ' A skipped fragment does not advance k, so file numbers stay contiguous.
             If fragment = "" Then Continue For
-            If fragment = "&nbp;" Then Continue For
+            If fragment = "&nbsp;" Then Continue For
             ReDim Preserve sections(k)
             sections(k) = fragment
             Dim sectionLines() As String = Regex.Split(sections(k), "\r?\n")
@@ -322,7 +323,7 @@ Partial Module BookPages
             If k = 0 Or headTag = "" Then
                 headTag = "h" + cutTag.ToString
                 title = Regex.Replace(sectionLines(0), "<br />", " ")
-                title = Regex.Replace(sectionLines(0), "</?[^>]+>", "")
+                title = Regex.Replace(title, "</?[^>]+>", "")
             End If
             Dim Tag As New NavPoint
             Tag = CreateSection(k + 1, title, headTag)
