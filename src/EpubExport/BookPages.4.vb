@@ -89,7 +89,7 @@ Partial Module BookPages
         Try
             Dim fc As String() = Split(cData, ",")
             Dim fName As String = fc(0)
-            Dim fSize As Integer = fc(1)
+            Dim fSize As Single = fc(1)
             Dim fStyle As Integer = fc(2)
             Dim fUnit As Integer = fc(3)
             Dim fcolor As Color = Color.FromArgb(Val("&H" & fc(4)))
@@ -251,8 +251,8 @@ Partial Module BookPages
             Dim fColor As String = Hex(newFcolor.ToArgb).ToString
             ' The position is stored in cover units, divided by PreviewScale and kept to two
             ' decimals, so PositionCoverLabels can scale it again.
-            Dim oldX As String = FormatNumber(n1.Location.X / PreviewScale, 2)
-            Dim oldY As String = FormatNumber(n1.Location.Y / PreviewScale, 2)
+            Dim oldX As String = FormatNumber(n1.Location.X / PreviewScale, 2, , , TriState.False)
+            Dim oldY As String = FormatNumber(n1.Location.Y / PreviewScale, 2, , , TriState.False)
 
             ' The field order must match what ApplyLabelStyle and PositionCoverLabels read.
             newText = fName & "," & fSize & "," & fStyle & "," & fUnit & "," & fColor & "," & oldX & "," & oldY
