@@ -136,7 +136,7 @@ Partial Module BookPages
         End If
 
         Dim i As Integer
-        For i = 0 To patterns.Length
+        For i = 0 To patterns.Length - 1
             If Regex.IsMatch(content, patterns(i)) Then
                 content = Regex.Replace(content, patterns(i), replacements(i), RegexOptions.IgnoreCase)
             End If
@@ -274,7 +274,7 @@ Partial Module BookPages
                     & vbTab & "background-repeat: no-repeat;" & "${end}")
             End If
             If .Item("backcoverbackground-image") <> "" Then
-                BackupFile(.Item("backcover-image").ToString.Trim())
+                BackupFile(.Item("backcoverbackground-image").ToString.Trim())
                 ' The leading .* lets backcover sit anywhere on the line, as in "div.backcover",
                 ' and keeps that prefix in pre.
                 patterns.Add("(?m)^(?<pre>.*\bbackcover\b\s*\{(?<all>[^\}]*))(?<end>\})")
