@@ -196,7 +196,7 @@ Partial Module BookPages
             ' inserted as it stands. Today.ToString("D") uses the long date pattern of the current
             ' culture, so the same book exported on machines with different regional settings gets
             ' a differently worded date line. No time of day is included.
-            Dim mjx As String = "/*样式名称：自定义*/" & vbCrLf & "/*样式作者：" & DefaultCreator & vbCrLf & "/*样式说明：字体定义调用部分继承阿明字体样式*/" & vbCrLf & "/*样式日期：" & Today.ToString("D") & "*/" & vbCrLf & vbCrLf
+            Dim mjx As String = "/*样式名称：自定义*/" & vbCrLf & "/*样式作者：" & DefaultCreator & "*/" & vbCrLf & "/*样式说明：字体定义调用部分继承阿明字体样式*/" & vbCrLf & "/*样式日期：" & Today.ToString("D") & "*/" & vbCrLf & vbCrLf
             ' The font definitions come from a fixed file name under DataFolder. A backslash is
             ' added here, so DataFolder is expected to have no trailing separator.
             Dim fjx As String = DataFolder & "\fonts.css"
