@@ -16,7 +16,7 @@ Partial Module DocumentExporter
         t0 = Left(p1.Range.Text, p1.Range.Text.Length - 1)
         ' An id is attached only when the paragraph's outline level equals the current entry's
         ' level and that level is from 3 to MaxDepth. Levels 1 and 2 never get an id, and only the
-        ' h3 to h9 tags below use h_id.
+        ' h3 to h6 tags below use h_id.
         Dim t_h As Boolean = p1.OutlineLevel = BookPages.CurrentEntry.Size AndAlso (BookPages.CurrentEntry.Size > 2 And BookPages.CurrentEntry.Size <= BookPages.MaxDepth)
         Dim h_id As String
         If t_h Then
@@ -45,14 +45,14 @@ Partial Module DocumentExporter
             Select Case n_NameLocal
 
                 Case "标题7", "標題7", "Heading7".ToUpper, "Überschrift7".ToUpper, "Título7".ToUpper
-                    t1 = "<h7" & h_id & ">"
-                    t2 = "</h7>"
+                    t1 = "<h6" & h_id & ">"
+                    t2 = "</h6>"
                 Case "标题8", "標題8", "Heading8".ToUpper, "Überschrift8".ToUpper, "Título8".ToUpper
-                    t1 = "<h8" & h_id & ">"
-                    t2 = "</h8>"
+                    t1 = "<h6" & h_id & ">"
+                    t2 = "</h6>"
                 Case "标题9", "標題9", "Heading9".ToUpper, "Überschrift9".ToUpper, "Título9".ToUpper
-                    t1 = "<h9" & h_id & ">"
-                    t2 = "</h9>"
+                    t1 = "<h6" & h_id & ">"
+                    t2 = "</h6>"
 
                 Case "作者", "讲话者／作者", "講話者／作者", "Author".ToUpper, "author"
                     t1 = "<p class = ""author"">"
@@ -112,7 +112,7 @@ Partial Module DocumentExporter
                     t2 = "</p>"
 
 
-                Case "前言标题", "前言標題", "PrefaceHeading".ToUpper, "VorwortÜberschrift".ToUpper, "RubroPrefacio".ToUpper, "后记标题", "後記標題", "PostscriptHeading".ToUpper, "PostscriptÜberschrift".ToUpper, "RubroPostScript".ToUpper, "TOC标题", "TOC標題", "TOCHeading".ToUpper, "TOCÜberschrift".ToUpper, "RubroTOC".ToUpper, "简介标题", "簡介標題", "BriefHeading".ToUpper, "KurzeÜberschrift".ToUpper, "BreveRubro".ToUpper, "说明标题", "說明標題", "BriefHeading".ToUpper, "KurzeÜberschrift".ToUpper, "BreveRubro".ToUpper, "老牛读书　快乐生活", "老牛读书快乐生活", "老牛讀書　快樂生活", "老牛讀書快樂生活", "版权信息", "版權資訊", "CopyrightHeading".ToUpper, "CopyrightÜberschrift".ToUpper, "DerechosdeAuto Rubro".ToUpper
+                Case "前言标题", "前言標題", "PrefaceHeading".ToUpper, "VorwortÜberschrift".ToUpper, "RubroPrefacio".ToUpper, "后记标题", "後記標題", "PostscriptHeading".ToUpper, "PostscriptÜberschrift".ToUpper, "RubroPostScript".ToUpper, "TOC标题", "TOC標題", "TOCHeading".ToUpper, "TOCÜberschrift".ToUpper, "RubroTOC".ToUpper, "简介标题", "簡介標題", "BriefHeading".ToUpper, "KurzeÜberschrift".ToUpper, "BreveRubro".ToUpper, "说明标题", "說明標題", "BriefHeading".ToUpper, "KurzeÜberschrift".ToUpper, "BreveRubro".ToUpper, "老牛读书　快乐生活", "老牛读书快乐生活", "老牛讀書　快樂生活", "老牛讀書快樂生活", "版权信息", "版權資訊", "CopyrightHeading".ToUpper, "CopyrightÜberschrift".ToUpper, "DerechosdeAutoRubro".ToUpper
                     ' This is the same CutDepth heading but without hidden, so these titles are
                     ' shown.
                     t1 = "<h" & BookPages.CutDepth & ">"
@@ -225,7 +225,7 @@ Partial Module DocumentExporter
 
                 ' An image paragraph opens a div that a following caption paragraph may close.
                 ' ImageDivOpen carries that open state from one call to the next.
-                Case "图片", "图片_作者", "图片_左浮", "图片_右浮", "圖片", "圖片_作者", "圖片_左浮", "圖片_右浮", "image".ToUpper, "image_left".ToUpper, "image_right".ToUpper, "Bild".ToUpper, "Bild_Autor".ToUpper, "Bild_Linke".ToUpper, "Bild_Rechts".ToUpper, "Imagen".ToUpper, "Imagen_Autor".ToUpper, "Imagen_Izquierda".ToUpper, "Imagen_Derecho".ToUpper
+                Case "图片", "图片_作者", "图片_左浮", "图片_右浮", "圖片", "圖片_作者", "圖片_左浮", "圖片_右浮", "image".ToUpper, "image_author".ToUpper, "image_left".ToUpper, "image_right".ToUpper, "Bild".ToUpper, "Bild_Autor".ToUpper, "Bild_Linke".ToUpper, "Bild_Rechts".ToUpper, "Imagen".ToUpper, "Imagen_Autor".ToUpper, "Imagen_Izquierda".ToUpper, "Imagen_Derecho".ToUpper
 
 
                     BookPages.ImageDivOpen = True
@@ -255,33 +255,35 @@ Partial Module DocumentExporter
                         End If
 
                     End If
-                    ' In effect, when the next paragraph is itself an image style, the class
-                    ' becomes DivImageFloatNo and any float class chosen above is replaced. The
-                    ' Chinese names are compared exactly, and the later checks compare upper-cased
-                    ' names.
-                    If p1.Next.Style.NameLocal = "图片" Or p1.Next.Style.NameLocal = "图片_左浮" Or p1.Next.Style.NameLocal = "图片_右浮" Or p1.Next.Style.NameLocal = "图片说明" And Len(p1.Next.Range.Text) < 100 And p1.Next.Style.NameLocal = "图片" Or p1.Next.Style.NameLocal = "图片_左浮" Or p1.Next.Style.NameLocal = "图片_右浮" Then
-                        m_image = "DivImageFloatNo"
-                    End If
-                    If p1.Next.Style.NameLocal = "圖片" Or p1.Next.Style.NameLocal = "圖片_左浮" Or p1.Next.Style.NameLocal = "圖片_右浮" Or p1.Next.Style.NameLocal = "圖片說明" And Len(p1.Next.Range.Text) < 100 And p1.Next.Style.NameLocal = "圖片" Or p1.Next.Style.NameLocal = "圖片_左浮" Or p1.Next.Style.NameLocal = "圖片_右浮" Then
-                        m_image = "DivImageFloatNo"
-                    End If
-                    If p1.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagenote".ToUpper And Len(p1.Next.Range.Text) < 100 And p1.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper Then
-                        m_image = "DivImageFloatNo"
-                    End If
-                    If p1.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Caption".ToUpper And Len(p1.Next.Range.Text) < 100 And p1.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper Then
-                        m_image = "DivImageFloatNo"
-                    End If
-                    If p1.Next.Style.NameLocal.ToUpper = "Bild".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Linke".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Rechts".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagenote".ToUpper And Len(p1.Next.Range.Text) < 100 And p1.Next.Style.NameLocal.ToUpper = "Bild".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Linke".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Rechts".ToUpper Then
-                        m_image = "DivImageFloatNo"
-                    End If
-                    If p1.Next.Style.NameLocal.ToUpper = "Bild".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Linke".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Rechts".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Caption".ToUpper And Len(p1.Next.Range.Text) < 100 And p1.Next.Style.NameLocal.ToUpper = "Bild".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Linke".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Rechts".ToUpper Then
-                        m_image = "DivImageFloatNo"
-                    End If
-                    If p1.Next.Style.NameLocal.ToUpper = "Imagen".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Izquierda".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Derecho".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagenote".ToUpper And Len(p1.Next.Range.Text) < 100 And p1.Next.Style.NameLocal.ToUpper = "Imagen".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Izquierda".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Derecho".ToUpper Then
-                        m_image = "DivImageFloatNo"
-                    End If
-                    If p1.Next.Style.NameLocal.ToUpper = "Imagen".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Izquierda".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Derecho".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Caption".ToUpper And Len(p1.Next.Range.Text) < 100 And p1.Next.Style.NameLocal.ToUpper = "Imagen".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Izquierda".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Derecho".ToUpper Then
-                        m_image = "DivImageFloatNo"
+                    ' When the next paragraph is itself an image style, or a caption under 100
+                    ' characters followed by one, the class becomes DivImageFloatNo and any float
+                    ' class chosen above is replaced. The Chinese names are compared exactly, and
+                    ' the later checks compare upper-cased names.
+                    If p1.Next IsNot Nothing Then
+                        If p1.Next.Style.NameLocal = "图片" Or p1.Next.Style.NameLocal = "图片_左浮" Or p1.Next.Style.NameLocal = "图片_右浮" Or p1.Next.Style.NameLocal = "图片说明" And Len(p1.Next.Range.Text) < 100 AndAlso p1.Next.Next IsNot Nothing AndAlso (p1.Next.Next.Style.NameLocal = "图片" Or p1.Next.Next.Style.NameLocal = "图片_左浮" Or p1.Next.Next.Style.NameLocal = "图片_右浮") Then
+                            m_image = "DivImageFloatNo"
+                        End If
+                        If p1.Next.Style.NameLocal = "圖片" Or p1.Next.Style.NameLocal = "圖片_左浮" Or p1.Next.Style.NameLocal = "圖片_右浮" Or p1.Next.Style.NameLocal = "圖片說明" And Len(p1.Next.Range.Text) < 100 AndAlso p1.Next.Next IsNot Nothing AndAlso (p1.Next.Next.Style.NameLocal = "圖片" Or p1.Next.Next.Style.NameLocal = "圖片_左浮" Or p1.Next.Next.Style.NameLocal = "圖片_右浮") Then
+                            m_image = "DivImageFloatNo"
+                        End If
+                        If p1.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagenote".ToUpper And Len(p1.Next.Range.Text) < 100 AndAlso p1.Next.Next IsNot Nothing AndAlso (p1.Next.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper) Then
+                            m_image = "DivImageFloatNo"
+                        End If
+                        If p1.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Caption".ToUpper And Len(p1.Next.Range.Text) < 100 AndAlso p1.Next.Next IsNot Nothing AndAlso (p1.Next.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper) Then
+                            m_image = "DivImageFloatNo"
+                        End If
+                        If p1.Next.Style.NameLocal.ToUpper = "Bild".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Linke".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Rechts".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagenote".ToUpper And Len(p1.Next.Range.Text) < 100 AndAlso p1.Next.Next IsNot Nothing AndAlso (p1.Next.Next.Style.NameLocal.ToUpper = "Bild".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Bild_Linke".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Bild_Rechts".ToUpper) Then
+                            m_image = "DivImageFloatNo"
+                        End If
+                        If p1.Next.Style.NameLocal.ToUpper = "Bild".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Linke".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Bild_Rechts".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Caption".ToUpper And Len(p1.Next.Range.Text) < 100 AndAlso p1.Next.Next IsNot Nothing AndAlso (p1.Next.Next.Style.NameLocal.ToUpper = "Bild".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Bild_Linke".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Bild_Rechts".ToUpper) Then
+                            m_image = "DivImageFloatNo"
+                        End If
+                        If p1.Next.Style.NameLocal.ToUpper = "Imagen".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Izquierda".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Derecho".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagenote".ToUpper And Len(p1.Next.Range.Text) < 100 AndAlso p1.Next.Next IsNot Nothing AndAlso (p1.Next.Next.Style.NameLocal.ToUpper = "Imagen".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Imagen_Izquierda".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Imagen_Derecho".ToUpper) Then
+                            m_image = "DivImageFloatNo"
+                        End If
+                        If p1.Next.Style.NameLocal.ToUpper = "Imagen".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Izquierda".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Imagen_Derecho".ToUpper Or p1.Next.Style.NameLocal.ToUpper = "Caption".ToUpper And Len(p1.Next.Range.Text) < 100 AndAlso p1.Next.Next IsNot Nothing AndAlso (p1.Next.Next.Style.NameLocal.ToUpper = "Imagen".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Imagen_Izquierda".ToUpper Or p1.Next.Next.Style.NameLocal.ToUpper = "Imagen_Derecho".ToUpper) Then
+                            m_image = "DivImageFloatNo"
+                        End If
                     End If
 
                     ' The line break after the opening div keeps the image markup on its own line
@@ -290,14 +292,18 @@ Partial Module DocumentExporter
                     t2 = vbCrLf & "</div>"
                     ' When the next paragraph is one of these caption styles, the div is left open
                     ' here. The caption's own case then writes the closing div.
-                    If p1.Next.Style.NameLocal = "图片说明" Then t2 = ""
-                    If p1.Next.Style.NameLocal = "圖片說明" Then t2 = ""
+                    If p1.Next IsNot Nothing Then
+                        If p1.Next.Style.NameLocal = "图片说明" Then t2 = ""
+                        If p1.Next.Style.NameLocal = "圖片說明" Then t2 = ""
 
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Imagenote".ToUpper Then t2 = ""
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Caption".ToUpper Then t2 = ""
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Bildnote".ToUpper Then t2 = ""
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Imagennota".ToUpper Then t2 = ""
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Capitán".ToUpper Then t2 = ""
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Imagenote".ToUpper Then t2 = ""
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Caption".ToUpper Then t2 = ""
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Bildnote".ToUpper Then t2 = ""
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Beschriftung".ToUpper Then t2 = ""
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Imagennota".ToUpper Then t2 = ""
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Capitán".ToUpper Then t2 = ""
+                    End If
+                    If t2 <> "" Then BookPages.ImageDivOpen = False
 
                 ' The caption's class depends on the style of the previous paragraph.
                 Case "图片说明", "圖片說明", "Imagenote".ToUpper, "Caption".ToUpper, "Bildnote".ToUpper, "Beschriftung".ToUpper, "Imagennota".ToUpper, "Capitán".ToUpper
@@ -328,21 +334,24 @@ Partial Module DocumentExporter
                     ' later caption on its own does not write a second closing div.
                     If BookPages.ImageDivOpen = True Then
                         t2 = "</p>" & vbCrLf & "</div>"
-                        BookPages.ImageDivOpen = False
                     Else
                         t2 = "</p>"
                     End If
 
                     ' A following caption style overrides the closing div set above and leaves
                     ' only the closing p.
-                    If p1.Next.Style.NameLocal = "图片说明" Then t2 = "</p>"
-                    If p1.Next.Style.NameLocal = "圖片說明" Then t2 = "</p>"
+                    If p1.Next IsNot Nothing Then
+                        If p1.Next.Style.NameLocal = "图片说明" Then t2 = "</p>"
+                        If p1.Next.Style.NameLocal = "圖片說明" Then t2 = "</p>"
 
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Imagenote".ToUpper Then t2 = "</p>"
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Caption".ToUpper Then t2 = "</p>"
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Bildnote".ToUpper Then t2 = "</p>"
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Imagennota".ToUpper Then t2 = "</p>"
-                    If p1.Next.Style.NameLocal.ToString.ToUpper = "Capitán".ToUpper Then t2 = "</p>"
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Imagenote".ToUpper Then t2 = "</p>"
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Caption".ToUpper Then t2 = "</p>"
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Bildnote".ToUpper Then t2 = "</p>"
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Beschriftung".ToUpper Then t2 = "</p>"
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Imagennota".ToUpper Then t2 = "</p>"
+                        If p1.Next.Style.NameLocal.ToString.ToUpper = "Capitán".ToUpper Then t2 = "</p>"
+                    End If
+                    If t2 <> "</p>" Then BookPages.ImageDivOpen = False
 
                 Case "前言正文", "Preface".ToUpper, "Vorwort".ToUpper, "prefacio".ToUpper
                     t1 = "<p class = ""preface"">" & BookPages.BuildIndent(p1.Range.Text)
