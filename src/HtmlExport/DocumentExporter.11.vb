@@ -42,14 +42,14 @@ Partial Module DocumentExporter
             ' Style names are upper-cased before matching, so English labels are written with
             ' .ToUpper. Chinese labels are unaffected by the case change.
             Select Case para.Style.NameLocal.ToString.ToUpper
-                ' h7 to h9 are emitted only at Full level. Lower levels give these styles no tag
-                ' here, so they become plain paragraphs.
+                ' Headings 7 to 9 are tagged h6 only at Full level. Lower levels give these styles no
+                ' tag here, so they become plain paragraphs.
                 Case "标题 7", "標題 7", "Heading 7".ToUpper
-                    openTag = "<h7" & idAttr & ">" : closeTag = "</h7>"
+                    openTag = "<h6" & idAttr & ">" : closeTag = "</h6>"
                 Case "标题 8", "標題 8", "Heading 8".ToUpper
-                    openTag = "<h8" & idAttr & ">" : closeTag = "</h8>"
+                    openTag = "<h6" & idAttr & ">" : closeTag = "</h6>"
                 Case "标题 9", "標題 9", "Heading 9".ToUpper
-                    openTag = "<h9" & idAttr & ">" : closeTag = "</h9>"
+                    openTag = "<h6" & idAttr & ">" : closeTag = "</h6>"
                 Case "作者", "讲话者／作者", "講話者／作者", "Author".ToUpper, "author"
                     openTag = "<p class = ""author"">" : closeTag = "</p>"
                 Case "标题2作者", "标题 2作者", "標題2作者", "標題 2作者", "H2author".ToUpper
@@ -139,7 +139,7 @@ Partial Module DocumentExporter
                 Case "注释标题", "注釋標題", "Annotationtitle".ToUpper
                     openTag = "<p class = ""annotationtitle"">" : closeTag = "</p>"
                 Case "图片", "图片_作者", "图片_左浮", "图片_右浮", "圖片", "圖片_作者", "圖片_左浮", "圖片_右浮", "image".ToUpper, "image_left".ToUpper, _
-                     "image_right".ToUpper
+                     "image_right".ToUpper, "image_author".ToUpper
                     ' This flag tells a following caption paragraph that it must close this div.
                     BookPages.ImageDivOpen = True
                     divClass = ""
@@ -165,24 +165,27 @@ Partial Module DocumentExporter
                     ' The three checks cover simplified, traditional and English style names. Only
                     ' the English one is case-insensitive. A following image paragraph always
                     ' turns off floating for this one.
-                    If para.Next.Style.NameLocal = "图片" Or para.Next.Style.NameLocal = "图片_左浮" Or para.Next.Style.NameLocal = "图片_右浮" _
-                    Or (para.Next.Style.NameLocal = "图片说明" And Len(para.Next.Range.Text) < 100 And para.Next.Style.NameLocal = "图片" Or para.Next.Style.NameLocal = "图片_左浮" Or para.Next.Style.NameLocal = "图片_右浮") Then
-                        divClass = "DivImageFloatNo"
-                    End If
-                    If para.Next.Style.NameLocal = "圖片" Or para.Next.Style.NameLocal = "圖片_左浮" Or para.Next.Style.NameLocal = "圖片_右浮" _
-                    Or (para.Next.Style.NameLocal = "圖片說明" And Len(para.Next.Range.Text) < 100 And para.Next.Style.NameLocal = "圖片" Or para.Next.Style.NameLocal = "圖片_左浮" Or para.Next.Style.NameLocal = "圖片_右浮") Then
-                        divClass = "DivImageFloatNo"
-                    End If
-                    If para.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or para.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or para.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper _
-                    Or (para.Next.Style.NameLocal.ToUpper = "Imagenote".ToUpper And Len(para.Next.Range.Text) < 100 And para.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or para.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or para.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper) Then
-                        divClass = "DivImageFloatNo"
+                    If para.Next IsNot Nothing Then
+                        If para.Next.Style.NameLocal = "图片" Or para.Next.Style.NameLocal = "图片_左浮" Or para.Next.Style.NameLocal = "图片_右浮" _
+                        Or (para.Next.Style.NameLocal = "图片说明" And Len(para.Next.Range.Text) < 100 AndAlso para.Next.Next IsNot Nothing AndAlso (para.Next.Next.Style.NameLocal = "图片" Or para.Next.Next.Style.NameLocal = "图片_左浮" Or para.Next.Next.Style.NameLocal = "图片_右浮")) Then
+                            divClass = "DivImageFloatNo"
+                        End If
+                        If para.Next.Style.NameLocal = "圖片" Or para.Next.Style.NameLocal = "圖片_左浮" Or para.Next.Style.NameLocal = "圖片_右浮" _
+                        Or (para.Next.Style.NameLocal = "圖片說明" And Len(para.Next.Range.Text) < 100 AndAlso para.Next.Next IsNot Nothing AndAlso (para.Next.Next.Style.NameLocal = "圖片" Or para.Next.Next.Style.NameLocal = "圖片_左浮" Or para.Next.Next.Style.NameLocal = "圖片_右浮")) Then
+                            divClass = "DivImageFloatNo"
+                        End If
+                        If para.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or para.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or para.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper _
+                        Or (para.Next.Style.NameLocal.ToUpper = "Imagenote".ToUpper And Len(para.Next.Range.Text) < 100 AndAlso para.Next.Next IsNot Nothing AndAlso (para.Next.Next.Style.NameLocal.ToUpper = "Image".ToUpper Or para.Next.Next.Style.NameLocal.ToUpper = "Image_left".ToUpper Or para.Next.Next.Style.NameLocal.ToUpper = "Image_right".ToUpper)) Then
+                            divClass = "DivImageFloatNo"
+                        End If
                     End If
                     ' The wrapper div is opened here. When a caption follows, closeTag is emptied
                     ' so the caption can close the div after its own text.
                     openTag = "<div class = """ & divClass & """>" & vbCrLf : closeTag = vbCrLf & "</div>"
-                    If para.Next.Style.NameLocal = "图片说明" Then closeTag = ""
-                    If para.Next.Style.NameLocal = "圖片說明" Then closeTag = ""
-                    If para.Next.Style.NameLocal.ToString.ToUpper = "Imagenote".ToUpper Then closeTag = ""
+                    If para.Next IsNot Nothing AndAlso para.Next.Style.NameLocal = "图片说明" Then closeTag = ""
+                    If para.Next IsNot Nothing AndAlso para.Next.Style.NameLocal = "圖片說明" Then closeTag = ""
+                    If para.Next IsNot Nothing AndAlso para.Next.Style.NameLocal.ToString.ToUpper = "Imagenote".ToUpper Then closeTag = ""
+                    If closeTag <> "" Then BookPages.ImageDivOpen = False
                 Case "图片说明", "圖片說明", "Imagenote".ToUpper
                     noteClass = ""
                     BookPages.ImageNoteStyle = IIf(BookPages.BookTable.Rows(BookPages.CurrentRowIndex)("ImageNoteStyle") = "", BookPages.ReadConfigValue("Options", "ImageNoteStyle", Nothing), BookPages.BookTable.Rows(BookPages.CurrentRowIndex)("ImageNoteStyle"))
@@ -203,17 +206,17 @@ Partial Module DocumentExporter
                             noteClass = "imagenote"
                     End Select
                     openTag = "<p class = """ & noteClass & """>" & BookPages.BuildIndent(para.Range.Text)
-                    ' Only the first caption after an image closes the div. Clearing the flag
+                    ' Only the last caption in a run after an image closes the div. Clearing the flag
                     ' stops later captions from emitting a second </div>.
                     If BookPages.ImageDivOpen Then
                         closeTag = "</p>" & vbCrLf & "</div>"
-                        BookPages.ImageDivOpen = False
+                        If para.Next Is Nothing OrElse (para.Next.Style.NameLocal <> "图片说明" AndAlso para.Next.Style.NameLocal <> "圖片說明" AndAlso para.Next.Style.NameLocal.ToString.ToUpper <> "Imagenote".ToUpper) Then BookPages.ImageDivOpen = False
                     Else
                         closeTag = "</p>"
                     End If
-                    If para.Next.Style.NameLocal = "图片说明" Then closeTag = "</p>"
-                    If para.Next.Style.NameLocal = "圖片說明" Then closeTag = "</p>"
-                    If para.Next.Style.NameLocal.ToString.ToUpper = "Imagenote".ToUpper Then closeTag = "</p>"
+                    If para.Next IsNot Nothing AndAlso para.Next.Style.NameLocal = "图片说明" Then closeTag = "</p>"
+                    If para.Next IsNot Nothing AndAlso para.Next.Style.NameLocal = "圖片說明" Then closeTag = "</p>"
+                    If para.Next IsNot Nothing AndAlso para.Next.Style.NameLocal.ToString.ToUpper = "Imagenote".ToUpper Then closeTag = "</p>"
                 Case "前言正文", "Preface".ToUpper
                     openTag = "<p class = ""preface"">" & BookPages.BuildIndent(para.Range.Text) : closeTag = "</p>"
                 Case "后记正文", "後記正文", "Postscript".ToUpper
