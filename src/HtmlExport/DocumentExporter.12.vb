@@ -52,7 +52,8 @@ Namespace HtmlExport
                 If Left(範囲.Text, 1) = " " Or Left(範囲.Text, 1) = "　" Then
                     範囲 = 文書.Range(範囲.Start + 1, 範囲.End)
                 Else
-                    Exit Sub
+                    If i = 0 Then Exit Sub
+                    Exit For
                 End If
             Next
 
