@@ -10,8 +10,8 @@ Partial Module DocumentExporter
     ''' text, so the document itself is changed.
     ''' </summary>
     Public Sub WrapStyledParagraph(ByVal obj_Style_Range As IParagraph)
-        ' Any failing call is skipped, and execution goes on with the next statement. This
-        ' includes looking up Next or Next.Next past the last paragraph of the document. Such an
+        ' Any failing call is skipped, and execution goes on with the next statement. Next and
+        ' Next.Next are checked against the end of the document before they are read. Such an
         ' error does not stop the tags from being inserted at the end.
         On Error Resume Next
         Dim str_Outline_Custom_ID$
@@ -201,28 +201,33 @@ Partial Module DocumentExporter
                         ' picture. The three checks each cover one script, and each only sets the
                         ' class, so any match wins. Only the plain picture style name is tested
                         ' here, not the author or float variants.
-                        If (obj_Style_Range.Next.Style.NameLocal = "图片" _
-                            Or (obj_Style_Range.Next.Style.NameLocal = "图片说明" And Len(obj_Style_Range.Next.Range.Text) < 100 _
-                            And obj_Style_Range.Next.Next.Style.NameLocal = "图片")) Then
-                            str_Class_Name = "DivImageFloatNo"
-                        End If
-                        If (obj_Style_Range.Next.Style.NameLocal = "圖片" _
-                            Or (obj_Style_Range.Next.Style.NameLocal = "圖片說明" And Len(obj_Style_Range.Next.Range.Text) < 100 _
-                            And obj_Style_Range.Next.Next.Style.NameLocal = "圖片")) Then
-                            str_Class_Name = "DivImageFloatNo"
-                        End If
-                        If (obj_Style_Range.Next.Style.NameLocal = "Image" _
-                        Or (obj_Style_Range.Next.Style.NameLocal = "Imagenote" And Len(obj_Style_Range.Next.Range.Text) < 100 _
-                        And obj_Style_Range.Next.Next.Style.NameLocal = "Image")) Then
-                            str_Class_Name = "DivImageFloatNo"
+                        If obj_Style_Range.Next IsNot Nothing Then
+                            If (obj_Style_Range.Next.Style.NameLocal = "图片" _
+                                Or (obj_Style_Range.Next.Style.NameLocal = "图片说明" And Len(obj_Style_Range.Next.Range.Text) < 100 _
+                                AndAlso obj_Style_Range.Next.Next IsNot Nothing AndAlso obj_Style_Range.Next.Next.Style.NameLocal = "图片")) Then
+                                str_Class_Name = "DivImageFloatNo"
+                            End If
+                            If (obj_Style_Range.Next.Style.NameLocal = "圖片" _
+                                Or (obj_Style_Range.Next.Style.NameLocal = "圖片說明" And Len(obj_Style_Range.Next.Range.Text) < 100 _
+                                AndAlso obj_Style_Range.Next.Next IsNot Nothing AndAlso obj_Style_Range.Next.Next.Style.NameLocal = "圖片")) Then
+                                str_Class_Name = "DivImageFloatNo"
+                            End If
+                            If (obj_Style_Range.Next.Style.NameLocal = "Image" _
+                            Or (obj_Style_Range.Next.Style.NameLocal = "Imagenote" And Len(obj_Style_Range.Next.Range.Text) < 100 _
+                            AndAlso obj_Style_Range.Next.Next IsNot Nothing AndAlso obj_Style_Range.Next.Next.Style.NameLocal = "Image")) Then
+                                str_Class_Name = "DivImageFloatNo"
+                            End If
                         End If
                         str_Tag_Start = "<div class = """ & str_Class_Name & """>" & vbCrLf
                         str_Tag_End = vbCrLf & "</div>"
                         ' When a caption follows, the div is left open here, and the caption's end
                         ' tag carries the closing div.
-                        If obj_Style_Range.Next.Style.NameLocal = "图片说明" Then str_Tag_End = ""
-                        If obj_Style_Range.Next.Style.NameLocal = "圖片說明" Then str_Tag_End = ""
-                        If obj_Style_Range.Next.Style.NameLocal = "Imagenote" Then str_Tag_End = ""
+                        If obj_Style_Range.Next IsNot Nothing Then
+                            If obj_Style_Range.Next.Style.NameLocal = "图片说明" Then str_Tag_End = ""
+                            If obj_Style_Range.Next.Style.NameLocal = "圖片說明" Then str_Tag_End = ""
+                            If obj_Style_Range.Next.Style.NameLocal = "Imagenote" Then str_Tag_End = ""
+                        End If
+                        If str_Tag_End <> "" Then BookPages.ImageDivOpen = False
                     Case "图片说明", "圖片說明", "Imagenote"
                         str_Tag_Start = "<p class = ""imagenote"">" & BookPages.BuildIndent(obj_Style_Range.Range.Text)
                         ' The caption closes the picture div only if one was opened. A caption
@@ -234,11 +239,13 @@ Partial Module DocumentExporter
                             str_Tag_End = "</p>"
                         End If
                         ' If another caption follows, only the paragraph is closed, replacing the
-                        ' div close chosen above. The open flag has already been cleared by this
-                        ' point.
-                        If obj_Style_Range.Next.Style.NameLocal = "图片说明" Then str_Tag_End = "</p>"
-                        If obj_Style_Range.Next.Style.NameLocal = "圖片說明" Then str_Tag_End = "</p>"
-                        If obj_Style_Range.Next.Style.NameLocal = "Imagenote" Then str_Tag_End = "</p>"
+                        ' div close chosen above. The open flag is then set again if the div was
+                        ' open, so that the last caption closes it.
+                        If obj_Style_Range.Next IsNot Nothing Then
+                            If obj_Style_Range.Next.Style.NameLocal = "图片说明" Then BookPages.ImageDivOpen = (str_Tag_End <> "</p>") : str_Tag_End = "</p>"
+                            If obj_Style_Range.Next.Style.NameLocal = "圖片說明" Then BookPages.ImageDivOpen = (str_Tag_End <> "</p>") : str_Tag_End = "</p>"
+                            If obj_Style_Range.Next.Style.NameLocal = "Imagenote" Then BookPages.ImageDivOpen = (str_Tag_End <> "</p>") : str_Tag_End = "</p>"
+                        End If
                     Case "前言正文", "Preface"
                         str_Tag_Start = "<p class = ""preface"">" & BookPages.BuildIndent(obj_Style_Range.Range.Text)
                         str_Tag_End = "</p>"
@@ -275,14 +282,14 @@ Partial Module DocumentExporter
                         str_Tag_Start = "<h6" & str_Outline_Custom_ID & ">"
                         str_Tag_End = "</h6>"
                     Case "标题 7", "標題 7", "Heading 7"
-                        str_Tag_Start = "<h7" & str_Outline_Custom_ID & ">"
-                        str_Tag_End = "</h7>"
+                        str_Tag_Start = "<h6" & str_Outline_Custom_ID & ">"
+                        str_Tag_End = "</h6>"
                     Case "标题 8", "標題 8", "Heading 8"
-                        str_Tag_Start = "<h8" & str_Outline_Custom_ID & ">"
-                        str_Tag_End = "</h8>"
+                        str_Tag_Start = "<h6" & str_Outline_Custom_ID & ">"
+                        str_Tag_End = "</h6>"
                     Case "标题 9", "標題 9", "Heading 9"
-                        str_Tag_Start = "<h9" & str_Outline_Custom_ID & ">"
-                        str_Tag_End = "</h9>"
+                        str_Tag_Start = "<h6" & str_Outline_Custom_ID & ">"
+                        str_Tag_End = "</h6>"
                     Case "副标题", "副標題", "Subheading", "H2sub", "Subtitle"
                         str_Tag_Start = "<p class = ""h2sub"">"
                         str_Tag_End = "</p>"
@@ -379,26 +386,31 @@ Partial Module DocumentExporter
                         ' also open a div.
                         BookPages.ImageDivOpen = True
                         Dim str_Class_Name As String = "DivImage"
-                        If (obj_Style_Range.Next.Style.NameLocal = "图片" _
-                            Or (obj_Style_Range.Next.Style.NameLocal = "图片说明" And Len(obj_Style_Range.Next.Range.Text) < 100 _
-                            And obj_Style_Range.Next.Next.Style.NameLocal = "图片")) Then
-                            str_Class_Name = "DivImageFloatNo"
-                        End If
-                        If (obj_Style_Range.Next.Style.NameLocal = "圖片" _
-                            Or (obj_Style_Range.Next.Style.NameLocal = "圖片說明" And Len(obj_Style_Range.Next.Range.Text) < 100 _
-                            And obj_Style_Range.Next.Next.Style.NameLocal = "圖片")) Then
-                            str_Class_Name = "DivImageFloatNo"
-                        End If
-                        If (obj_Style_Range.Next.Style.NameLocal = "Image" _
-                        Or (obj_Style_Range.Next.Style.NameLocal = "Imagenote" And Len(obj_Style_Range.Next.Range.Text) < 100 _
-                        And obj_Style_Range.Next.Next.Style.NameLocal = "Image")) Then
-                            str_Class_Name = "DivImageFloatNo"
+                        If obj_Style_Range.Next IsNot Nothing Then
+                            If (obj_Style_Range.Next.Style.NameLocal = "图片" _
+                                Or (obj_Style_Range.Next.Style.NameLocal = "图片说明" And Len(obj_Style_Range.Next.Range.Text) < 100 _
+                                AndAlso obj_Style_Range.Next.Next IsNot Nothing AndAlso obj_Style_Range.Next.Next.Style.NameLocal = "图片")) Then
+                                str_Class_Name = "DivImageFloatNo"
+                            End If
+                            If (obj_Style_Range.Next.Style.NameLocal = "圖片" _
+                                Or (obj_Style_Range.Next.Style.NameLocal = "圖片說明" And Len(obj_Style_Range.Next.Range.Text) < 100 _
+                                AndAlso obj_Style_Range.Next.Next IsNot Nothing AndAlso obj_Style_Range.Next.Next.Style.NameLocal = "圖片")) Then
+                                str_Class_Name = "DivImageFloatNo"
+                            End If
+                            If (obj_Style_Range.Next.Style.NameLocal = "Image" _
+                            Or (obj_Style_Range.Next.Style.NameLocal = "Imagenote" And Len(obj_Style_Range.Next.Range.Text) < 100 _
+                            AndAlso obj_Style_Range.Next.Next IsNot Nothing AndAlso obj_Style_Range.Next.Next.Style.NameLocal = "Image")) Then
+                                str_Class_Name = "DivImageFloatNo"
+                            End If
                         End If
                         str_Tag_Start = "<div class = """ & str_Class_Name & """>" & vbCrLf
                         str_Tag_End = vbCrLf & "</div>"
-                        If obj_Style_Range.Next.Style.NameLocal = "图片说明" Then str_Tag_End = ""
-                        If obj_Style_Range.Next.Style.NameLocal = "圖片說明" Then str_Tag_End = ""
-                        If obj_Style_Range.Next.Style.NameLocal = "Imagenote" Then str_Tag_End = ""
+                        If obj_Style_Range.Next IsNot Nothing Then
+                            If obj_Style_Range.Next.Style.NameLocal = "图片说明" Then str_Tag_End = ""
+                            If obj_Style_Range.Next.Style.NameLocal = "圖片說明" Then str_Tag_End = ""
+                            If obj_Style_Range.Next.Style.NameLocal = "Imagenote" Then str_Tag_End = ""
+                        End If
+                        If str_Tag_End <> "" Then BookPages.ImageDivOpen = False
                     ' Same caption handling as in H1toH9. The div is closed only when a picture
                     ' opened it and no further caption follows.
                     Case "图片说明", "圖片說明", "Imagenote"
@@ -409,9 +421,11 @@ Partial Module DocumentExporter
                         Else
                             str_Tag_End = "</p>"
                         End If
-                        If obj_Style_Range.Next.Style.NameLocal = "图片说明" Then str_Tag_End = "</p>"
-                        If obj_Style_Range.Next.Style.NameLocal = "圖片說明" Then str_Tag_End = "</p>"
-                        If obj_Style_Range.Next.Style.NameLocal = "Imagenote" Then str_Tag_End = "</p>"
+                        If obj_Style_Range.Next IsNot Nothing Then
+                            If obj_Style_Range.Next.Style.NameLocal = "图片说明" Then BookPages.ImageDivOpen = (str_Tag_End <> "</p>") : str_Tag_End = "</p>"
+                            If obj_Style_Range.Next.Style.NameLocal = "圖片說明" Then BookPages.ImageDivOpen = (str_Tag_End <> "</p>") : str_Tag_End = "</p>"
+                            If obj_Style_Range.Next.Style.NameLocal = "Imagenote" Then BookPages.ImageDivOpen = (str_Tag_End <> "</p>") : str_Tag_End = "</p>"
+                        End If
 
                     Case "分割线", "分割線", "Divline"
                         str_Tag_Start = "<p class = ""divline"">"
