@@ -85,8 +85,7 @@ Partial Module DocumentExporter
                     End If
                 End With
             Next
-            ' The inline pass reads file names from the start of the list again.
-            i = 0
+            ' The inline pass continues with the file names after those used by floating pictures.
             For Each ishape In BookPages.WordDocument.InlineShapes
                 If i > BookPages.ImageFileNames.Length - 1 Then Exit For
                 BookPages.ReportStepProgress(worker, False, String.Format(UiLocalizer.Resources.GetString("PromptMTag", UiLocalizer.UiCulture) & ": " & UiLocalizer.Resources.GetString("PromptMTagPic", UiLocalizer.UiCulture) & " {0}/{1}", (i + 1).ToString, j))
@@ -151,7 +150,7 @@ Partial Module DocumentExporter
                         End If
                         name_t = BookPages.ImageFileNames(i)
                         name_o = style & "<img class = """ & j1 & """ src = """ & BookPages.ImagesRelativePath & "/" & name_t & _
-                            """ alt = """ & pic1 & """ />" & name_o
+                            """ alt = """ & BookPages.EscapeHtml(pic1, True) & """ />" & name_o
                         ' Setting the range text replaces the picture itself with the markup
                         ' string.
                         .Range.Text = name_o
@@ -207,9 +206,9 @@ Partial Module DocumentExporter
                 If hh >= 100 Then
                     s = "width100"
                 Else
-                    ' The height class is built from the width digits too. For example, 30% wide
-                    ' and 70% tall gives height30.
-                    s = "height" & IIf(ww2 > 5, (ww1 + 1).ToString, ww1) & "0"
+                    ' The height class is built from the height digits. For example, 30% wide
+                    ' and 70% tall gives height70.
+                    s = "height" & IIf(CInt(Right(hh.ToString, 1)) > 5, (CInt(Left(hh.ToString, 1)) + 1).ToString, Left(hh.ToString, 1)) & "0"
                 End If
         End Select
         Return s
@@ -252,7 +251,7 @@ Partial Module DocumentExporter
                         ' DefaultSelectionFlag is a 1-based running picture counter shared by both
                         ' loops, so it must be at least 1 on entry.
                         style = BookPages.ImageFileNames(BookPages.DefaultSelectionFlag - 1)
-                        name_o = name_o & "<img class = ""width100"" src = """ & BookPages.ImagesRelativePath & "/" & style & """ alt = """ & pic1 & """ />" & name_t
+                        name_o = name_o & "<img class = ""width100"" src = """ & BookPages.ImagesRelativePath & "/" & style & """ alt = """ & BookPages.EscapeHtml(pic1, True) & """ />" & name_t
                         .Anchor.InsertBefore(name_o & vbCrLf)
                         BookPages.DefaultSelectionFlag += 1
                     End If
@@ -316,7 +315,7 @@ Partial Module DocumentExporter
                         End If
                         style = BookPages.ImageFileNames(BookPages.DefaultSelectionFlag - 1)
                         ' Every inline picture here gets width100. No size class is computed.
-                        name_o = name_o & "<img class = ""width100"" src = """ & BookPages.ImagesRelativePath & "/" & style & """ alt = """ & pic1 & """ />" & name_t
+                        name_o = name_o & "<img class = ""width100"" src = """ & BookPages.ImagesRelativePath & "/" & style & """ alt = """ & BookPages.EscapeHtml(pic1, True) & """ />" & name_t
                         .Range.Text = name_o
                     End With
                     BookPages.DefaultSelectionFlag += 1
