@@ -1,5 +1,6 @@
 Imports System.Text.RegularExpressions
 Imports System.ComponentModel
+Imports System.Collections.Generic
 Imports EpubExport
 Imports EpubConverter
 Imports Localization
@@ -16,12 +17,20 @@ Partial Module DocumentExporter
             Dim ImageNote As String = ""
             ' Floating pictures are made inline first so the InlineShapes loop below numbers and
             ' replaces them too.
+            Dim floatingPictures As New List(Of Documents.Shapes.IShape)
             For Each r As Documents.Shapes.IShape In BookPages.ActiveDocument.Shapes
                 If r.Type = FieldTypes.FieldType.msoPicture Then
-                    r.ConvertToInlineShape()
+                    floatingPictures.Add(r)
                 End If
             Next
+            For Each r As Documents.Shapes.IShape In floatingPictures
+                r.ConvertToInlineShape()
+            Next
+            Dim inlinePictures As New List(Of Documents.InlineShapes.IInlineShape)
             For Each IShap In BookPages.ActiveDocument.InlineShapes
+                inlinePictures.Add(IShap)
+            Next
+            For Each IShap In inlinePictures
                 If IShap.Type = DocumentCollections.StyleKind.wdInlineShapePicture Then
                     ' The counter is bumped before the cap check and names the file via Format
                     ' "000", so the 7th picture becomes image007.jpg. Starting from 0, Pocket
@@ -243,7 +252,11 @@ Partial Module DocumentExporter
         Dim fi As Integer = 1
         ' This second pass swaps each reference mark in the body for a noteref link. The fi
         ' numbering must match FC from the first pass so that ftnref_n and ftn_n link both ways.
+        Dim footnoteList As New List(Of ReferenceItems.IReferenceRange)
         For Each fn As ReferenceItems.IReferenceRange In BookPages.WordDocument.Footnotes
+            footnoteList.Add(fn)
+        Next
+        For Each fn As ReferenceItems.IReferenceRange In footnoteList
             ProcessedCount = ProcessedCount + 1
             Select Case BookPages.Edition.Level
                 Case BookPages.CssItem.Common
@@ -283,7 +296,7 @@ Partial Module DocumentExporter
             FootnotesStr = FootnotesStr & "<aside epub:type=""footnote"">" & vbCrLf
             ' Unlike ConvertFootnotesToEpub, this takes the raw footnote text without paragraph
             ' formatting.
-            FootnotesStr = FootnotesStr & vbTab & "<p class = ""annotation"">" & BookPages.BuildIndent("") & "<a href = ""#ftnref_" & FC & """ id = ""ftn_" & FC & """>[" & FC & "]</a> " & strF.Range.Text & "</p>" & vbCrLf
+            FootnotesStr = FootnotesStr & vbTab & "<p class = ""annotation"">" & BookPages.BuildIndent("") & "<a href = ""#ftnref_" & FC & """ id = ""ftn_" & FC & """>[" & FC & "]</a> " & System.Net.WebUtility.HtmlEncode(strF.Range.Text) & "</p>" & vbCrLf
             FootnotesStr = FootnotesStr & "</aside>" & vbCrLf
             BookPages.ReportStepProgress(CBH, False, String.Format(UiLocalizer.Resources.GetString("PromptMTagFootnote", UiLocalizer.UiCulture) & ": {0}/{1}", FC, wc))
         Next
