@@ -77,6 +77,8 @@ Partial Module DocumentExporter
                 End Try
             Else
                 MsgBox(UiLocalizer.Resources.GetString("PromptFileNotFound") & vbCrLf & BookPages.SourceFilePath)
+                ReleaseWordObjects()
+                ProgressForm.Close()
                 Return False
             End If
 
@@ -146,10 +148,11 @@ Partial Module DocumentExporter
             isSingleFile = HasChapterHeadings()
             If Not isSingleFile Then
                 Dim style As MsgBoxStyle ' 设置MsgBox的按钮。
-                style = MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical
+                style = MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel
                 Dim prompt As String = UiLocalizer.Resources.GetString("PromptSplitFileWord", UiLocalizer.UiCulture)
                 Dim result As MsgBoxResult = MsgBox(prompt, style, BookPages.GeneratorName)
                 If result = MsgBoxResult.Cancel Then
+                    ReleaseWordObjects()
                     ProgressForm.Close()
                     Return False
                 End If
