@@ -52,6 +52,7 @@ Partial Module DocumentExporter
             End If
             '添加章节处理部分
             If blnook And startsection2 >= ChapterStartSeqIndex Then
+                BookPages.CurrentItem = New NavPoint()
                 BookPages.CurrentItem.Order = iChapterNumber
                 strTitle = VB.Trim(BookPages.WordDocument.Paragraphs(ChapterStartSeqIndex).Range.Text)
                 ' Trim leaves the trailing paragraph mark in place, so the last character is
@@ -181,10 +182,11 @@ Partial Module DocumentExporter
             '3.增加到章节集合中
             For Each p As IParagraph In BookPages.WordDocument.Paragraphs
                 Sindex = Sindex + 1
-                ' Paragraphs of one character or less, i.e. only a paragraph mark, are skipped.
-                ' They never start or end a section and do not advance the progress bar. Sindex
+                ' Paragraphs of one character or less, i.e. only a paragraph mark, are skipped
+                ' unless they are the last paragraph. Apart from the last paragraph, they never
+                ' start or end a section and do not advance the progress bar. Sindex
                 ' still counts them, so it stays aligned with Paragraphs(index).
-                If VB.Len(p.Range.Text) > 1 Then
+                If VB.Len(p.Range.Text) > 1 Or Sindex = BookPages.WordDocument.Paragraphs.Count Then
                     My.Forms.ProgressForm.pgbSub.PerformStep()
                     My.Forms.ProgressForm.lblInfo.Text = "正在分割章节文档：第" & iCurrentIndex & "个文档……"
                     If p.OutlineLevel = TextWrap.wdOutlineLevel1 Or p.OutlineLevel = TextWrap.wdOutlineLevel2 Then
@@ -264,6 +266,7 @@ Partial Module DocumentExporter
                             Dim workrange1 As IRange = BookPages.WordDocument.Range(BookPages.WordDocument.Paragraphs(iStartPonit).Range.Start, BookPages.WordDocument.Paragraphs(index).Range.End)
                             workrange1.Copy()
                             Dim target_temp As WordDocument = BookPages.WordApp.Documents.Add
+                            Try
                             target_temp.Content.Paste()
                             '内容简介的处理
                             If BookPages.CurrentItem.Identifier = "内容简介" Or BookPages.CurrentItem.Identifier = "本书简介" Or BookPages.CurrentItem.Identifier = "简介" Then
@@ -277,8 +280,10 @@ Partial Module DocumentExporter
                             Else
                                 target_temp.SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".doc")
                             End If
-                            target_temp.Close()
-                            target_temp = Nothing
+                            Finally
+                                target_temp.Close()
+                                target_temp = Nothing
+                            End Try
                             ' Sections whose Order still equals its default value are not added to
                             ' ChapterItems.
                             If BookPages.CurrentItem.Order <> Nothing Then
@@ -297,10 +302,10 @@ Partial Module DocumentExporter
             Dim detailReason As String = ""
             ' An empty Href means the heading text and style matched none of the naming rules
             ' above. The message attributes this to blank lines styled as headings.
-            If BookPages.CurrentItem.Href = "" Then
+            If BookPages.CurrentItem IsNot Nothing AndAlso BookPages.CurrentItem.Href = "" Then
                 detailReason = "出错原因：源文档误将空行设置为标题 1、标题 2、标题 3等标题样式，致使EpubSTAR无法收集标题信息。请退出程序编辑源文档，删除设置为标题样式的空行，再用EpubSTAR制作epub。"
             End If
-            MsgBox(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".doc" & vbCrLf & detailReason & vbCrLf & x.Message)
+            MsgBox(BookPages.TempDirectory & "\" & If(BookPages.CurrentItem Is Nothing, "", BookPages.CurrentItem.Href) & ".doc" & vbCrLf & detailReason & vbCrLf & x.Message)
             SplitWithProgress = iCurrentIndex - 1
         End Try
     End Function
