@@ -12,7 +12,7 @@ Partial Module DocumentExporter
     ''' </summary>
     Function SplitDocument(ByVal worker As BackgroundWorker) As Int32
         Dim arrOrigSubDocRanges() As RangeInterop.IRange
-        Dim booUseHeadings As Boolean
+        Dim booUseHeadings As Boolean = HasChapterHeadings()
 
         ' From here on, a failing call is skipped and the next statement runs, so a failed break,
         ' copy or save does not stop the loop.
@@ -341,9 +341,9 @@ Partial Module DocumentExporter
         ' paragraphs can be counted.
         BookPages.WordDocument.TablesOfContents.Add(rangTdC, True, 1, 9, False, , , , "")
         varParaRange = BookPages.WordDocument.TablesOfContents(1).Range
-        ' Split on carriage returns also yields an empty element after a final carriage return, so
-        ' "A\rB\r" counts as 3.
-        arrParas = varParaRange.Text.Split(CChar(vbCr))
+        ' Trailing carriage returns are trimmed before the split, so no empty element follows a
+        ' final carriage return and "A\rB\r" counts as 2.
+        arrParas = varParaRange.Text.TrimEnd(CChar(vbCr)).Split(CChar(vbCr))
         arrCountParas = arrParas.Count
         ' Deleting the table puts the document back as it was before the heading breaks are
         ' inserted.
