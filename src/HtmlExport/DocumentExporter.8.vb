@@ -43,7 +43,7 @@ Partial Module DocumentExporter
 
                 OldFDPath = JS.FullName
                 ' A .docx is a zip package, so the file is given a .zip name for the unzip call.
-                OldName = Regex.Replace(OldFDPath, ".docx", ".zip")
+                OldName = Regex.Replace(OldFDPath, "\.docx$", ".zip")
                 Dim NewFDPath = EpubExport.BookPages.TempDirectory & "\" & EpubExport.BookPages.GetFileNameWithoutExtension(JS.Name)
                 ' Word must release the file before it can be renamed.
                 JS.Close()
@@ -153,7 +153,7 @@ Partial Module DocumentExporter
                 ' Padding to three digits makes text order match numeric order: "image7.png"
                 ' becomes "image007.png", and "image010.png" then sorts after it, while "image10"
                 ' would sort before "image2".
-                If Len(word2) < 3 Then
+                If m1.Success AndAlso Len(word2) < 3 Then
                     EpubExport.BookPages.ImageFileNames(d11 - 1) = word1 & Format$(Val(word2), "000") & word3
 
                     Dim OldMGFipth As String = strnewstr, NewMGFipth As String = strPath1 & IIf(Right(strPath1, 1) = "\", "", "\") & EpubExport.BookPages.ImageFileNames(d11 - 1)
