@@ -4,7 +4,7 @@ Partial Module DocumentExporter
     Public Sub FormatParagraph(ByVal Par As Paragraphs.IParagraph)
         Dim 段落信息 As String
         Dim 段落范围 As RangeInterop.IRange
-        ' Only levels 3 through MaxDepth get an anchor id. Only the h3–h9 cases use it, so h1, h2
+        ' Only levels 3 through MaxDepth get an anchor id. Only the h3–h6 cases use it, so h1, h2
         ' and class paragraphs never carry an id.
         If EpubExport.BookPages.CurrentEntry.Size > 2 And EpubExport.BookPages.CurrentEntry.Size <= EpubExport.BookPages.MaxDepth Then
             段落信息 = " id = """ & EpubExport.BookPages.CurrentEntry.Properties & """"
@@ -43,14 +43,14 @@ Partial Module DocumentExporter
                 Pre = "<h6" & 段落信息 & ">"
                 Pos = "</h6>"
             Case "标题 7", "標題 7", "Heading 7"
-                Pre = "<h7" & 段落信息 & ">"
-                Pos = "</h7>"
+                Pre = "<h6" & 段落信息 & ">"
+                Pos = "</h6>"
             Case "标题 8", "標題 8", "Heading 8"
-                Pre = "<h8" & 段落信息 & ">"
-                Pos = "</h8>"
+                Pre = "<h6" & 段落信息 & ">"
+                Pos = "</h6>"
             Case "标题 9", "標題 9", "Heading 9"
-                Pre = "<h9" & 段落信息 & ">"
-                Pos = "</h9>"
+                Pre = "<h6" & 段落信息 & ">"
+                Pos = "</h6>"
             Case "副标题", "副標題", "Subheading", "H2sub", "Subtitle"
                 Pre = "<p class = ""h2sub"">"
                 Pos = "</p>"
@@ -150,31 +150,36 @@ Partial Module DocumentExporter
                 ' caption shorter than 100 characters followed by an image. Each of these three
                 ' lines checks one language's style names and can only set the type, never reset
                 ' it.
-                If Par.Next.Style.NameLocal = "图片" Or (Par.Next.Style.NameLocal = "图片说明" And Len(Par.Next.Range.Text) < 100 And Par.Next.Next.Style.NameLocal = "图片") Then 图片类型 = "DivImageFloatNo"
-                If Par.Next.Style.NameLocal = "圖片" Or (Par.Next.Style.NameLocal = "圖片說明" And Len(Par.Next.Range.Text) < 100 And Par.Next.Next.Style.NameLocal = "圖片") Then 图片类型 = "DivImageFloatNo"
-                If Par.Next.Style.NameLocal = "Image" Or (Par.Next.Style.NameLocal = "Imagenote" And Len(Par.Next.Range.Text) < 100 And Par.Next.Next.Style.NameLocal = "Image") Then 图片类型 = "DivImageFloatNo"
+                If Par.Next IsNot Nothing Then
+                    If Par.Next.Style.NameLocal = "图片" OrElse (Par.Next.Style.NameLocal = "图片说明" AndAlso Len(Par.Next.Range.Text) < 100 AndAlso Par.Next.Next IsNot Nothing AndAlso Par.Next.Next.Style.NameLocal = "图片") Then 图片类型 = "DivImageFloatNo"
+                    If Par.Next.Style.NameLocal = "圖片" OrElse (Par.Next.Style.NameLocal = "圖片說明" AndAlso Len(Par.Next.Range.Text) < 100 AndAlso Par.Next.Next IsNot Nothing AndAlso Par.Next.Next.Style.NameLocal = "圖片") Then 图片类型 = "DivImageFloatNo"
+                    If Par.Next.Style.NameLocal = "Image" OrElse (Par.Next.Style.NameLocal = "Imagenote" AndAlso Len(Par.Next.Range.Text) < 100 AndAlso Par.Next.Next IsNot Nothing AndAlso Par.Next.Next.Style.NameLocal = "Image") Then 图片类型 = "DivImageFloatNo"
+                End If
                 Pre = "<div class = """ & 图片类型 & """>" & vbCrLf
                 Pos = vbCrLf & "</div>"
                 ' When a caption follows, the div stays open here and the caption's branch emits
                 ' the closing tag.
-                If Par.Next.Style.NameLocal = "图片说明" Then Pos = ""
-                If Par.Next.Style.NameLocal = "圖片說明" Then Pos = ""
-                If Par.Next.Style.NameLocal = "Imagenote" Then Pos = ""
+                If Par.Next IsNot Nothing Then
+                    If Par.Next.Style.NameLocal = "图片说明" Then Pos = ""
+                    If Par.Next.Style.NameLocal = "圖片說明" Then Pos = ""
+                    If Par.Next.Style.NameLocal = "Imagenote" Then Pos = ""
+                End If
+                EpubExport.BookPages.ImageDivOpen = (Pos = "")
             Case "图片说明", "圖片說明", "Imagenote"
                 Pre = "<p class = ""imagenote"">" & EpubExport.BookPages.BuildIndent(Par)
                 ' Only a caption that follows an image closes the div. A caption on its own gets a
                 ' plain closing tag.
                 If EpubExport.BookPages.ImageDivOpen Then
                     Pos = "</p>" & vbCrLf & "</div>"
-                    EpubExport.BookPages.ImageDivOpen = False
                 Else
                     Pos = "</p>"
                 End If
                 ' When another caption follows, only the paragraph is closed here, so the last
                 ' caption in the run is the one that ends the block.
-                If Par.Next.Style.NameLocal = "图片说明" Then Pos = "</p>"
-                If Par.Next.Style.NameLocal = "圖片說明" Then Pos = "</p>"
-                If Par.Next.Style.NameLocal = "Imagenote" Then Pos = "</p>"
+                If Par.Next IsNot Nothing AndAlso Par.Next.Style.NameLocal = "图片说明" Then Pos = "</p>"
+                If Par.Next IsNot Nothing AndAlso Par.Next.Style.NameLocal = "圖片說明" Then Pos = "</p>"
+                If Par.Next IsNot Nothing AndAlso Par.Next.Style.NameLocal = "Imagenote" Then Pos = "</p>"
+                If Pos <> "</p>" Then EpubExport.BookPages.ImageDivOpen = False
             Case "分割线", "分割線", "Divline"
                 Pre = "<p class = ""divline"">"
                 Pos = "</p>"
