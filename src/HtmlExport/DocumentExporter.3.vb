@@ -71,6 +71,8 @@ Partial Module DocumentExporter
                 End Try
             Else
                 MsgBox(UiLocalizer.Resources.GetString("PromptFileNotFound") & vbCrLf & BookPages.SourceFilePath)
+                ReleaseWordObjects()
+                ProgressForm.Close()
                 Return False
             End If
 

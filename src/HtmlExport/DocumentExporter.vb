@@ -93,6 +93,8 @@ Partial Module DocumentExporter
                 End Try
             Else
                 MsgBox(UiLocalizer.Resources.GetString("PromptFileNotFound") & vbCrLf & BookPages.SourceFilePath)
+                ReleaseWordObjects()
+                ProgressForm.Close()
                 Return False
             End If
 
@@ -158,10 +160,11 @@ Partial Module DocumentExporter
             ' With no chapter headings, OK continues without a chapter split and Cancel aborts the
             ' export.
             If HasChapterHeadings() = False Then
-                Dim msgb As MsgBoxStyle = MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.Question
+                Dim msgb As MsgBoxStyle = MsgBoxStyle.OkCancel Or MsgBoxStyle.Question
                 Dim cam As String = UiLocalizer.Resources.GetString("PromptSplitFileWord", UiLocalizer.UiCulture)
                 Dim ret As MsgBoxResult = MsgBox(cam, msgb, BookPages.GeneratorName)
                 If ret = MsgBoxResult.Cancel Then
+                    ReleaseWordObjects()
                     ProgressForm.Close()
                     Return False
                 End If
