@@ -24,7 +24,7 @@ Partial Module BookPages
         If BookInfo.Rights <> "" Then
             dblglM = dblglM & Indent & Indent & "<dc:identifier id=""ISBNID"">" & "urn:isbn:" & BookInfo.Rights & "</dc:identifier>" & vbCrLf
         End If
-        dblglM = dblglM & Indent & Indent & "<dc:title id=""t1"">" & BookInfo.Title & "</dc:title>" & vbCrLf
+        dblglM = dblglM & Indent & Indent & "<dc:title id=""t1"">" & System.Security.SecurityElement.Escape(BookInfo.Title) & "</dc:title>" & vbCrLf
         dblglM = dblglM & Indent & Indent & Indent & "<meta refines=""#t1"" property=""title-type"">main</meta>" & vbCrLf
         If BookInfo.Creator <> "" Then
             dblglM = dblglM & Indent & Indent & Indent & "<meta refines=""#t1"" property=""display-seq"">1</meta>" & vbCrLf
@@ -47,7 +47,7 @@ Partial Module BookPages
                 ' IDs are zero-padded to two digits, for example "creator01". From 100 entries on
                 ' they grow to three digits but stay unique.
                 Dim TitleID As String = "creator" + iCount.ToString("D2")
-                dblglM = dblglM & Indent & Indent & "<dc:creator id=""" & TitleID & """>" & sContributor.Trim() & "</dc:creator>" & vbCrLf
+                dblglM = dblglM & Indent & Indent & "<dc:creator id=""" & TitleID & """>" & System.Security.SecurityElement.Escape(sContributor.Trim()) & "</dc:creator>" & vbCrLf
                 dblglM = dblglM & Indent & Indent & "<meta refines=""#" & TitleID & """ property=""role"" scheme=""marc:relators"">" & "aut" & "</meta>" & vbCrLf
                 ' display-seq is only written when there is more than one creator, so a single
                 ' creator carries no order.
@@ -76,7 +76,7 @@ Partial Module BookPages
         dblglM = dblglM & Indent & Indent & "<dc:date>" & FormatIsoDate(BookInfo.SortKey) & "</dc:date>" & vbCrLf
         dblglM = dblglM & Indent & Indent & "<meta property=""dcterms:modified"">" & FormatIsoDate(BookInfo.Editor) & "</meta>" & vbCrLf
         If BookInfo.Publisher <> "" Then
-            dblglM = dblglM & Indent & Indent & "<dc:description>" & BookInfo.Publisher & "</dc:description>" & vbCrLf
+            dblglM = dblglM & Indent & Indent & "<dc:description>" & System.Security.SecurityElement.Escape(BookInfo.Publisher) & "</dc:description>" & vbCrLf
         End If
         If BookInfo.Subject <> "" Then
             dblglM = dblglM & Indent & Indent & "<dc:publisher>" & BookInfo.Subject & "</dc:publisher>" & vbCrLf

@@ -367,7 +367,7 @@ Partial Module BookPages
 
         Dim textbookNameSecond As String
         ' The alt text joins the title and the localized cover heading with no separator.
-        textbookNameSecond = "<div class=""cover""><img alt=""" & BookInfo.Title & headingCover _
+        textbookNameSecond = "<div class=""cover""><img alt=""" & System.Security.SecurityElement.Escape(BookInfo.Title) & headingCover _
                     & """ class=""cover"" src=""../Images/cover.jpg"" /></div>"
 
         Dim cover1File1 As System.IO.StreamWriter

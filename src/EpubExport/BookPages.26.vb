@@ -153,7 +153,7 @@ Public Sub WriteTitlePageXhtml()
     Dim strBookpub, strBookpub2, strBookpub3 As String
     Dim strCreatorteam, strCreator, strNotice, strMaker, strBeginPart, strEndPart, strHtmTitles, strBookauthor11 As String
     Dim strCssCode As String = "<head>" + vbCrLf & _
-                "  <title>" + BookInfo.Title + strHeadingTitlePage + "</title>" + vbCrLf & _
+                "  <title>" + System.Security.SecurityElement.Escape(BookInfo.Title) + strHeadingTitlePage + "</title>" + vbCrLf & _
                 "  <link href=""" + StylesheetFolder + "/" + StylesheetName + """ rel=""stylesheet"" type=""text/css"" />" + vbCrLf & _
                 "</head>" + vbCrLf + vbCrLf & _
                 "<body>" + vbCrLf
@@ -176,7 +176,7 @@ Public Sub WriteTitlePageXhtml()
     If BookInfo.Title = "" Or BookInfo.Title = "无" Then
         strBooktitle = "  <p class=""booktitle"">" & DefaultTitle & "</p>" & vbCrLf
     Else
-        strBooktitle = "  <p class=""booktitle"">" & BookInfo.Title & "</p>" & vbCrLf
+        strBooktitle = "  <p class=""booktitle"">" & System.Security.SecurityElement.Escape(BookInfo.Title) & "</p>" & vbCrLf
     End If
     If (BookInfo.Creator <> "" And BookInfo.Creator <> "无") Then
         strBooksubtitle = "  <p class=""booksubtitle"">" & BookInfo.Creator & "</p>" & vbCrLf
@@ -186,14 +186,14 @@ Public Sub WriteTitlePageXhtml()
         ' Only these five exact culture names get the suffix form. Any other name, including a
         ' neutral "zh", gets the English "By" wording.
         If Localization.UiLocalizer.UiCulture.Name = "zh-CN" Or Localization.UiLocalizer.UiCulture.Name = "zh-SG" Or Localization.UiLocalizer.UiCulture.Name = "zh-TW" Or Localization.UiLocalizer.UiCulture.Name = "zh-HK" Or Localization.UiLocalizer.UiCulture.Name = "zh-MO" Then
-            strBookauthor2 = "  <p class=""bookauthor"">" & BookInfo.Language & "　著</p>" & vbCrLf
+            strBookauthor2 = "  <p class=""bookauthor"">" & System.Security.SecurityElement.Escape(BookInfo.Language) & "　著</p>" & vbCrLf
         Else
-            strBookauthor2 = "  <p class=""bookauthor"">By " & BookInfo.Language & "</p>" & vbCrLf
+            strBookauthor2 = "  <p class=""bookauthor"">By " & System.Security.SecurityElement.Escape(BookInfo.Language) & "</p>" & vbCrLf
         End If
     Else
         ' The bookauthor paragraph is always written. For a missing value it holds the raw field
         ' plus a full-width space.
-        strBookauthor2 = "  <p class=""bookauthor"">" & BookInfo.Language & "　</p>" & vbCrLf
+        strBookauthor2 = "  <p class=""bookauthor"">" & System.Security.SecurityElement.Escape(BookInfo.Language) & "　</p>" & vbCrLf
     End If
     If (BookInfo.Identifier <> "" And BookInfo.Identifier <> "无") Then
         If Localization.UiLocalizer.UiCulture.Name = "zh-CN" Or Localization.UiLocalizer.UiCulture.Name = "zh-SG" Or Localization.UiLocalizer.UiCulture.Name = "zh-TW" Or Localization.UiLocalizer.UiCulture.Name = "zh-HK" Or Localization.UiLocalizer.UiCulture.Name = "zh-MO" Then
@@ -248,7 +248,7 @@ Public Sub InsertTitlePage()
     Dim htmTitlePage As String
 
     Dim strCssCode As String = "<head>" + vbCrLf + _
-                   "  <title>" + BookInfo.Title + "扉页</title>" + vbCrLf + _
+                   "  <title>" + System.Security.SecurityElement.Escape(BookInfo.Title) + "扉页</title>" + vbCrLf + _
                    "  <link href=""" + StylesheetFolder + "/" + StylesheetName + """ rel=""stylesheet"" type=""text/css"" />" + vbCrLf + _
                    "</head>" + vbCrLf + vbCrLf + _
                    "<body>" + vbCrLf
@@ -264,16 +264,16 @@ Public Sub InsertTitlePage()
     strBookauthor11 = ""
 
     If (BookInfo.Title <> "" And BookInfo.Title <> "无") Then
-        strBooktitle = "  <p class=""bookname"">" & BookInfo.Title & "</p>" & vbCrLf
+        strBooktitle = "  <p class=""bookname"">" & System.Security.SecurityElement.Escape(BookInfo.Title) & "</p>" & vbCrLf
     Else
         strBooktitle = "  <p class=""bookname"">" & DefaultTitle & "</p>" & vbCrLf
     End If
 
     If (BookInfo.Language <> "" And BookInfo.Language <> "无") Then
             ' The 著 suffix is used here whatever the UI culture.
-            strBookauthor2 = "  <p class=""bookauthor"">" & BookInfo.Language & "　著</p>" & vbCrLf
+            strBookauthor2 = "  <p class=""bookauthor"">" & System.Security.SecurityElement.Escape(BookInfo.Language) & "　著</p>" & vbCrLf
     Else
-        strBookauthor2 = "  <p class=""bookauthor"">" & BookInfo.Language & "　</p>" & vbCrLf
+        strBookauthor2 = "  <p class=""bookauthor"">" & System.Security.SecurityElement.Escape(BookInfo.Language) & "　</p>" & vbCrLf
     End If
     If (BookInfo.Identifier <> "" And BookInfo.Identifier <> "无") Then
             strBookauthor = "  <p class=""booktranslator"">" & BookInfo.Identifier & "　译</p>" & vbCrLf

@@ -87,8 +87,8 @@ Partial Module BookPages
         objSW.WriteLine("<head>" + vbCrLf + "  <title>" + strHeadingBackcover + "</title>" + vbCrLf & _
                 "  <link href=""" + StylesheetFolder + "/" + StylesheetName + """ rel=""stylesheet"" type=""text/css"" />" + vbCrLf + "</head>" + vbCrLf + vbCrLf + "<body>")
         objSW.WriteLine("  <div class=""backcover"">")
-        objSW.WriteLine("  <p class=""bookname"">" & IIf(BookInfo.Title = "", DefaultTitle, BookInfo.Title) & "</p>")
-        If BookInfo.Language <> "" Then objSW.WriteLine("  <p class=""bookauthor"">" & BookInfo.Language & "</p>")
+        objSW.WriteLine("  <p class=""bookname"">" & System.Security.SecurityElement.Escape(IIf(BookInfo.Title = "", DefaultTitle, BookInfo.Title)) & "</p>")
+        If BookInfo.Language <> "" Then objSW.WriteLine("  <p class=""bookauthor"">" & System.Security.SecurityElement.Escape(BookInfo.Language) & "</p>")
         If BookInfo.Publisher <> "" Then objSW.WriteLine("  <p>" & EscapeHtml(BookInfo.Publisher) & "</p>")
         objSW.WriteLine("  </div>")
         objSW.WriteLine(GetXhtmlFooter())
