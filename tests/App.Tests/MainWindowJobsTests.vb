@@ -143,6 +143,17 @@ Public Class MainWindowJobsTests
                 Assert.True(p.Ui(Function() p.Form.DataGridViewMaking.Rows(1).ReadOnly))
                 Assert.Equal("2", p.Ui(Function() CStr(BookPages.BookTable.Rows(BookPages.CurrentRowIndex)("cutDepth"))))
             End Using
+            ' A title and an author holding "&" are escaped wherever the book writes them.
+            Assert.True(TypeInto(p.Form.DataGridViewBook, 0, "Jobs & Title"))
+            Assert.True(TypeInto(p.Form.DataGridViewBook, 1, "Jobs & Author"))
+            For Each kind As String In {"epub2", "epub3"}
+                Using zip As ZipArchive = ZipFile.OpenRead(p.MakeBook("jobsamp" & kind, Manuscript, kind))
+                    For Each e In zip.Entries.Where(Function(x) {".opf", ".ncx", ".xhtml"}.Contains(Path.GetExtension(x.FullName)))
+                        Dim fault As Exception = Record.Exception(Sub() Xml.Linq.XDocument.Parse(ProgramFixture.Entry(zip, e.FullName)))
+                        Assert.True(fault Is Nothing, kind & " " & e.FullName & ": " & fault?.Message)
+                    Next
+                End Using
+            Next
         Finally
             p.Ui(Sub()
                      p.Form.DataGridViewBook.Item(0, 0).Value = before(0)

@@ -37,6 +37,12 @@ Public Class MarkdownTests
             Assert.Contains("Below the chapter.", all)
             Assert.Contains("Chapter Two", ProgramFixture.Entry(zip, "OEBPS/toc.ncx"))
         End Using
+        ' Without headings the text is cut every CutParagraphs (100) lines, each cut moved on to the
+        ' next line that opens a block; after the last cut only list items follow.
+        Dim longList As String = String.Concat(Enumerable.Range(1, 250).Select(Function(n) "- item " & n & vbLf))
+        Using zip As ZipArchive = ZipFile.OpenRead(p.MakeBook("mdnoheadings", longList, "epub2"))
+            Assert.Contains("<li>item 250</li>", String.Join("", zip.Entries.Where(Function(e) e.FullName.StartsWith("OEBPS/Text/chapter")).Select(Function(e) ProgramFixture.Entry(zip, e.FullName))))
+        End Using
     End Sub
 
     <Fact>
@@ -93,6 +99,13 @@ Public Class MarkdownTests
 
     <Fact>
     Public Sub MarkdownBecomesMobi8AndMobi6()
+        ' Choosing a format changes only the save path's extension: a name without one is kept.
+        Dim noExtension As String = Path.Combine(p.WorkDirectory, "my.books", "salt")
+        p.Ui(Sub()
+                 p.Form.tbPathSave.Text = noExtension
+                 p.Form.ToolStripMenuItemExportFormatMobi8.PerformClick()
+             End Sub)
+        Assert.Equal(noExtension, p.Ui(Function() p.Form.tbPathSave.Text))
         For Each kind As String In {"mobi8", "mobi6"}
             Dim book As String = System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(p.MakeBook("mdmobi" & kind, Manuscript, kind)))
             Assert.Equal("BOOKMOBI", book.Substring(60, 8))
