@@ -2,7 +2,6 @@ Imports RangeInterop
 Imports Documents.Word
 Imports ReferenceItems
 Imports Paragraphs
-Imports ProtectionTypes
 Imports k
 Imports bm
 
@@ -192,7 +191,7 @@ Partial Module BookPages
                     ' text.
                     .Font.Name = "楷体"
                     .Font.Size = fontSize
-                    .Font.ColorIndex = ProtectionType.wdRed
+                    .Font.ColorIndex = Microsoft.Office.Interop.Word.WdColorIndex.wdRed
                 End With
             End With
         Next

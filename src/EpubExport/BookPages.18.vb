@@ -2,7 +2,6 @@ Imports Ebook.Manifest
 Imports Ebook.Metadata
 Imports Ebook.Text
 Imports Localization
-Imports SpacingModes
 
 Namespace EpubExport
 Partial Module BookPages
@@ -431,15 +430,15 @@ Partial Module BookPages
         objContents = CObj(objContentsRange).Selection
         ' InsertAfter extends the selection over the new text, so each piece collapses to the end
         ' first and lands after the previous one.
-        objContents.Collapse(Direction:=SpacingMode.wdCollapseEnd)
+        objContents.Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         objContents.InsertAfter(GetXhtmlHeader())
 
-        objContents.Collapse(Direction:=SpacingMode.wdCollapseEnd)
+        objContents.Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         objContents.InsertAfter(strhtmlHead)
 
-        objContents.Collapse(Direction:=SpacingMode.wdCollapseEnd)
+        objContents.Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         objContents.InsertAfter(strOnlyTitle)
-        objContents.Collapse(Direction:=SpacingMode.wdCollapseEnd)
+        objContents.Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         objContents.InsertAfter(GetXhtmlFooter())
         objContents = Nothing
 

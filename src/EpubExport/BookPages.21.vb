@@ -410,7 +410,7 @@ Partial Module BookPages
         With CObj(newDoc).Selection
             ' Collapsing to the end makes InsertAfter add the text after any existing selection,
             ' not replace it.
-            .Collapse(Direction:=SpacingModes.SpacingMode.CollapseEnd)
+            .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
             .InsertAfter(ncxText)
         End With
 

@@ -112,7 +112,7 @@ Partial Module BookPages
         wdDoc = WordApp.Documents.Add()
         With wdDoc
             With CObj(wdDoc).Selection
-                .Collapse(Direction:=SpacingModes.SpacingMode.Mode0)
+                .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
                 .InsertAfter(strAll)
             End With
 
@@ -125,7 +125,7 @@ Partial Module BookPages
 
     Public Sub SaveDocumentAs(ByVal fileName As String, ByVal folderPath As String)
         ''另存为Unicode编码文件,只有保存为文本文件方式时选择文件编码为Unicode才有效
-        WordDocument.SaveAs(folderPath + "\" + fileName, ParagraphAlignments.ParagraphAlignment.Right, , , , , , , , , , 65001, , False)
+        WordDocument.SaveAs(folderPath + "\" + fileName, Microsoft.Office.Interop.Word.WdSaveFormat.wdFormatText, , , , , , , , , , 65001, , False)
     End Sub
     Public Sub WriteTextFile(ByVal buildFileName As String, ByVal buildFilePath As String, ByVal strInput As String)
         Dim sw As System.IO.StreamWriter

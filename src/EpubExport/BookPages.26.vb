@@ -126,13 +126,13 @@ Public Sub InsertCoverPage()
     ' Each InsertAfter extends the selection over the new text. Collapsing to the end first makes
     ' each piece follow the previous one instead of replacing it.
     With CObj(tmpDoc).Selection
-        .Collapse([Direction]:=SpacingModes.SpacingMode.CollapseEnd)
+        .Collapse([Direction]:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         .InsertAfter(GetXhtmlHeader())
-        .Collapse([Direction]:=SpacingModes.SpacingMode.CollapseEnd)
+        .Collapse([Direction]:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         .InsertAfter(htmCoverInfo)
-        .Collapse([Direction]:=SpacingModes.SpacingMode.CollapseEnd)
+        .Collapse([Direction]:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         .InsertAfter(img)
-        .Collapse([Direction]:=SpacingModes.SpacingMode.CollapseEnd)
+        .Collapse([Direction]:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         .InsertAfter(GetXhtmlFooter())
     End With
 
@@ -296,13 +296,13 @@ Public Sub InsertTitlePage()
     Dim tmpDoc As Interop.WordDocument = WordApp.Documents.Add()
 
     With CObj(tmpDoc).Selection
-        .Collapse([Direction]:=SpacingModes.SpacingMode.CollapseEnd)
+        .Collapse([Direction]:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         .InsertAfter(GetXhtmlHeader())
-        .Collapse([Direction]:=SpacingModes.SpacingMode.CollapseEnd)
+        .Collapse([Direction]:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         .InsertAfter(strCssCode)
-        .Collapse([Direction]:=SpacingModes.SpacingMode.CollapseEnd)
+        .Collapse([Direction]:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         .InsertAfter(htmTitlePage)
-        .Collapse([Direction]:=SpacingModes.SpacingMode.CollapseEnd)
+        .Collapse([Direction]:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
         .InsertAfter(GetXhtmlFooter())
     End With
 

@@ -1,8 +1,6 @@
 Imports EpubExport
 Imports Paragraphs
 Imports RangeInterop
-Imports Alignments2
-Imports RowAlignments
 
 Namespace HtmlExport
 Partial Module DocumentExporter
@@ -279,11 +277,11 @@ Partial Module DocumentExporter
                     BookPages.WordApp.Options.AutoFormatReplaceQuotes = False
                     ' This is a wildcard search (the fourth argument is True). Each 【…】 group is
                     ' wrapped in an overline span, and \1 is the bracketed text.
-                    para.Range.Find.Execute("(【[!【]*】)", , , True, , , , , , "<span class = ""overline"">\1</span>", RowAlignment.ReplaceAll)
+                    para.Range.Find.Execute("(【[!【]*】)", , , True, , , , , , "<span class = ""overline"">\1</span>", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
                     ' Text followed by <br /> is wrapped in an overline span. The <br /> is
                     ' outside the group, so it is dropped. For example, Title<br /> becomes <span
                     ' class = "overline">Title</span>.
-                    para.Range.Find.Execute("(?@)\<br \/\>", , , True, , , , , , "<span class = ""overline"">\1</span>", RowAlignment.ReplaceAll)
+                    para.Range.Find.Execute("(?@)\<br \/\>", , , True, , , , , , "<span class = ""overline"">\1</span>", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
                     BookPages.WordApp.Options.AutoFormatReplaceQuotes = replaceQuotes
                     ' This runs after the replacements, so it sees the heading text with the spans
                     ' already in place.
@@ -328,7 +326,7 @@ Partial Module DocumentExporter
             ' Pulling the end back one character keeps the closing tag before the paragraph mark.
             ' The tags are inserted last, so the Find replacements and deletions above never see
             ' them.
-            .MoveEnd(ParagraphAlignment.Character, -1)
+            .MoveEnd(Microsoft.Office.Interop.Word.WdUnits.wdCharacter, -1)
             .InsertBefore(openTag)
             .InsertAfter(closeTag)
         End With

@@ -2,8 +2,6 @@ Imports System.Text.RegularExpressions
 Imports EpubExport
 Imports Paragraphs
 Imports RangeInterop
-Imports RowAlignments
-Imports TextWraps
 
 Namespace HtmlExport
     Partial Module DocumentExporter
@@ -34,8 +32,8 @@ Namespace HtmlExport
         ''' Nothing.
         ''' </summary>
         Public Function ReplaceOverlineBrackets(段落 As IParagraph) As String
-            段落.Range.Find.Execute("(【[!【]*】)", , , , , , , , , "<span class = ""overline"">\1</span>", RowAlignment.ReplaceAll)
-            段落.Range.Find.Execute("(?*)<br />", , , , , , , , , "<span class = ""overline"">\1</span>", RowAlignment.ReplaceAll)
+            段落.Range.Find.Execute("(【[!【]*】)", , , , , , , , , "<span class = ""overline"">\1</span>", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            段落.Range.Find.Execute("(?*)<br />", , , , , , , , , "<span class = ""overline"">\1</span>", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
             Return Nothing
         End Function
 
@@ -57,7 +55,7 @@ Namespace HtmlExport
                 End If
             Next
 
-            If 段落.OutlineLevel = TextWrap.BodyText Then
+            If 段落.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText Then
                 範囲 = 文書.Range(段落.Range.Start, 段落.Range.Start + i)
             Else
                 範囲 = 文書.Range(段落.Range.Start, 段落.Range.Start + i - 1)

@@ -6,10 +6,6 @@ Imports EpubExport
 Imports Localization
 Imports Documents.Shapes
 Imports Documents.InlineShapes
-Imports TextWraps
-Imports FieldTypes
-Imports DocumentCollections
-Imports UpdateModes
 
 Namespace HtmlExport
 Partial Module DocumentExporter
@@ -45,7 +41,7 @@ Partial Module DocumentExporter
                         Case BookPages.CssItem.Rtf
                             ' Forcing wrap on both sides makes every Rtf floating picture take the
                             ' image_left branch below.
-                            .WrapFormat.Side = UpdateMode.wdWrapBoth
+                            .WrapFormat.Side = Microsoft.Office.Interop.Word.WdWrapSideType.wdWrapBoth
                             ' Rtf stops once DefaultSelectionFlag exceeds 20 and Awe once it
                             ' exceeds 200. Epub and Mobi have no cap.
                             If BookPages.DefaultSelectionFlag > 20 Then Exit For
@@ -55,17 +51,17 @@ Partial Module DocumentExporter
                         Case BookPages.CssItem.Epub
                         Case BookPages.CssItem.Mobi
                     End Select
-                    If (.Type = FieldType.msoPicture) Then
+                    If (.Type = Microsoft.Office.Core.MsoShapeType.msoPicture) Then
                         Dim txt As String
                         ' Alt text is HTML-escaped before it goes into the alt attribute.
                         txt = BookPages.EscapeHtml(.AlternativeText, True)
                         Select Case .WrapFormat.Side
                             ' Text flowing on the right, on both sides or on the larger side puts
                             ' the picture on the left.
-                            Case UpdateMode.wdWrapBoth, UpdateMode.wdWrapRight, UpdateMode.wdWrapLargest
+                            Case Microsoft.Office.Interop.Word.WdWrapSideType.wdWrapBoth, Microsoft.Office.Interop.Word.WdWrapSideType.wdWrapRight, Microsoft.Office.Interop.Word.WdWrapSideType.wdWrapLargest
                                 style = "<div class = ""image_left"">"
                                 pic1 = "Picture of left: " & txt
-                            Case UpdateMode.wdWrapLeft
+                            Case Microsoft.Office.Interop.Word.WdWrapSideType.wdWrapLeft
                                 style = "<div class = ""image_right"">"
                                 pic1 = "Picture of right: " & txt
                             Case Else
@@ -89,7 +85,7 @@ Partial Module DocumentExporter
             For Each ishape In BookPages.WordDocument.InlineShapes
                 If i > BookPages.ImageFileNames.Length - 1 Then Exit For
                 BookPages.ReportStepProgress(worker, False, String.Format(UiLocalizer.Resources.GetString("PromptMTag", UiLocalizer.UiCulture) & ": " & UiLocalizer.Resources.GetString("PromptMTagPic", UiLocalizer.UiCulture) & " {0}/{1}", (i + 1).ToString, j))
-                If (ishape.Type = StyleKind.wdInlineShapePicture) Then
+                If (ishape.Type = Microsoft.Office.Interop.Word.WdInlineShapeType.wdInlineShapePicture) Then
                     Select Case BookPages.Edition.BookForm
                         Case BookPages.CssItem.Txt
                             Exit For
@@ -105,7 +101,7 @@ Partial Module DocumentExporter
                         j1 = ImageWidthClass(.Width, .Height, BookPages.WordDocument.PageSetup.PageWidth, BookPages.WordDocument.PageSetup.PageHeight)
                         ' Pictures in headings get an inline span so they stay within the heading
                         ' line.
-                        If .Range.ParagraphFormat.OutlineLevel <> TextWrap.wdOutlineLevelBodyText Then
+                        If .Range.ParagraphFormat.OutlineLevel <> Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText Then
                             style = "<span class = ""cr"">"
                             pic1 = "Picture of Headings: " & .AlternativeText
                             name_o = "</span>"
@@ -143,7 +139,7 @@ Partial Module DocumentExporter
                             End If
                         ' This is reached only for body text without a picture style, so the
                         ' picture stays inline with no wrapper.
-                        ElseIf .Range.ParagraphFormat.OutlineLevel = TextWrap.wdOutlineLevelBodyText Then
+                        ElseIf .Range.ParagraphFormat.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText Then
                             style = ""
                             pic1 = "Picture in lines: " & .AlternativeText
                             name_o = ""
@@ -233,14 +229,14 @@ Partial Module DocumentExporter
             pic1 = ""
             For Each shape In BookPages.WordDocument.Shapes
                 With shape
-                    If .Type = FieldType.msoPicture Then
+                    If .Type = Microsoft.Office.Core.MsoShapeType.msoPicture Then
                         ' Here only wdWrapRight maps to image_left. wdWrapBoth and wdWrapLargest
                         ' fall to the plain image wrapper.
                         Select Case .WrapFormat.Side
-                            Case UpdateMode.wdWrapRight
+                            Case Microsoft.Office.Interop.Word.WdWrapSideType.wdWrapRight
                                 name_o = "<div class = ""image_left"">"
                                 pic1 = "Picture of left: " & .AlternativeText
-                            Case UpdateMode.wdWrapLeft
+                            Case Microsoft.Office.Interop.Word.WdWrapSideType.wdWrapLeft
                                 name_o = "<div class = ""image_right"">"
                                 pic1 = "Picture of right: " & .AlternativeText
                             Case Else
@@ -259,7 +255,7 @@ Partial Module DocumentExporter
             Next
 
             For Each ishape In BookPages.WordDocument.InlineShapes
-                If (ishape.Type = StyleKind.wdInlineShapePicture) Then
+                If (ishape.Type = Microsoft.Office.Interop.Word.WdInlineShapeType.wdInlineShapePicture) Then
                     Select Case BookPages.Edition.BookForm
                         Case BookPages.CssItem.Txt
                             Exit For
@@ -276,7 +272,7 @@ Partial Module DocumentExporter
                         Dim W, H As Integer
                         W = CInt(.Width / BookPages.WordDocument.PageSetup.PageWidth * 100)
                         H = CInt(.Height / BookPages.WordDocument.PageSetup.PageHeight * 100)
-                        If .Range.ParagraphFormat.OutlineLevel <> TextWrap.wdOutlineLevelBodyText Then
+                        If .Range.ParagraphFormat.OutlineLevel <> Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText Then
                             name_o = "<span class = ""cr"">"
                             pic1 = "Picture of Headings: " & .AlternativeText
                             name_t = "</span>"
@@ -308,7 +304,7 @@ Partial Module DocumentExporter
                                 pic1 = "Picture of body: " & .AlternativeText
                                 name_t = "</div>"
                             End If
-                        ElseIf .Range.ParagraphFormat.OutlineLevel = TextWrap.wdOutlineLevelBodyText Then
+                        ElseIf .Range.ParagraphFormat.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText Then
                             name_o = ""
                             pic1 = "Picture in lines: " & .AlternativeText
                             name_t = ""

@@ -19,7 +19,7 @@ Partial Module DocumentExporter
             ' replaces them too.
             Dim floatingPictures As New List(Of Documents.Shapes.IShape)
             For Each r As Documents.Shapes.IShape In BookPages.ActiveDocument.Shapes
-                If r.Type = FieldTypes.FieldType.msoPicture Then
+                If r.Type = Microsoft.Office.Core.MsoShapeType.msoPicture Then
                     floatingPictures.Add(r)
                 End If
             Next
@@ -31,7 +31,7 @@ Partial Module DocumentExporter
                 inlinePictures.Add(IShap)
             Next
             For Each IShap In inlinePictures
-                If IShap.Type = DocumentCollections.StyleKind.wdInlineShapePicture Then
+                If IShap.Type = Microsoft.Office.Interop.Word.WdInlineShapeType.wdInlineShapePicture Then
                     ' The counter is bumped before the cap check and names the file via Format
                     ' "000", so the 7th picture becomes image007.jpg. Starting from 0, Pocket
                     ' replaces pictures 1 to 20 and the 21st ends the loop untouched.
@@ -52,7 +52,7 @@ Partial Module DocumentExporter
 
                         ' A picture in a heading-level paragraph becomes a title image in a span
                         ' with a fixed width of 318, whatever its paragraph style.
-                        If .Range.ParagraphFormat.OutlineLevel <> TextWraps.TextWrap.wdOutlineLevelBodyText Then
+                        If .Range.ParagraphFormat.OutlineLevel <> Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText Then
                             sClass = "<span class = ""cr""><img class = ""width100"" src = """ & BookPages.ImagesRelativePath & "/image" & Format(BookPages.DefaultSelectionFlag, "000") & ".jpg"" width=""318"" alt = ""题图"" /></span>"
                         Else
                             ' Each style is recognised by three local names, so a renamed or
@@ -76,7 +76,7 @@ Partial Module DocumentExporter
                                 Else
                                     sClass = "<p class = ""image""><img class = ""width100"" src = """ & BookPages.ImagesRelativePath & "/image" & Format(BookPages.DefaultSelectionFlag, "000") & ".jpg"" alt = ""正文图"" /></p>"
                                 End If
-                            ElseIf .Range.ParagraphFormat.OutlineLevel = TextWraps.TextWrap.wdOutlineLevelBodyText Then
+                            ElseIf .Range.ParagraphFormat.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText Then
                                 sClass = "<img class = ""width100"" src = """ & BookPages.ImagesRelativePath & "/image" & Format(BookPages.DefaultSelectionFlag, "000") & ".jpg"" alt = ""行内图"" />"
                             End If
                         End If
@@ -99,11 +99,11 @@ Partial Module DocumentExporter
         ' Any error on a shape is skipped silently and the loop goes on with the next one.
         On Error Resume Next
         For Each r As Documents.Shapes.IShape In doc.Shapes
-            If r.Type = FieldTypes.FieldType.msoPicture Then
+            If r.Type = Microsoft.Office.Core.MsoShapeType.msoPicture Then
                 On Error Resume Next
                 r.ConvertToInlineShape()
                 ' The wrap type is set after conversion so the shape no longer sits beside text.
-                r.WrapFormat.Type = Views.ViewType.wdWrapNone
+                r.WrapFormat.Type = Microsoft.Office.Interop.Word.WdWrapType.wdWrapNone
             End If
         Next
         Dim ishap As Documents.InlineShapes.IInlineShape
@@ -111,29 +111,29 @@ Partial Module DocumentExporter
             With ishap
                 ' Only body-text pictures are centred and locked; pictures in heading paragraphs
                 ' keep their layout.
-                If .Range.ParagraphFormat.OutlineLevel = TextWraps.TextWrap.wdOutlineLevelBodyText Then
-                    .Range.ParagraphFormat.Alignment = ViewTypes.ViewType.wdAlignParagraphCenter
-                    .LockAspectRatio = SignedStates.SignedState.msoTrue
+                If .Range.ParagraphFormat.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText Then
+                    .Range.ParagraphFormat.Alignment = Microsoft.Office.Interop.Word.WdParagraphAlignment.wdAlignParagraphCenter
+                    .LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
                 End If
             End With
         Next
     End Sub
     Public Sub PrepareActiveDocumentImages()
         For Each r As Documents.Shapes.IShape In BookPages.WordApp.ActiveDocument.Shapes
-            If r.Type = FieldTypes.FieldType.msoPicture Then
+            If r.Type = Microsoft.Office.Core.MsoShapeType.msoPicture Then
                 ' This handler only becomes active once the first picture is reached, so an error
                 ' before that still propagates.
                 On Error Resume Next
                 r.ConvertToInlineShape()
-                r.WrapFormat.Type = Views.ViewType.wdWrapNone
+                r.WrapFormat.Type = Microsoft.Office.Interop.Word.WdWrapType.wdWrapNone
             End If
         Next
         Dim ishap As Documents.InlineShapes.IInlineShape
         For Each ishap In BookPages.WordApp.ActiveDocument.InlineShapes
             With ishap
-                If .Range.ParagraphFormat.OutlineLevel = TextWraps.TextWrap.wdOutlineLevelBodyText Then
-                    .Range.ParagraphFormat.Alignment = ViewTypes.ViewType.wdAlignParagraphCenter
-                    .LockAspectRatio = SignedStates.SignedState.msoTrue
+                If .Range.ParagraphFormat.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText Then
+                    .Range.ParagraphFormat.Alignment = Microsoft.Office.Interop.Word.WdParagraphAlignment.wdAlignParagraphCenter
+                    .LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
                 End If
             End With
         Next
@@ -274,7 +274,7 @@ Partial Module DocumentExporter
                 Dim rng As RangeInterop.IRange = BookPages.WordDocument.Range(.Reference.Start, .Reference.End)
                 With rng
                     .Text = "<a epub:type=""noteref"" href = ""#ftn_" & fi & """ id = ""ftnref_" & fi & """><sup>[" & fi & "]</sup></a>"
-                    .Font.ColorIndex = ProtectionTypes.ProtectionType.wdRed
+                    .Font.ColorIndex = Microsoft.Office.Interop.Word.WdColorIndex.wdRed
                 End With
             End With
             fi = fi + 1
@@ -334,7 +334,7 @@ Partial Module DocumentExporter
                 Dim rng As RangeInterop.IRange = BookPages.WordDocument.Range(.Reference.Start, .Reference.End)
                 With rng
                     .Text = "<a epub:type=""noteref"" href = ""#ftn_" & fi & """ id = ""ftnref_" & fi & """><sup>[" & fi & "]</sup></a>"
-                    .Font.ColorIndex = ProtectionTypes.ProtectionType.wdRed
+                    .Font.ColorIndex = Microsoft.Office.Interop.Word.WdColorIndex.wdRed
                 End With
             End With
             fi = fi + 1

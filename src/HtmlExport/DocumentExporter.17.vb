@@ -3,9 +3,6 @@ Imports EpubExport
 Imports Localization
 Imports ReferenceItems
 Imports RangeInterop
-Imports SpacingModes
-Imports ListGalleries
-Imports ProtectionTypes
 
 Namespace HtmlExport
     Partial Module DocumentExporter
@@ -68,7 +65,7 @@ Namespace HtmlExport
                 '设置脚注的格式
                 With mdn
                     .Text = "<a epub:type=""noteref"" href = ""#ftn_" & j & """ id = ""ftnref_" & j & """><sup>[" & j & "]</sup></a>"
-                    .Font.ColorIndex = ProtectionType.wdRed
+                    .Font.ColorIndex = Microsoft.Office.Interop.Word.WdColorIndex.wdRed
                 End With
                 j += 1
             Next
@@ -86,20 +83,20 @@ Namespace HtmlExport
 
             Dim i As Integer
             With CObj(BookPages.ActiveDocument).Selection
-                .Collapse(Direction:=SpacingMode.wdCollapseStart)
+                .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseStart)
                 ' GoToNext moves the selection onto each footnote reference in turn. After the
                 ' loop it rests on the last one, and the annotation block is inserted right after
                 ' it.
                 For i = 1 To BookPages.ActiveDocument.Footnotes.Count
-                    .GoToNext(ListGallery.wdGoToFootnote)
+                    .GoToNext(Microsoft.Office.Interop.Word.WdGoToItem.wdGoToFootnote)
 
                     htmlText = htmlText & "<p>　　<a href = ""#ftnref_" & i & """ id = ""ftn_" & i & """>[" & i & "]</a>　" & BookPages.ActiveDocument.Footnotes(i).Range.Text & "</p>" & vbCrLf
                 Next
                 htmlText = "<Div class = ""annotation"">" & vbCrLf & "<p class = ""annotationtitle"">　　【注释】</p>" & vbCrLf & htmlText & "</Div>"
 
-                .Collapse(Direction:=SpacingMode.wdCollapseEnd)
+                .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
                 .InsertAfter(htmlText)
-                .Collapse(Direction:=SpacingMode.wdCollapseEnd)
+                .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
             End With
 
             i = 1
@@ -110,7 +107,7 @@ Namespace HtmlExport
                 rRange = BookPages.ActiveDocument.Range(aftr.Reference.Start, aftr.Reference.End)
                 Dim mdn = rRange
                 mdn.Text = "<a href = ""#ftn_" & i & """ id = ""ftnref_" & i & """><sup>[" & i & "]</sup></a>"
-                mdn.Font.ColorIndex = ProtectionType.wdRed
+                mdn.Font.ColorIndex = Microsoft.Office.Interop.Word.WdColorIndex.wdRed
                 i += 1
             Next
             BookPages.WordApp.Visible = True
@@ -138,22 +135,22 @@ Namespace HtmlExport
                 Dim mdn = rRange
                 mdn.Text = "<a href = ""#ftn_" & i & """ id = ""ftnref_" & i & """><sup>[" & i & "]</sup></a>"
                 mdn.Paste()
-                mdn.Font.ColorIndex = ProtectionType.wdRed
+                mdn.Font.ColorIndex = Microsoft.Office.Interop.Word.WdColorIndex.wdRed
 
                 noteStart = "<p>　　<a href = ""#ftnref_" & i & """ id = ""ftn_" & i & """>[" & i & "]</a>　"
 
                 With CObj(BookPages.ActiveDocument).Selection
-                    .Collapse(Direction:=SpacingMode.wdCollapseEnd)
+                    .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
                     ' The section header is written only before the first note. The closing tag is
                     ' added once, after the loop.
                     If i = 1 Then
-                        .Collapse(Direction:=SpacingMode.wdCollapseEnd)
+                        .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
                         .InsertParagraphBefore()
                         .InsertAfter(headerText)
                     End If
-                    .Collapse(Direction:=SpacingMode.wdCollapseEnd)
+                    .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
                     .InsertBefore(noteStart)
-                    .Collapse(Direction:=SpacingMode.wdCollapseEnd)
+                    .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
                     .Paste()
                     .InsertAfter(paragraphEnd)
                 End With
@@ -162,9 +159,9 @@ Namespace HtmlExport
             Next
 
             With CObj(BookPages.ActiveDocument).Selection
-                .Collapse(Direction:=SpacingMode.wdCollapseEnd)
+                .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
                 .InsertAfter(footerText)
-                .Collapse(Direction:=SpacingMode.wdCollapseEnd)
+                .Collapse(Direction:=Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd)
             End With
 
             BookPages.WordApp.Visible = True

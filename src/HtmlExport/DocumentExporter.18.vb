@@ -1,5 +1,4 @@
 Imports EpubExport
-Imports TextWraps
 
 Namespace HtmlExport
     Partial Module DocumentExporter
@@ -14,7 +13,7 @@ Namespace HtmlExport
         Public Function HasChapterHeadings() As Boolean
             Dim skip As Boolean = TitleRaised
             For Each p As Paragraphs.IParagraph In BookPages.WordDocument.Paragraphs
-                If (p.OutlineLevel = TextWrap.wdOutlineLevel1 Or p.OutlineLevel = TextWrap.wdOutlineLevel2) And Not skip Then Return True
+                If (p.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel1 Or p.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2) And Not skip Then Return True
                 skip = False
             Next
             Return False

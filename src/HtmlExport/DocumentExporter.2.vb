@@ -4,8 +4,6 @@ Imports Localization
 Imports EpubExport
 Imports Paragraphs
 Imports RangeInterop
-Imports TextWraps
-Imports StoryKinds
 Imports k
 
 Namespace HtmlExport
@@ -102,7 +100,7 @@ Partial Module DocumentExporter
                 ' A length of 1 means the paragraph holds only its paragraph mark.
                 If Len(.Range.Text) = 1 Then .Range.Text = BookPages.DefaultTitle
                 'check level
-                TitleRaised = .OutlineLevel = TextWrap.wdOutlineLevelBodyText
+                TitleRaised = .OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText
                 If TitleRaised Then .OutlineLevel = 2
             End With
 
@@ -165,7 +163,7 @@ Partial Module DocumentExporter
                 BookPages.ReportStepProgress(worker, False, String.Format(UiLocalizer.Resources.GetString("PromptMTag", UiLocalizer.UiCulture) & "{0}/{1}-" & UiLocalizer.Resources.GetString("PromptMTagPara", UiLocalizer.UiCulture), CStr(iCountP), CStr(BookPages.WordDocument.Paragraphs.Count)))
                 ' Only main-text paragraphs are tagged here; footnotes and pictures get their own
                 ' passes below.
-                If para.Range.StoryType = StoryKind.wdMainTextStory Then
+                If para.Range.StoryType = Microsoft.Office.Interop.Word.WdStoryType.wdMainTextStory Then
                     ' An empty paragraph, holding only its mark, becomes a line break.
                     If Len(para.Range.Text) = 1 Then
                         Dim astrL, astrR As String

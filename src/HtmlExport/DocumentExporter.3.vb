@@ -82,8 +82,8 @@ Partial Module DocumentExporter
             Dim par1 = BookPages.WordDocument.Paragraphs(1)
 
             If Len(par1.Range.Text) = 1 Then par1.Range.Text = BookPages.DefaultTitle
-            TitleRaised = par1.OutlineLevel = TextWraps.TextWrap.BodyText
-            If TitleRaised Then par1.OutlineLevel = TextWraps.TextWrap.Level2
+            TitleRaised = par1.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText
+            If TitleRaised Then par1.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2
             par1 = Nothing
             HasChapterHeadings()
             BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreCleanSeprators", UiLocalizer.UiCulture))
@@ -127,7 +127,7 @@ Partial Module DocumentExporter
             End With
             Dim fnno As Integer
             BookPages.CabStepWeight = BookPages.ChapterItems.Count
-            BookPages.WordApp.WindowState = CaseTypes.CaseType.Minimize
+            BookPages.WordApp.WindowState = Microsoft.Office.Interop.Word.WdWindowState.wdWindowStateMinimize
             BookPages.WordApp.ScreenUpdating = False
             BookPages.WordApp.Visible = False
 
@@ -135,7 +135,7 @@ Partial Module DocumentExporter
 
                 BookPages.ReportStepProgress(worker, False, String.Format(UiLocalizer.Resources.GetString("PromptMTag", UiLocalizer.UiCulture) + "{0}/{1}-{2}", tagstg.Order, CStr(BookPages.ChapterItems.Count), tagstg.Identifier))
 
-                BookPages.WordApp.WindowState = CaseTypes.CaseType.Minimize
+                BookPages.WordApp.WindowState = Microsoft.Office.Interop.Word.WdWindowState.wdWindowStateMinimize
                 BookPages.ActiveDocument = BookPages.WordApp.Documents.Open(BookPages.TempDirectory + "\" + tagstg.Href + ".doc", , , , , , , , , , , False)
 
                 fnno = 0
@@ -144,7 +144,7 @@ Partial Module DocumentExporter
                     BookPages.ReportStepProgress(worker, False, String.Format(UiLocalizer.Resources.GetString("PromptMTag", UiLocalizer.UiCulture) + "{0}/{1}-" + UiLocalizer.Resources.GetString("PromptMTagPara", UiLocalizer.UiCulture) + "{2}/{3}-{4}", tagstg.Order, CStr(BookPages.ChapterItems.Count), CStr(fnno), CStr(BookPages.ActiveDocument.Paragraphs.Count), tagstg.Identifier))
 
 
-                    If pari.Range.StoryType = StoryKinds.StoryKind.MainText Then
+                    If pari.Range.StoryType = Microsoft.Office.Interop.Word.WdStoryType.wdMainTextStory Then
                         If Len(pari.Range.Text) = 1 Then
                             Dim strg1 As String = "<br />"
                             Dim strg2 As String = ""
@@ -152,7 +152,7 @@ Partial Module DocumentExporter
                             BookPages.ActiveDocument.Range(pari.Range.Start, pari.Range.End - 1).InsertAfter(strg2)
                         Else
                             If Left(pari.Range.Text.Trim(), 1) = "<" AndAlso Left(pari.Range.Text.Trim(), 2) <> "<a" Then Continue For
-                            If pari.OutlineLevel <> TextWraps.TextWrap.BodyText AndAlso pari.Range.Text <> "" Then
+                            If pari.OutlineLevel <> Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText AndAlso pari.Range.Text <> "" Then
                                 Call UpdateHeadingCounters(pari)
                                 Call AddTocEntry(pari, tagstg)
                             End If

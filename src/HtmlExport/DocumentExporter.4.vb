@@ -9,24 +9,24 @@ Partial Module DocumentExporter
     ''' </summary>
     Public Function ExtractPlainText(ByVal r As RangeInterop.IRange) As String
         With r.Find
-            .Execute("^b", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^%", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^n", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^m", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^12", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
+            .Execute("^b", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^%", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^n", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^m", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^12", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
             ' Line breaks become paragraph marks here, but the next pass deletes every paragraph
             ' mark. Both are gone in the result, and adjacent lines join with no separator.
-            .Execute("^l", , , , , , , , , "^p", RowAlignments.RowAlignment.ReplaceAll)       '行分離-段落
-            .Execute("^p", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^t", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)         'Tab
-            .Execute("^f", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^2", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^e", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^g", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)         '画像
-            .Execute("^1", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^x", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^z", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^a", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
+            .Execute("^l", , , , , , , , , "^p", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)       '行分離-段落
+            .Execute("^p", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^t", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)         'Tab
+            .Execute("^f", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^2", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^e", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^g", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)         '画像
+            .Execute("^1", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^x", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^z", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^a", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
         End With
         ExtractPlainText = r.Text
     End Function
@@ -36,18 +36,18 @@ Partial Module DocumentExporter
     ''' </summary>
     Public Sub ReplaceFormattingMarks(ByVal r As RangeInterop.IRange)
         With r.Find
-            .Execute("^b", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^n", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^14", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^m", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^12", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^x", , , , , , , , , "^p", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^z", , , , , , , , , "^p", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^+", , , , , , , , , "—", RowAlignments.RowAlignment.ReplaceAll)
-            .Execute("^q", , , , , , , , , "—", RowAlignments.RowAlignment.ReplaceAll)
+            .Execute("^b", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^n", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^14", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^m", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^12", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^x", , , , , , , , , "^p", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^z", , , , , , , , , "^p", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^+", , , , , , , , , "—", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            .Execute("^q", , , , , , , , , "—", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
             ' Each tab becomes two full-width spaces (U+3000), giving a two-character indent.
-            .Execute("^t", , , , , , , , , "　　", RowAlignments.RowAlignment.ReplaceAll)     '字下げ（全角）
-            .Execute("^a", , , , , , , , , "", RowAlignments.RowAlignment.ReplaceAll)
+            .Execute("^t", , , , , , , , , "　　", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)     '字下げ（全角）
+            .Execute("^a", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
         End With
     End Sub
 

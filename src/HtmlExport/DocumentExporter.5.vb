@@ -18,7 +18,7 @@ Partial Module DocumentExporter
             format = Missing.Value
             Dim replaceWith, replace, matchKashida, matchDiacritics, matchAlefHamza, matchControl
             replaceWith = "&amp;"
-            replace = RowAlignments.RowAlignment.Right
+            replace = Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll
             matchKashida = Missing.Value
             matchDiacritics = Missing.Value
             matchAlefHamza = Missing.Value
@@ -36,27 +36,27 @@ Partial Module DocumentExporter
         ' Angle brackets are escaped only for style 0. For any other style they stay as written in
         ' the document.
         If BookPages._htmlStyle = 0 Then
-            docRange.Find.Execute("<", , , , , , , , , "&lt;", RowAlignments.RowAlignment.Right)
-            docRange.Find.Execute(">", , , , , , , , , "&gt;", RowAlignments.RowAlignment.Right)
+            docRange.Find.Execute("<", , , , , , , , , "&lt;", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            docRange.Find.Execute(">", , , , , , , , , "&gt;", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
         End If
 
-        docRange.Find.Execute("©", , , , , , , , , "&copy;", RowAlignments.RowAlignment.Right)
-        docRange.Find.Execute("®", , , , , , , , , "&reg;", RowAlignments.RowAlignment.Right)
-        docRange.Find.Execute("™", , , , , , , , , "&#8482;", RowAlignments.RowAlignment.Right)
+        docRange.Find.Execute("©", , , , , , , , , "&copy;", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+        docRange.Find.Execute("®", , , , , , , , , "&reg;", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+        docRange.Find.Execute("™", , , , , , , , , "&#8482;", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
         BookPages.PageProgression = Val(BookPages.BookTable.Rows(BookPages.CurrentRowIndex).Item("WritingMode"))
         ' Val returns 0 for empty or non-numeric text, so only a WritingMode of exactly 1 triggers
         ' the corner-bracket swap.
         If BookPages.PageProgression = 1 Then
-            docRange.Find.Execute(ChrW(&H201C), , , , , , , , , "「", RowAlignments.RowAlignment.Right)
-            docRange.Find.Execute(ChrW(&H201D), , , , , , , , , "」", RowAlignments.RowAlignment.Right)
-            docRange.Find.Execute("‘", , , , , , , , , "『", RowAlignments.RowAlignment.Right)
-            docRange.Find.Execute("’", , , , , , , , , "』", RowAlignments.RowAlignment.Right)
+            docRange.Find.Execute(ChrW(&H201C), , , , , , , , , "「", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            docRange.Find.Execute(ChrW(&H201D), , , , , , , , , "」", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            docRange.Find.Execute("‘", , , , , , , , , "『", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
+            docRange.Find.Execute("’", , , , , , , , , "』", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
         End If
     End Sub
 
     Public Sub ConvertTablesToText(ByVal docRange As RangeInterop.IRange)
         For Each table As Documents.Tables.ITable In docRange.Tables
-            table.ConvertToText(Orientations.Orientation2.Landscape)
+            table.ConvertToText(Microsoft.Office.Interop.Word.WdTableFieldSeparator.wdSeparateByTabs)
         Next
     End Sub
 
@@ -82,7 +82,7 @@ Partial Module DocumentExporter
         ' Versions starting with "2.6" skip the markup entirely and flatten every table.
         If Left(My.Application.Info.Version.ToString, 3) = "2.6" Then
             For Each table In docRange.Tables
-                table.ConvertToText(Orientations.Orientation2.Landscape)
+                table.ConvertToText(Microsoft.Office.Interop.Word.WdTableFieldSeparator.wdSeparateByTabs)
             Next
 
 
@@ -142,7 +142,7 @@ Partial Module DocumentExporter
                     text = text & vbCr & "</table>"
                     table.Rows(n).Cells(m).Range.Text = text
                 End If
-                table.ConvertToText(UnderlineStyles.UnderlineStyle.None)
+                table.ConvertToText(Microsoft.Office.Interop.Word.WdTableFieldSeparator.wdSeparateByParagraphs)
 
             Next
         End If
@@ -158,7 +158,7 @@ Partial Module DocumentExporter
             p = para.Range
             ' Runs once per list level, so a level-3 item ends up inside three <li> pairs. MoveEnd
             ' keeps the tags ahead of the paragraph mark.
-            p.MoveEnd(Alignments2.ParagraphAlignment.Center, -1)
+            p.MoveEnd(Microsoft.Office.Interop.Word.WdUnits.wdCharacter, -1)
             For j As Long = 1 To p.ListFormat.ListLevelNumber
                 p.InsertBefore("<li>")
                 p.InsertAfter("</li>")
@@ -173,7 +173,7 @@ Partial Module DocumentExporter
             i += 1
             BookPages.ReportStepProgress(worker, False, String.Format(Localization.UiLocalizer.Resources.GetString("PromptMPreList", Localization.UiLocalizer.UiCulture) & "B:{0}/{1}-", CStr(i), CStr(total)))
             p = list.Range
-            p.MoveEnd(Alignments2.ParagraphAlignment.Center, -1)
+            p.MoveEnd(Microsoft.Office.Interop.Word.WdUnits.wdCharacter, -1)
             If p.ListFormat.ListType = 2 Then
                 p.InsertBefore("<ul>" & vbCr)
                 p.InsertAfter(vbCr & "</ul>")
@@ -203,7 +203,7 @@ Partial Module DocumentExporter
             format = Missing.Value
             Dim replaceWith, replace, matchKashida, matchDiacritics, matchAlefHamza, matchControl
             replaceWith = "<br />"
-            replace = RowAlignments.RowAlignment.Right
+            replace = Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll
             matchKashida = Missing.Value
             matchDiacritics = Missing.Value
             matchAlefHamza = Missing.Value
@@ -217,7 +217,7 @@ Partial Module DocumentExporter
             With o
                 If .TextFrame.HasText Then
                     .ConvertToInlineShape()
-                    .Anchor.Paragraphs(1).Range.MoveEnd(Unit:=Alignments2.ParagraphAlignment.Center, Count:=-1)
+                    .Anchor.Paragraphs(1).Range.MoveEnd(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=-1)
                     .Anchor.Paragraphs(1).Range.InsertAfter("<p class = " & Chr(34) & "boxtitle" & Chr(34) & ">" & _
                         .title & "</p>" & vbCrLf & "<p class = " & Chr(34) & "box" & Chr(34) & ">" & .TextFrame.TextRange.Text & "</p>" & vbCrLf)
                     .Delete()
@@ -259,7 +259,7 @@ Partial Module DocumentExporter
                     ' result is inserted after the anchor paragraph's text, ahead of its mark, and
                     ' the shape itself is kept.
                     Dim html As String = ExtractHtml(textRange, worker)
-                    .Anchor.Paragraphs(1).Range.MoveEnd(Alignments2.ParagraphAlignment.Center, -1)
+                    .Anchor.Paragraphs(1).Range.MoveEnd(Microsoft.Office.Interop.Word.WdUnits.wdCharacter, -1)
                     .Anchor.Paragraphs(1).Range.InsertAfter(openTag & html & closeTag & vbCr)
                 End If
             End With

@@ -2,9 +2,7 @@ Imports EpubExport
 Imports Ebook.Navigation
 Imports Interop
 Imports Paragraphs
-Imports ParagraphAlignments
 Imports RangeInterop
-Imports TextWraps
 Imports VB = Microsoft.VisualBasic
 
 Namespace HtmlExport
@@ -39,7 +37,7 @@ Partial Module DocumentExporter
             ' A level 1 or level 2 heading closes the previous section at the paragraph before it.
             ' A heading at paragraph 1 gives 0, which is below the start of 1, so no empty section
             ' is written.
-            If (p.OutlineLevel = TextWrap.wdOutlineLevel1 Or p.OutlineLevel = TextWrap.wdOutlineLevel2) Then
+            If (p.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel1 Or p.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2) Then
                 startsection2 = index - 1
                 blnook = True
             Else
@@ -101,10 +99,10 @@ Partial Module DocumentExporter
                                     ' unchanged and gets "0_0". A level 2 heading before any level
                                     ' 1 heading gets "0_1", "0_2" and so on.
                                     Select Case BookPages.WordDocument.Paragraphs(ChapterStartSeqIndex).OutlineLevel
-                                        Case TextWrap.wdOutlineLevel1
+                                        Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel1
                                             idefaultTarget += 1
                                             iSubTarget = 0
-                                        Case TextWrap.wdOutlineLevel2
+                                        Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2
                                             iSubTarget += 1
                                     End Select
                                     ' Level 1 raises the chapter counter and resets the sub
@@ -189,7 +187,7 @@ Partial Module DocumentExporter
                 If VB.Len(p.Range.Text) > 1 Or Sindex = BookPages.WordDocument.Paragraphs.Count Then
                     My.Forms.ProgressForm.pgbSub.PerformStep()
                     My.Forms.ProgressForm.lblInfo.Text = "正在分割章节文档：第" & iCurrentIndex & "个文档……"
-                    If p.OutlineLevel = TextWrap.wdOutlineLevel1 Or p.OutlineLevel = TextWrap.wdOutlineLevel2 Then
+                    If p.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel1 Or p.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2 Then
                         If p.Range.Text <> "" Then
                             index = Sindex - 1
                             blnOk = True
@@ -249,7 +247,7 @@ Partial Module DocumentExporter
                                 start1 = iTarget0 & "_" & Target_Default
                                 BookPages.CurrentItem.Href = "appendix" & start1
                                 BookPages.CurrentItem.Label = BookPages.CurrentItem.Href & ".html"
-                            ElseIf BookPages.WordDocument.Paragraphs(iStartPonit).OutlineLevel = TextWrap.wdOutlineLevel1 Then
+                            ElseIf BookPages.WordDocument.Paragraphs(iStartPonit).OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel1 Then
                                 ' Same scheme as the appendices: level 1 gives ChapterPrefix &
                                 ' "3_0", and the level 2 headings under it give "3_1", "3_2".
                                 iChapterid += 1
@@ -257,7 +255,7 @@ Partial Module DocumentExporter
                                 strTarget2 = iChapterid & "_" & iChapterNumber
                                 BookPages.CurrentItem.Href = BookPages.ChapterPrefix & strTarget2
                                 BookPages.CurrentItem.Label = BookPages.CurrentItem.Href & ".html"
-                            ElseIf BookPages.WordDocument.Paragraphs(iStartPonit).OutlineLevel = TextWrap.wdOutlineLevel2 Then
+                            ElseIf BookPages.WordDocument.Paragraphs(iStartPonit).OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2 Then
                                 iChapterNumber += 1
                                 strTarget2 = iChapterid & "_" & iChapterNumber
                                 BookPages.CurrentItem.Href = BookPages.ChapterPrefix & strTarget2
@@ -276,7 +274,7 @@ Partial Module DocumentExporter
                                 BookPages.BookInfo.Publisher = target_temp.Range.Text
                             End If
                             If BookPages.CurrentItem.Href = "copyright" Then
-                                target_temp.SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".txt", ParagraphAlignment.wdFormatText)
+                                target_temp.SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".txt", Microsoft.Office.Interop.Word.WdSaveFormat.wdFormatText)
                             Else
                                 target_temp.SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".doc")
                             End If

@@ -43,13 +43,13 @@ Partial Module DocumentExporter
             BookPages.DataStepWeight += intPara - 1
             For intPass = 1 To intPara
                 BookPages.ReportStepProgress(worker, True, String.Format(UiLocalizer.Resources.GetString("PromptMSplitTag", UiLocalizer.UiCulture) & "{0}/{1}", intPass, intPara))
-                hrefSelection.GoTo(ListGalleries.ListGallery.wdGoToHeading, ChangeType2.wdGoToNext)
+                hrefSelection.GoTo(Microsoft.Office.Interop.Word.WdGoToItem.wdGoToHeading, Microsoft.Office.Interop.Word.WdGoToDirection.wdGoToNext)
 
                 Select Case hrefSelection.ParagraphFormat.OutlineLevel
-                    Case TextWraps.TextWrap.wdOutlineLevel1, TextWraps.TextWrap.wdOutlineLevel2
+                    Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel1, Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2
                         ' A continuous break before each level 1 or 2 heading starts a new section
                         ' there without adding a page break.
-                        hrefSelection.InsertBreak(LineBreaks.LineBreak.wdSectionBreakContinuous)
+                        hrefSelection.InsertBreak(Microsoft.Office.Interop.Word.WdBreakType.wdSectionBreakContinuous)
                         intNewPage += 1
                 End Select
 
@@ -69,10 +69,10 @@ Partial Module DocumentExporter
             For intBreak = 1 To intPara
                 ' The selection moves intCutParagraphs lines ahead of where it is now, so each
                 ' break lands relative to the one before it.
-                hrefSelection.GoTo(ListGalleries.ListGallery.wdGoToLine, ChangeType2.wdGoToNext, intCutParagraphs)
+                hrefSelection.GoTo(Microsoft.Office.Interop.Word.WdGoToItem.wdGoToLine, Microsoft.Office.Interop.Word.WdGoToDirection.wdGoToNext, intCutParagraphs)
 
                 On Error Resume Next
-                hrefSelection.InsertBreak(LineBreaks.LineBreak.wdSectionBreakContinuous)
+                hrefSelection.InsertBreak(Microsoft.Office.Interop.Word.WdBreakType.wdSectionBreakContinuous)
             Next
         End If
 
@@ -151,14 +151,14 @@ Partial Module DocumentExporter
                     With .Range.Find
                         ' ^b matches section breaks, so replacing them with nothing leaves the new
                         ' document as one section without the break copied in with the range.
-                        .Execute("^b", , , , , , , , , "", RowAlignments.RowAlignment.wdReplaceAll)
+                        .Execute("^b", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
                     End With
 
                     ' The file name comes from BookPages.CurrentItem.Href, not from the section
                     ' number.
                     .SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".doc")
                     If BookPages.CurrentItem.Href = "copyright" Then
-                        .SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".txt", ParagraphAlignments.ParagraphAlignment.wdFormatText, , , , , , , , , , 65001, , False)
+                        .SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".txt", Microsoft.Office.Interop.Word.WdSaveFormat.wdFormatText, , , , , , , , , , 65001, , False)
                     End If
 
                     ' Each new document is closed before the next section is handled, so only one
@@ -222,11 +222,11 @@ Partial Module DocumentExporter
             BookPages.DataStepWeight += intPara - 1
             For intPass = 1 To intPara
                 BookPages.ReportStepProgress(worker, True, String.Format(UiLocalizer.Resources.GetString("PromptMSplitTag", UiLocalizer.UiCulture) & "{0}/{1}", intPass, intPara))
-                hrefSelection.GoTo(ListGalleries.ListGallery.wdGoToHeading, ChangeType2.wdGoToNext)
+                hrefSelection.GoTo(Microsoft.Office.Interop.Word.WdGoToItem.wdGoToHeading, Microsoft.Office.Interop.Word.WdGoToDirection.wdGoToNext)
 
                 Select Case hrefSelection.ParagraphFormat.OutlineLevel
-                    Case TextWraps.TextWrap.wdOutlineLevel1, TextWraps.TextWrap.wdOutlineLevel2
-                        hrefSelection.InsertBreak(LineBreaks.LineBreak.wdSectionBreakContinuous)
+                    Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel1, Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2
+                        hrefSelection.InsertBreak(Microsoft.Office.Interop.Word.WdBreakType.wdSectionBreakContinuous)
                         intNewPage += 1
                 End Select
 
@@ -244,10 +244,10 @@ Partial Module DocumentExporter
             intPara = CInt(Int(intP / intCutParagraphs))
 
             For intBreak = 1 To intPara
-                hrefSelection.GoTo(ListGalleries.ListGallery.wdGoToLine, ChangeType2.wdGoToNext, intCutParagraphs)
+                hrefSelection.GoTo(Microsoft.Office.Interop.Word.WdGoToItem.wdGoToLine, Microsoft.Office.Interop.Word.WdGoToDirection.wdGoToNext, intCutParagraphs)
 
                 On Error Resume Next
-                hrefSelection.InsertBreak(LineBreaks.LineBreak.wdSectionBreakContinuous)
+                hrefSelection.InsertBreak(Microsoft.Office.Interop.Word.WdBreakType.wdSectionBreakContinuous)
             Next
         End If
 
@@ -311,12 +311,12 @@ Partial Module DocumentExporter
 
                 With objNewDoc
                     With .Range.Find
-                        .Execute("^b", , , , , , , , , "", RowAlignments.RowAlignment.wdReplaceAll)
+                        .Execute("^b", , , , , , , , , "", Microsoft.Office.Interop.Word.WdReplace.wdReplaceAll)
                     End With
 
                     .SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".doc")
                     If BookPages.CurrentItem.Href = "copyright" Then
-                        .SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".txt", ParagraphAlignments.ParagraphAlignment.wdFormatText, , , , , , , , , , 65001, , False)
+                        .SaveAs(BookPages.TempDirectory & "\" & BookPages.CurrentItem.Href & ".txt", Microsoft.Office.Interop.Word.WdSaveFormat.wdFormatText, , , , , , , , , , 65001, , False)
                     End If
 
                     .Close()
@@ -360,7 +360,7 @@ Partial Module DocumentExporter
 
         Select Case heading.OutlineLevel
 
-            Case TextWraps.TextWrap.wdOutlineLevel1
+            Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel1
                 ' Level 1 does not reset NcxPart1 itself, so it keeps counting through the whole
                 ' book.
                 BookPages.NcxPart1 = BookPages.NcxPart1 + 1
@@ -373,7 +373,7 @@ Partial Module DocumentExporter
                 BookPages.NcxPart8 = 0
                 BookPages.NcxPart9 = 0
 
-            Case TextWraps.TextWrap.wdOutlineLevel2
+            Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2
                 BookPages.CutFileCount = BookPages.CutFileCount + 1
                 BookPages.DataFileCount = 0
                 BookPages.HtmlFileCount = 0
@@ -383,7 +383,7 @@ Partial Module DocumentExporter
                 BookPages.NcxPart8 = 0
                 BookPages.NcxPart9 = 0
 
-            Case TextWraps.TextWrap.wdOutlineLevel3
+            Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel3
                 BookPages.DataFileCount = BookPages.DataFileCount + 1
                 BookPages.HtmlFileCount = 0
                 BookPages.CabFileCount = 0
@@ -392,33 +392,33 @@ Partial Module DocumentExporter
                 BookPages.NcxPart8 = 0
                 BookPages.NcxPart9 = 0
 
-            Case TextWraps.TextWrap.wdOutlineLevel4
+            Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel4
                 BookPages.HtmlFileCount = BookPages.HtmlFileCount + 1
                 BookPages.CabFileCount = 0
                 BookPages.ImageCount = 0
                 BookPages.ErrorCount = 0
                 BookPages.NcxPart8 = 0
                 BookPages.NcxPart9 = 0
-            Case TextWraps.TextWrap.wdOutlineLevel5
+            Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel5
                 BookPages.CabFileCount = BookPages.CabFileCount + 1
                 BookPages.ImageCount = 0
                 BookPages.ErrorCount = 0
                 BookPages.NcxPart8 = 0
                 BookPages.NcxPart9 = 0
-            Case TextWraps.TextWrap.wdOutlineLevel6
+            Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel6
                 BookPages.ImageCount = BookPages.ImageCount + 1
                 BookPages.ErrorCount = 0
                 BookPages.NcxPart8 = 0
                 BookPages.NcxPart9 = 0
-            Case TextWraps.TextWrap.wdOutlineLevel7
+            Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel7
                 BookPages.ErrorCount = BookPages.ErrorCount + 1
                 BookPages.NcxPart8 = 0
                 BookPages.NcxPart9 = 0
-            Case TextWraps.TextWrap.wdOutlineLevel8
+            Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel8
                 BookPages.NcxPart8 = BookPages.NcxPart8 + 1
                 BookPages.NcxPart9 = 0
             ' Level 9 is the deepest level, so there is nothing below it to reset.
-            Case TextWraps.TextWrap.wdOutlineLevel9
+            Case Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel9
                 BookPages.NcxPart9 = BookPages.NcxPart9 + 1
         End Select
 

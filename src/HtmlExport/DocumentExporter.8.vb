@@ -31,7 +31,7 @@ Partial Module DocumentExporter
                 strDirName = EpubExport.BookPages.TempDirectory & "\" & strFileName '生成临时文件夹的名字，目的是把散图单独放一个文件夹中。
                 ' The images of a .doc are pulled out by saving it as filtered HTML and reading
                 ' the picture folder that Word writes beside the .htm file.
-                JS.SaveAs(strDirName & ".htm", ParagraphAlignments.ParagraphAlignment.FilteredHtml) '把doc另存为html
+                JS.SaveAs(strDirName & ".htm", Microsoft.Office.Interop.Word.WdSaveFormat.wdFormatFilteredHTML) '把doc另存为html
                 ' Close the document before its folder is read, so Word does not hold locks on the
                 ' files.
                 JS.Close() '关闭文档

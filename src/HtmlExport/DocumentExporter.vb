@@ -5,7 +5,6 @@ Imports System.ComponentModel
 Imports EpubExport
 Imports Localization
 Imports Paragraphs
-Imports TextWraps
 Imports RangeInterop
 Imports Interop
 
@@ -118,9 +117,9 @@ Partial Module DocumentExporter
             End If
             ' A first paragraph left as body text is raised to outline level 2, so the document
             ' always opens with an outline heading.
-            TitleRaised = eerr.OutlineLevel = TextWrap.wdOutlineLevelBodyText
+            TitleRaised = eerr.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText
             If TitleRaised Then
-                eerr.OutlineLevel = TextWrap.wdOutlineLevel2
+                eerr.OutlineLevel = Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevel2
             End If
             eerr = Nothing
 

@@ -8,7 +8,7 @@ Namespace k
     Public Class WordApplication
         Public Property Visible As Boolean
         Public Property ScreenUpdating As Boolean
-        Public Property WindowState As CaseTypes.CaseType
+        Public Property WindowState As Microsoft.Office.Interop.Word.WdWindowState
         Public ReadOnly Property Documents As Global.DocumentCollectionInterop.IDocumentCollection
         ' The stand-in has no selection (only unused routines of the program ask for it).
         Public Property Selection As Global.TextSelectionInterop.ITextSelection

@@ -5,7 +5,7 @@ Namespace Paragraphs
     ' Paragraph
     Public Interface IParagraph
         ReadOnly Property Range As RangeInterop.IRange
-        Property OutlineLevel As TextWraps.TextWrap
+        Property OutlineLevel As Microsoft.Office.Interop.Word.WdOutlineLevel
         ' Word's Style object; the code reads NameLocal late-bound and compares it with strings.
         Property Style As Object
         Property FirstLineIndent As Single
@@ -34,7 +34,7 @@ Namespace RangeInterop
         Function MoveEnd(Optional Unit As Object = Nothing, Optional Count As Object = Nothing) As Integer
         ReadOnly Property Paragraphs As Global.Paragraphs.IParagraphCollection
         ReadOnly Property ListParagraphs As Global.Paragraphs.IParagraphCollection
-        ReadOnly Property StoryType As StoryKinds.StoryKind
+        ReadOnly Property StoryType As Microsoft.Office.Interop.Word.WdStoryType
         Sub Copy()
         Sub Paste()
         Function Delete(Optional Unit As Object = Nothing, Optional Count As Object = Nothing) As Integer
@@ -48,7 +48,7 @@ Namespace RangeInterop
 
     ' Font
     Public Interface IFont
-        Property ColorIndex As ProtectionTypes.ProtectionType
+        Property ColorIndex As Microsoft.Office.Interop.Word.WdColorIndex
         Property Name As String
         Property Size As Single
     End Interface
@@ -64,8 +64,8 @@ End Namespace
 Namespace ak
     ' ParagraphFormat
     Public Interface IParagraphFormat
-        Property OutlineLevel As TextWraps.TextWrap
-        Property Alignment As ViewTypes.ViewType
+        Property OutlineLevel As Microsoft.Office.Interop.Word.WdOutlineLevel
+        Property Alignment As Microsoft.Office.Interop.Word.WdParagraphAlignment
     End Interface
 End Namespace
 
@@ -125,7 +125,7 @@ End Namespace
 Namespace Documents.Shapes
     ' Shape (floating)
     Public Interface IShape
-        ReadOnly Property Type As FieldTypes.FieldType
+        ReadOnly Property Type As Microsoft.Office.Core.MsoShapeType
         ReadOnly Property TextFrame As ITextFrame
         Property Width As Single
         Property Height As Single
@@ -149,20 +149,20 @@ Namespace Documents.Shapes
 
     ' WrapFormat
     Public Interface IWrapFormat
-        Property Side As UpdateModes.UpdateMode
-        Property Type As Views.ViewType
+        Property Side As Microsoft.Office.Interop.Word.WdWrapSideType
+        Property Type As Microsoft.Office.Interop.Word.WdWrapType
     End Interface
 End Namespace
 
 Namespace Documents.InlineShapes
     ' InlineShape
     Public Interface IInlineShape
-        ReadOnly Property Type As DocumentCollections.StyleKind
+        ReadOnly Property Type As Microsoft.Office.Interop.Word.WdInlineShapeType
         Property Width As Single
         Property Height As Single
         ReadOnly Property Range As RangeInterop.IRange
         Property AlternativeText As String
-        Property LockAspectRatio As SignedStates.SignedState
+        Property LockAspectRatio As Microsoft.Office.Core.MsoTriState
     End Interface
 End Namespace
 

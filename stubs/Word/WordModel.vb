@@ -231,11 +231,11 @@ Namespace Interop
             End Get
         End Property
 
-        Public Property OutlineLevel As Global.TextWraps.TextWrap Implements Global.Paragraphs.IParagraph.OutlineLevel
+        Public Property OutlineLevel As Microsoft.Office.Interop.Word.WdOutlineLevel Implements Global.Paragraphs.IParagraph.OutlineLevel
             Get
                 Return If(Props.Outline > 0, Props.Outline, If(Props.Style Is Nothing, 10, Props.Style.Outline))
             End Get
-            Set(value As Global.TextWraps.TextWrap)
+            Set(value As Microsoft.Office.Interop.Word.WdOutlineLevel)
                 Props.Outline = value
             End Set
         End Property
@@ -414,7 +414,7 @@ Namespace Interop
             End Get
         End Property
 
-        Public ReadOnly Property StoryType As Global.StoryKinds.StoryKind Implements Global.RangeInterop.IRange.StoryType
+        Public ReadOnly Property StoryType As Microsoft.Office.Interop.Word.WdStoryType Implements Global.RangeInterop.IRange.StoryType
             Get
                 Return Story.Kind
             End Get
@@ -476,7 +476,7 @@ Namespace Interop
 
     Public Class WordFont
         Implements Global.RangeInterop.IFont
-        Public Property ColorIndex As Global.ProtectionTypes.ProtectionType Implements Global.RangeInterop.IFont.ColorIndex
+        Public Property ColorIndex As Microsoft.Office.Interop.Word.WdColorIndex Implements Global.RangeInterop.IFont.ColorIndex
         Public Property Name As String = "" Implements Global.RangeInterop.IFont.Name
         Public Property Size As Single = 10.5 Implements Global.RangeInterop.IFont.Size
     End Class
@@ -487,18 +487,18 @@ Namespace Interop
         Friend Sub New(rng As WordRange)
             R = rng
         End Sub
-        Public Property OutlineLevel As Global.TextWraps.TextWrap Implements Global.ak.IParagraphFormat.OutlineLevel
+        Public Property OutlineLevel As Microsoft.Office.Interop.Word.WdOutlineLevel Implements Global.ak.IParagraphFormat.OutlineLevel
             Get
                 Return R.Paragraphs(1).OutlineLevel
             End Get
-            Set(value As Global.TextWraps.TextWrap)
+            Set(value As Microsoft.Office.Interop.Word.WdOutlineLevel)
                 For Each p As WordParagraph In R.Paragraphs
                     p.OutlineLevel = value
                 Next
             End Set
         End Property
         ' Alignment is Word's view only.
-        Public Property Alignment As Global.ViewTypes.ViewType Implements Global.ak.IParagraphFormat.Alignment
+        Public Property Alignment As Microsoft.Office.Interop.Word.WdParagraphAlignment Implements Global.ak.IParagraphFormat.Alignment
     End Class
 
     Public Class WordListFormat

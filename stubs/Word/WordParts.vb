@@ -202,11 +202,11 @@ Namespace Interop
     Public Class WordInlineShape
         Implements Global.Documents.InlineShapes.IInlineShape
         Friend Story As WordStory
-        Public ReadOnly Property Type As Global.DocumentCollections.StyleKind = Global.DocumentCollections.StyleKind.wdInlineShapePicture Implements Global.Documents.InlineShapes.IInlineShape.Type
+        Public ReadOnly Property Type As Microsoft.Office.Interop.Word.WdInlineShapeType = Microsoft.Office.Interop.Word.WdInlineShapeType.wdInlineShapePicture Implements Global.Documents.InlineShapes.IInlineShape.Type
         Public Property Width As Single Implements Global.Documents.InlineShapes.IInlineShape.Width
         Public Property Height As Single Implements Global.Documents.InlineShapes.IInlineShape.Height
         Public Property AlternativeText As String = "" Implements Global.Documents.InlineShapes.IInlineShape.AlternativeText
-        Public Property LockAspectRatio As Global.SignedStates.SignedState Implements Global.Documents.InlineShapes.IInlineShape.LockAspectRatio
+        Public Property LockAspectRatio As Microsoft.Office.Core.MsoTriState Implements Global.Documents.InlineShapes.IInlineShape.LockAspectRatio
         Public ReadOnly Property Range As Global.RangeInterop.IRange Implements Global.Documents.InlineShapes.IInlineShape.Range
             Get
                 Dim p As Integer = Story.PosOf(Me)
@@ -241,10 +241,10 @@ Namespace Interop
         Public Property Width As Single Implements Global.Documents.Shapes.IShape.Width
         Public Property Height As Single Implements Global.Documents.Shapes.IShape.Height
         Public Property AlternativeText As String = "" Implements Global.Documents.Shapes.IShape.AlternativeText
-        Public Property Side As Global.UpdateModes.UpdateMode Implements Global.Documents.Shapes.IWrapFormat.Side
-        Public Property WrapType As Global.Views.ViewType Implements Global.Documents.Shapes.IWrapFormat.Type
+        Public Property Side As Microsoft.Office.Interop.Word.WdWrapSideType Implements Global.Documents.Shapes.IWrapFormat.Side
+        Public Property WrapType As Microsoft.Office.Interop.Word.WdWrapType Implements Global.Documents.Shapes.IWrapFormat.Type
 
-        Public ReadOnly Property Type As Global.FieldTypes.FieldType Implements Global.Documents.Shapes.IShape.Type
+        Public ReadOnly Property Type As Microsoft.Office.Core.MsoShapeType Implements Global.Documents.Shapes.IShape.Type
             Get
                 Return Kind
             End Get
