@@ -391,7 +391,7 @@ Partial Module BookPages
 
         '目次(contents.xhtml)をWord文書で作成するメソッド
 
-        Dim objContentsRange As bm.WordDocument  '目次を書き込む文書
+        Dim objContentsRange As Microsoft.Office.Interop.Word.Document  '目次を書き込む文書
         Dim objContents As Object  '文書の選択範囲
         Dim strOnlyTitle As String
         Dim objNavi As ManifestItem

@@ -16,10 +16,10 @@ Public Interface ITextSelection
 	Property Text() As String
 
 	<DispId(1102)> _
-	Property ParagraphFormat() As ak.IParagraphFormat
+	Property ParagraphFormat() As Microsoft.Office.Interop.Word.ParagraphFormat
 
 	<DispId(262)> _
-	ReadOnly Property Find() As bd.TextFinder
+	ReadOnly Property Find() As Microsoft.Office.Interop.Word.Find
 
 	''' <summary>
 	''' Optional arguments are ByRef Object so an omitted one can be passed as Type.Missing, and the

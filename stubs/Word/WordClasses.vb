@@ -67,7 +67,7 @@ Namespace Interop
 
     ' Document
     Public Class WordDocument
-        Implements Global.bm.WordDocument, Global.Microsoft.Office.Interop.Word.Document
+        Implements Global.Microsoft.Office.Interop.Word.Document
 
         Friend Main As WordStory
         Friend NormalStyle As New WordStyle With {.NameLocal = "Normal"}
@@ -173,7 +173,7 @@ Namespace Interop
 
         ' The document lives in memory only and holds no file, so closing has nothing to release.
         Public Sub Close(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing) _
-            Implements Global.bm.WordDocument.Close, Global.Microsoft.Office.Interop.Word.Document.Close
+            Implements Global.Microsoft.Office.Interop.Word.Document.Close
         End Sub
 
         ' FileFormat 2 (text) writes the text with CRLF paragraphs in the given code page (Encoding).

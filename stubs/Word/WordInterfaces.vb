@@ -27,7 +27,7 @@ Namespace RangeInterop
         Property Text As String
         Property Start As Integer
         Property [End] As Integer
-        ReadOnly Property Find As bd.TextFinder
+        ReadOnly Property Find As Microsoft.Office.Interop.Word.Find
         Sub InsertBefore(Text As String)
         Sub InsertAfter(Text As String)
         Sub InsertParagraphAfter()
@@ -41,7 +41,7 @@ Namespace RangeInterop
         ReadOnly Property Font As IFont
         ReadOnly Property Tables As Documents.Tables.ITableCollection
         ReadOnly Property ListFormat As IListFormat
-        Property ParagraphFormat As ak.IParagraphFormat
+        Property ParagraphFormat As Microsoft.Office.Interop.Word.ParagraphFormat
         Property Style As Object
         Sub Collapse(Optional Direction As Object = Nothing)
     End Interface
@@ -58,44 +58,6 @@ Namespace RangeInterop
         Property ListLevelNumber As Integer
         ReadOnly Property ListType As Integer
         Sub RemoveNumbers(Optional NumberType As Object = Nothing)
-    End Interface
-End Namespace
-
-Namespace ak
-    ' ParagraphFormat
-    Public Interface IParagraphFormat
-        Property OutlineLevel As Microsoft.Office.Interop.Word.WdOutlineLevel
-        Property Alignment As Microsoft.Office.Interop.Word.WdParagraphAlignment
-    End Interface
-End Namespace
-
-Namespace bd
-    ' Find
-    Public Interface TextFinder
-        Property Text As String
-        ReadOnly Property Replacement As TextReplacement
-        Property Forward As Boolean
-        Property MatchWholeWord As Boolean
-        Function Execute(Optional FindText As Object = Nothing, Optional MatchCase As Object = Nothing,
-                         Optional MatchWholeWord As Object = Nothing, Optional MatchWildcards As Object = Nothing,
-                         Optional MatchSoundsLike As Object = Nothing, Optional MatchAllWordForms As Object = Nothing,
-                         Optional Forward As Object = Nothing, Optional Wrap As Object = Nothing,
-                         Optional Format As Object = Nothing, Optional ReplaceWith As Object = Nothing,
-                         Optional Replace As Object = Nothing, Optional MatchKashida As Object = Nothing,
-                         Optional MatchDiacritics As Object = Nothing, Optional MatchAlefHamza As Object = Nothing,
-                         Optional MatchControl As Object = Nothing) As Boolean
-    End Interface
-
-    ' Replacement
-    Public Interface TextReplacement
-        Property Text As String
-    End Interface
-End Namespace
-
-Namespace bm
-    ' The document as the split routines hold it.
-    Public Interface WordDocument
-        Sub Close(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing)
     End Interface
 End Namespace
 
@@ -239,6 +201,30 @@ Namespace Deletions
 End Namespace
 
 Namespace Microsoft.Office.Interop.Word
+    Public Interface ParagraphFormat
+        Property OutlineLevel As WdOutlineLevel
+        Property Alignment As WdParagraphAlignment
+    End Interface
+
+    Public Interface Find
+        Property Text As String
+        ReadOnly Property Replacement As Replacement
+        Property Forward As Boolean
+        Property MatchWholeWord As Boolean
+        Function Execute(Optional FindText As Object = Nothing, Optional MatchCase As Object = Nothing,
+                         Optional MatchWholeWord As Object = Nothing, Optional MatchWildcards As Object = Nothing,
+                         Optional MatchSoundsLike As Object = Nothing, Optional MatchAllWordForms As Object = Nothing,
+                         Optional Forward As Object = Nothing, Optional Wrap As Object = Nothing,
+                         Optional Format As Object = Nothing, Optional ReplaceWith As Object = Nothing,
+                         Optional Replace As Object = Nothing, Optional MatchKashida As Object = Nothing,
+                         Optional MatchDiacritics As Object = Nothing, Optional MatchAlefHamza As Object = Nothing,
+                         Optional MatchControl As Object = Nothing) As Boolean
+    End Interface
+
+    Public Interface Replacement
+        Property Text As String
+    End Interface
+
     Public Interface Document
         Sub Activate()
         ReadOnly Property Content As RangeInterop.IRange

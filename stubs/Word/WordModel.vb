@@ -371,7 +371,7 @@ Namespace Interop
             End Set
         End Property
 
-        Public ReadOnly Property Find As Global.bd.TextFinder Implements Global.RangeInterop.IRange.Find
+        Public ReadOnly Property Find As Microsoft.Office.Interop.Word.Find Implements Global.RangeInterop.IRange.Find
             Get
                 Return New WordFind(Me)
             End Get
@@ -449,11 +449,11 @@ Namespace Interop
             End Get
         End Property
 
-        Public Property ParagraphFormat As Global.ak.IParagraphFormat Implements Global.RangeInterop.IRange.ParagraphFormat
+        Public Property ParagraphFormat As Microsoft.Office.Interop.Word.ParagraphFormat Implements Global.RangeInterop.IRange.ParagraphFormat
             Get
                 Return New WordParagraphFormat(Me)
             End Get
-            Set(value As Global.ak.IParagraphFormat)
+            Set(value As Microsoft.Office.Interop.Word.ParagraphFormat)
                 ParagraphFormat.OutlineLevel = value.OutlineLevel
             End Set
         End Property
@@ -482,12 +482,12 @@ Namespace Interop
     End Class
 
     Public Class WordParagraphFormat
-        Implements Global.ak.IParagraphFormat
+        Implements Microsoft.Office.Interop.Word.ParagraphFormat
         Private ReadOnly R As WordRange
         Friend Sub New(rng As WordRange)
             R = rng
         End Sub
-        Public Property OutlineLevel As Microsoft.Office.Interop.Word.WdOutlineLevel Implements Global.ak.IParagraphFormat.OutlineLevel
+        Public Property OutlineLevel As Microsoft.Office.Interop.Word.WdOutlineLevel Implements Microsoft.Office.Interop.Word.ParagraphFormat.OutlineLevel
             Get
                 Return R.Paragraphs(1).OutlineLevel
             End Get
@@ -498,7 +498,7 @@ Namespace Interop
             End Set
         End Property
         ' Alignment is Word's view only.
-        Public Property Alignment As Microsoft.Office.Interop.Word.WdParagraphAlignment Implements Global.ak.IParagraphFormat.Alignment
+        Public Property Alignment As Microsoft.Office.Interop.Word.WdParagraphAlignment Implements Microsoft.Office.Interop.Word.ParagraphFormat.Alignment
     End Class
 
     Public Class WordListFormat
@@ -538,15 +538,15 @@ Namespace Interop
 
     ' Find: plain text with Word's ^ codes; Replace 0 = find only, 1 = one, 2 = all.
     Public Class WordFind
-        Implements Global.bd.TextFinder
+        Implements Microsoft.Office.Interop.Word.Find
         Private ReadOnly R As WordRange
         Friend Sub New(rng As WordRange)
             R = rng
         End Sub
-        Public Property Text As String = "" Implements Global.bd.TextFinder.Text
-        Public ReadOnly Property Replacement As Global.bd.TextReplacement = New WordReplacement Implements Global.bd.TextFinder.Replacement
-        Public Property Forward As Boolean = True Implements Global.bd.TextFinder.Forward
-        Public Property MatchWholeWord As Boolean Implements Global.bd.TextFinder.MatchWholeWord
+        Public Property Text As String = "" Implements Microsoft.Office.Interop.Word.Find.Text
+        Public ReadOnly Property Replacement As Microsoft.Office.Interop.Word.Replacement = New WordReplacement Implements Microsoft.Office.Interop.Word.Find.Replacement
+        Public Property Forward As Boolean = True Implements Microsoft.Office.Interop.Word.Find.Forward
+        Public Property MatchWholeWord As Boolean Implements Microsoft.Office.Interop.Word.Find.MatchWholeWord
 
         ' The ^ codes of Word's Find box that the program uses.
         Friend Shared Function Codes(s As String, found As String) As String
@@ -597,7 +597,7 @@ Namespace Interop
                                 Optional Format As Object = Nothing, Optional ReplaceWith As Object = Nothing,
                                 Optional Replace As Object = Nothing, Optional MatchKashida As Object = Nothing,
                                 Optional MatchDiacritics As Object = Nothing, Optional MatchAlefHamza As Object = Nothing,
-                                Optional MatchControl As Object = Nothing) As Boolean Implements Global.bd.TextFinder.Execute
+                                Optional MatchControl As Object = Nothing) As Boolean Implements Microsoft.Office.Interop.Word.Find.Execute
             If WordArgs.Given(MatchWildcards) AndAlso CBool(MatchWildcards) Then Throw New NotSupportedException("The Word stand-in finds no wildcard patterns.")
             Dim f As String = Codes(If(WordArgs.Given(FindText), CStr(FindText), Text), "")
             Dim rw As String = If(WordArgs.Given(ReplaceWith), CStr(ReplaceWith), Replacement.Text)
@@ -624,8 +624,8 @@ Namespace Interop
     End Class
 
     Public Class WordReplacement
-        Implements Global.bd.TextReplacement
-        Public Property Text As String = "" Implements Global.bd.TextReplacement.Text
+        Implements Microsoft.Office.Interop.Word.Replacement
+        Public Property Text As String = "" Implements Microsoft.Office.Interop.Word.Replacement.Text
     End Class
 
 End Namespace
