@@ -1,4 +1,4 @@
-namespace d
+namespace States
 {
     public enum StateKind : int
     {
