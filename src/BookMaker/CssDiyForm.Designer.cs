@@ -4,7 +4,7 @@ using System;
 using System.Diagnostics;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
-public partial class ARCUmgodwq : System.Windows.Forms.Form
+public partial class CssDiyForm : System.Windows.Forms.Form
 {
 	internal virtual System.Windows.Forms.ComboBox ComboBoxCssDiyBorderRightWidth
 	{

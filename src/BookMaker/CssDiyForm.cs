@@ -8,7 +8,7 @@ using System.Resources;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
 
-public partial class ARCUmgodwq : Form
+public partial class CssDiyForm : Form
 {
     private void DataGridViewMakingCellEndEdit(object sender, DataGridViewCellEventArgs e)
     {
