@@ -198,7 +198,7 @@ Namespace Interop
 End Namespace
 
 Namespace Microsoft.Office.Interop.Word
-    ' Application, as BookPages.27 names it.
+    ' Application, as BookPages.CopyrightPage.vb names it.
     Public Class Application
         Inherits Global.k.WordApplication
     End Class
