@@ -5,7 +5,7 @@ Partial Module BookPages
     Public OutputFolder As String
     Public BookFileName As String
     Public CoverDirectory As String
-    Public WordApp As k.WordApplication
+    Public WordApp As Microsoft.Office.Interop.Word.Application
     Public WordDocument As Interop.WordDocument
     Public SourceFilePath As String
 

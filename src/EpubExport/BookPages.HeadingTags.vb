@@ -2,8 +2,6 @@ Imports RangeInterop
 Imports Documents.Word
 Imports ReferenceItems
 Imports Paragraphs
-Imports k
-Imports bm
 
 Namespace EpubExport
 Partial Module BookPages

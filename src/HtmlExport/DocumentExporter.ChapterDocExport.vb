@@ -13,7 +13,7 @@ Partial Module DocumentExporter
         Dim datafile As String
 
         Try
-            BookPages.WordApp = New k.WordApplication
+            BookPages.WordApp = New Microsoft.Office.Interop.Word.Application
             If BookPages.WordApp Is Nothing Then
 
                 MsgBox(BookPages.GeneratorName + UiLocalizer.Resources.GetString("PromptWordVer", UiLocalizer.UiCulture))
@@ -52,7 +52,7 @@ Partial Module DocumentExporter
             BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreOpensource", UiLocalizer.UiCulture))
 
             If BookPages.WordApp Is Nothing Then
-                BookPages.WordApp = New k.WordApplication
+                BookPages.WordApp = New Microsoft.Office.Interop.Word.Application
             End If
             BookPages.WordApp.Visible = False
             BookPages.WordApp.ScreenUpdating = False

@@ -4,7 +4,6 @@ Imports Localization
 Imports EpubExport
 Imports Paragraphs
 Imports RangeInterop
-Imports k
 
 Namespace HtmlExport
 Partial Module DocumentExporter
@@ -14,7 +13,7 @@ Partial Module DocumentExporter
     ''' </summary>
     Public Function RunExport(ByVal worker As BackgroundWorker) As Boolean
         Try
-            BookPages.WordApp = New WordApplication()
+            BookPages.WordApp = New Microsoft.Office.Interop.Word.Application()
             If BookPages.WordApp Is Nothing Then
                 MsgBox(BookPages.GeneratorName & UiLocalizer.Resources.GetString("PromptWordVer", UiLocalizer.UiCulture), MsgBoxStyle.OkOnly)
                 Return False
@@ -52,7 +51,7 @@ Partial Module DocumentExporter
             ' 2    Open  Document
             BookPages.ReportStepProgress(worker, True, UiLocalizer.Resources.GetString("PromptMPreOpensource", UiLocalizer.UiCulture))
             If BookPages.WordApp Is Nothing Then
-                BookPages.WordApp = New WordApplication()
+                BookPages.WordApp = New Microsoft.Office.Interop.Word.Application()
             Else
             End If
             BookPages.WordApp.Visible = False

@@ -67,7 +67,7 @@ Partial Module DocumentExporter
             BookPages.ReportStepProgress(by, True, UiLocalizer.Resources.GetString("PromptMPreOpensource", UiLocalizer.UiCulture))
             If BookPages.WordApp Is Nothing Then
                 WordGUID = New Guid("000209FF-0000-0000-C000-000000000046")
-                BookPages.WordApp = CType(CreateObject("Word.Application"), k.WordApplication)
+                BookPages.WordApp = CType(CreateObject("Word.Application"), Microsoft.Office.Interop.Word.Application)
             End If
 
             '禁止显示

@@ -2,10 +2,9 @@
 ' (and, through the ProgId, with CreateObject("Word.Application")).
 Imports System.Runtime.InteropServices
 
-Namespace k
-    ' Application
+Namespace Microsoft.Office.Interop.Word
     <ComVisible(True), ProgId("Word.Application")>
-    Public Class WordApplication
+    Public Class Application
         Public Property Visible As Boolean
         Public Property ScreenUpdating As Boolean
         Public Property WindowState As Microsoft.Office.Interop.Word.WdWindowState
@@ -13,7 +12,7 @@ Namespace k
         ' The stand-in has no selection (only unused routines of the program ask for it).
         Public Property Selection As Global.TextSelectionInterop.ITextSelection
         Public Property ActiveDocument As Global.Interop.WordDocument
-        Public Property Options As New WordOptions
+        Public Property Options As New Options
 
         Public Sub New()
             Documents = New Global.Interop.WordDocuments(Me)
@@ -23,8 +22,7 @@ Namespace k
         End Sub
     End Class
 
-    ' Options
-    Public Class WordOptions
+    Public Class Options
         Public Property AutoFormatReplaceQuotes As Boolean
         Public Property ReplaceSelection As Boolean
     End Class
@@ -34,9 +32,9 @@ Namespace Interop
     ' Documents: Open reads a .docx through DocumentFormat.OpenXml; Add makes a blank document.
     Public Class WordDocuments
         Implements Global.DocumentCollectionInterop.IDocumentCollection
-        Private ReadOnly App As Global.k.WordApplication
+        Private ReadOnly App As Microsoft.Office.Interop.Word.Application
 
-        Friend Sub New(a As Global.k.WordApplication)
+        Friend Sub New(a As Microsoft.Office.Interop.Word.Application)
             App = a
         End Sub
 
@@ -194,12 +192,5 @@ Namespace Interop
             Dim t As String = New String(Main.Text.Where(Function(c) c <> ChrW(1) AndAlso c <> ChrW(2) AndAlso c <> ChrW(7)).ToArray)
             System.IO.File.WriteAllText(CStr(FileName), t.Replace(vbCr, vbCrLf), enc)
         End Sub
-    End Class
-End Namespace
-
-Namespace Microsoft.Office.Interop.Word
-    ' Application, as BookPages.CopyrightPage.vb names it.
-    Public Class Application
-        Inherits Global.k.WordApplication
     End Class
 End Namespace
