@@ -1,6 +1,5 @@
 Imports System.Text.RegularExpressions
 Imports System.ComponentModel
-Imports System.Collections.Generic
 Imports EpubExport
 Imports EpubConverter
 Imports Localization

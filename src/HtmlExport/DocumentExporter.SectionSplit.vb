@@ -178,8 +178,8 @@ Partial Module DocumentExporter
 
 
     ''' <summary>
-    ''' Works like SplitDocument, but heading use comes from CheckUseHeadings. Without headings the
-    ''' user must confirm; Cancel closes the progress form and returns -1 before the document is
+    ''' Works like SplitDocument, heading use coming from HasChapterHeadings too, but without headings
+    ''' the user must confirm; Cancel closes the progress form and returns -1 before the document is
     ''' changed.
     ''' </summary>
     Function SplitDocumentWithPrompt(ByVal worker As BackgroundWorker) As Int32
