@@ -235,14 +235,14 @@ Partial Module BookPages
         ExportFormat = Val(BookTable.Rows(CurrentRowIndex).Item("ExportFormat"))
         Dim str As String
         Select Case ExportFormat
-            Case 0, 3
+            Case ExportFormat2.Epub2, ExportFormat2.Mobi6
                 str = "<?xml version=""1.0"" encoding=""utf-8""?>" & vbCrLf & _
               "<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.1//EN""" & vbCrLf & _
             """http://www.w3.org/TR/xhtml11/DTD/xhtml11.dtd"">" & vbCrLf & _
             "<html xmlns=""http://www.w3.org/1999/xhtml"" xml:lang=""" & UiLocalizer.UiCulture.Name.ToString & """ xmlns:xml=""http://www.w3.org/XML/1998/namespace"">" & vbCrLf
-            ' Formats 1, 2 and 4 use the HTML5 doctype and declare the epub namespace for epub:
-            ' attributes.
-            Case 1, 2, 4
+            ' EPUB 3, EPUB 3.2 and MOBI 8 use the HTML5 doctype and declare the epub namespace for
+            ' epub: attributes.
+            Case ExportFormat2.Epub3, ExportFormat2.Epub32, ExportFormat2.Mobi8
                 str = "<?xml version=""1.0"" encoding=""utf-8""?>" & vbCrLf & _
               "<!DOCTYPE html>" & vbCrLf & _
             "<html xmlns=""http://www.w3.org/1999/xhtml"" xmlns:epub=""http://www.idpf.org/2007/ops"" xml:lang=""" & UiLocalizer.UiCulture.Name.ToString & """ xmlns:xml=""http://www.w3.org/XML/1998/namespace"">" & vbCrLf

@@ -265,14 +265,14 @@ Partial Module DocumentExporter
 
             'Setp 19 Package ZIP
             Select Case BookPages.ExportFormat
-                Case 0, 1, 2
+                Case BookPages.ExportFormat2.Epub2, BookPages.ExportFormat2.Epub3, BookPages.ExportFormat2.Epub32
                     BookPages.ReportStepProgress(by, True, UiLocalizer.Resources.GetString("PromptMPackageMimetype", UiLocalizer.UiCulture))
                     BookPages.WriteMimetype()
                     BookPages.ReportStepProgress(by, True, UiLocalizer.Resources.GetString("PromptMPackageContainer", UiLocalizer.UiCulture))
                     BookPages.WriteContainerXml()
                     BookPages.ReportStepProgress(by, True, UiLocalizer.Resources.GetString("PromptMPackagePack", UiLocalizer.UiCulture) & BookPages.BookFileName)
                     BookPages.BuildEpubZipProcess()
-                Case 3, 4
+                Case BookPages.ExportFormat2.Mobi6, BookPages.ExportFormat2.Mobi8
                     BookPages.ReportStepProgress(by, True, UiLocalizer.Resources.GetString("PromptMPackagePack", UiLocalizer.UiCulture) & BookPages.BookFileName)
                     BookPages.BuildKindleBook()
             End Select
