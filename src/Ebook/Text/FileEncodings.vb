@@ -77,12 +77,7 @@ err:
             GoTo x
         End If
 
-        Dim filebyte() As Byte = File.ReadAllBytes(TheFile)
-        Dim srcEnc As System.Text.Encoding = If(IsStrictUtf8(filebyte), System.Text.Encoding.UTF8, System.Text.Encoding.Default)
-        Dim TXT As String
-        Using sr As New StreamReader(New MemoryStream(filebyte), srcEnc, True)
-            TXT = sr.ReadToEnd()
-        End Using
+        Dim TXT As String = DecodeUtf8OrAnsi(File.ReadAllBytes(TheFile))
         Dim utf8 As Object = CreateObject("ADODB.Stream")
 
         With utf8
@@ -111,11 +106,7 @@ x:
         If enc Is System.Text.Encoding.UTF8 Then
             GoTo x
         End If
-        Dim s As String = ""
-
-        Using sr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(TheFile, If(IsStrictUtf8(File.ReadAllBytes(TheFile)), System.Text.Encoding.UTF8, System.Text.Encoding.Default))
-            s = sr.ReadToEnd()
-        End Using
+        Dim s As String = DecodeUtf8OrAnsi(File.ReadAllBytes(TheFile))
 
         Dim objSR As StreamWriter = New StreamWriter(TheFile)
         objSR.Write(s)
@@ -126,8 +117,9 @@ x:
 
     ''' <summary>
     ''' Tries decoders in a fixed order and returns the first that accepts every byte, so earlier
-    ''' entries win when several fit. An empty file passes the first test and reports ASCII. A
-    ''' missing file shows a message and returns Nothing.
+    ''' entries win when several fit. UTF-8 comes first, but only for bytes beyond ASCII, so a
+    ''' plain ASCII file still reports ASCII, as an empty file does. A missing file shows a message
+    ''' and returns Nothing.
     ''' </summary>
     Public Function DetectEncoding(ByVal TheFile As String) As System.Text.Encoding
         Dim fileBytes() As Byte = Nothing
@@ -152,44 +144,37 @@ x:
             asciidec.GetCharCount(fileBytes, 0, fileBytes.Length, True)
             Return System.Text.Encoding.ASCII
         Catch ex As System.Text.DecoderFallbackException
-            Dim utf8dec As System.Text.Decoder = System.Text.Encoding.UTF8.GetDecoder
-            utf8dec.Fallback = New System.Text.DecoderExceptionFallback
+            ' Chinese code pages next, GBK before Big5. Mono's decoders for them write '?' for a
+            ' bad byte instead of throwing, so a code page fits when it adds no '?'.
+            For Each cp As Integer In {936, 950}
+                If System.Text.Encoding.GetEncoding(cp).GetString(fileBytes).Split("?"c).Length = Array.FindAll(fileBytes, Function(b) b = 63).Length + 1 Then Return System.Text.Encoding.GetEncoding(cp)
+            Next
+            Dim be As System.Text.Decoder = System.Text.Encoding.BigEndianUnicode.GetDecoder
+            be.Fallback = New System.Text.DecoderExceptionFallback
             Try
-                utf8dec.GetCharCount(fileBytes, 0, fileBytes.Length, True)
-                Return System.Text.Encoding.UTF8
-            Catch ex2 As System.Text.DecoderFallbackException
-                ' Chinese code pages next, GBK before Big5. Mono's decoders for them write '?' for a
-                ' bad byte instead of throwing, so a code page fits when it adds no '?'.
-                For Each cp As Integer In {936, 950}
-                    If System.Text.Encoding.GetEncoding(cp).GetString(fileBytes).Split("?"c).Length = Array.FindAll(fileBytes, Function(b) b = 63).Length + 1 Then Return System.Text.Encoding.GetEncoding(cp)
-                Next
-                Dim be As System.Text.Decoder = System.Text.Encoding.BigEndianUnicode.GetDecoder
-                be.Fallback = New System.Text.DecoderExceptionFallback
+                be.GetCharCount(fileBytes, 0, fileBytes.Length, True)
+                Return System.Text.Encoding.BigEndianUnicode
+            Catch ex3 As System.Text.DecoderFallbackException
+                Dim le As System.Text.Decoder = System.Text.Encoding.Unicode.GetDecoder
+                le.Fallback = New System.Text.DecoderExceptionFallback
                 Try
-                    be.GetCharCount(fileBytes, 0, fileBytes.Length, True)
-                    Return System.Text.Encoding.BigEndianUnicode
-                Catch ex3 As System.Text.DecoderFallbackException
-                    Dim le As System.Text.Decoder = System.Text.Encoding.Unicode.GetDecoder
-                    le.Fallback = New System.Text.DecoderExceptionFallback
+                    le.GetCharCount(fileBytes, 0, fileBytes.Length, True)
+                    Return System.Text.Encoding.Unicode
+                Catch ex4 As System.Text.DecoderFallbackException
+                    Dim utf32le As System.Text.Decoder = System.Text.Encoding.UTF32.GetDecoder
+                    utf32le.Fallback = New System.Text.DecoderExceptionFallback
                     Try
-                        le.GetCharCount(fileBytes, 0, fileBytes.Length, True)
-                        Return System.Text.Encoding.Unicode
-                    Catch ex4 As System.Text.DecoderFallbackException
-                        Dim utf32le As System.Text.Decoder = System.Text.Encoding.UTF32.GetDecoder
-                        utf32le.Fallback = New System.Text.DecoderExceptionFallback
+                        utf32le.GetCharCount(fileBytes, 0, fileBytes.Length, True)
+                        Return System.Text.Encoding.UTF32
+                    Catch ex5 As System.Text.DecoderFallbackException
+                        Dim utf7 As System.Text.Decoder = System.Text.Encoding.UTF7.GetDecoder
+                        utf7.Fallback = New System.Text.DecoderExceptionFallback
                         Try
-                            utf32le.GetCharCount(fileBytes, 0, fileBytes.Length, True)
-                            Return System.Text.Encoding.UTF32
-                        Catch ex5 As System.Text.DecoderFallbackException
-                            Dim utf7 As System.Text.Decoder = System.Text.Encoding.UTF7.GetDecoder
-                            utf7.Fallback = New System.Text.DecoderExceptionFallback
-                            Try
-                                utf7.GetCharCount(fileBytes, 0, fileBytes.Length, True)
-                                Return System.Text.Encoding.UTF7
-                            Catch ex6 As System.Text.DecoderFallbackException
-                                ' Nothing means no listed encoding accepted the bytes.
-                                Return Nothing
-                            End Try
+                            utf7.GetCharCount(fileBytes, 0, fileBytes.Length, True)
+                            Return System.Text.Encoding.UTF7
+                        Catch ex6 As System.Text.DecoderFallbackException
+                            ' Nothing means no listed encoding accepted the bytes.
+                            Return Nothing
                         End Try
                     End Try
                 End Try
@@ -333,6 +318,16 @@ x:
         Catch ex As System.Text.DecoderFallbackException
             Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Decodes as UTF-8 when the bytes are valid UTF-8, else with the system ANSI code page; a
+    ''' byte-order mark wins over both.
+    ''' </summary>
+    Private Function DecodeUtf8OrAnsi(ByVal bytes() As Byte) As String
+        Using sr As New StreamReader(New MemoryStream(bytes), If(IsStrictUtf8(bytes), System.Text.Encoding.UTF8, System.Text.Encoding.Default), True)
+            Return sr.ReadToEnd()
+        End Using
     End Function
 
     ''' <summary>
