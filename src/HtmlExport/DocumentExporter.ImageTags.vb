@@ -186,6 +186,8 @@ Partial Module DocumentExporter
         ' width100 first.
         Dim ww1 As Integer = CInt(Left(ww.ToString, 1))
         Dim ww2 As Integer = CInt(Right(ww.ToString, 1))
+        Dim hh1 As Integer = CInt(Left(hh.ToString, 1))
+        Dim hh2 As Integer = CInt(Right(hh.ToString, 1))
         Dim j As Integer = ww - hh
         ' A picture at least as wide, in page share, as it is tall gets a width class, otherwise a
         ' height class.
@@ -204,7 +206,7 @@ Partial Module DocumentExporter
                 Else
                     ' The height class is built from the height digits. For example, 30% wide
                     ' and 70% tall gives height70.
-                    s = "height" & IIf(CInt(Right(hh.ToString, 1)) > 5, (CInt(Left(hh.ToString, 1)) + 1).ToString, Left(hh.ToString, 1)) & "0"
+                    s = "height" & IIf(hh2 > 5, (hh1 + 1).ToString, hh1) & "0"
                 End If
         End Select
         Return s

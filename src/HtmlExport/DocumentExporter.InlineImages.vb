@@ -15,21 +15,12 @@ Partial Module DocumentExporter
             Dim sLx As String = ""
             Dim ImageNote As String = ""
             ' Floating pictures are made inline first so the InlineShapes loop below numbers and
-            ' replaces them too.
-            Dim floatingPictures As New List(Of Documents.Shapes.IShape)
-            For Each r As Documents.Shapes.IShape In BookPages.ActiveDocument.Shapes
-                If r.Type = Microsoft.Office.Core.MsoShapeType.msoPicture Then
-                    floatingPictures.Add(r)
-                End If
-            Next
-            For Each r As Documents.Shapes.IShape In floatingPictures
+            ' replaces them too. Both loops walk a copy, since each change removes the shape from
+            ' the collection it came from.
+            For Each r As Documents.Shapes.IShape In BookPages.ActiveDocument.Shapes.Cast(Of Documents.Shapes.IShape)().Where(Function(s) s.Type = Microsoft.Office.Core.MsoShapeType.msoPicture).ToList()
                 r.ConvertToInlineShape()
             Next
-            Dim inlinePictures As New List(Of Documents.InlineShapes.IInlineShape)
-            For Each IShap In BookPages.ActiveDocument.InlineShapes
-                inlinePictures.Add(IShap)
-            Next
-            For Each IShap In inlinePictures
+            For Each IShap In BookPages.ActiveDocument.InlineShapes.Cast(Of Documents.InlineShapes.IInlineShape)().ToList()
                 If IShap.Type = Microsoft.Office.Interop.Word.WdInlineShapeType.wdInlineShapePicture Then
                     ' The counter is bumped before the cap check and names the file via Format
                     ' "000", so the 7th picture becomes image007.jpg. Starting from 0, Pocket
@@ -250,12 +241,9 @@ Partial Module DocumentExporter
         MarkdownFormatter.WriteAnnotationPage(FootnotesFileName, CBH)
         Dim fi As Integer = 1
         ' This second pass swaps each reference mark in the body for a noteref link. The fi
-        ' numbering must match FC from the first pass so that ftnref_n and ftn_n link both ways.
-        Dim footnoteList As New List(Of ReferenceItems.IReferenceRange)
-        For Each fn As ReferenceItems.IReferenceRange In BookPages.WordDocument.Footnotes
-            footnoteList.Add(fn)
-        Next
-        For Each fn As ReferenceItems.IReferenceRange In footnoteList
+        ' numbering must match FC from the first pass so that ftnref_n and ftn_n link both ways. It
+        ' walks a copy, since each swap removes the footnote from the collection.
+        For Each fn As ReferenceItems.IReferenceRange In BookPages.WordDocument.Footnotes.Cast(Of ReferenceItems.IReferenceRange)().ToList()
             ProcessedCount = ProcessedCount + 1
             Select Case BookPages.Edition.Level
                 Case BookPages.CssItem.Common
