@@ -236,9 +236,6 @@ Partial Public Class CssDiyForm
         ComboBoxCssDiyMarginLeft.Text = ComboBoxCssDiyPageLeft.Text
         ComboBoxCssDiyLineHeight.Text = ComboBoxCssDiyLineHeightOld.Text
 
-        ComboBoxCssDiyMarginTop.Text = ComboBoxCssDiyPMarginTop.Text
-        ComboBoxCssDiyMarginBottom.Text = ComboBoxCssDiyPMarginBottom.Text
-
         ComboBoxCssDiyTextFontSize.Text = ComboBoxCssDiyTextFontSizeOld.Text
         ComboBoxCssDiyColor.Text = ComboBoxCssDiyTextFontColor.Text
         ComboBoxCssDiyTextIndent.Text = ComboBoxCssDiyTextIndentOld.Text

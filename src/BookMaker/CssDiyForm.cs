@@ -507,8 +507,6 @@ public partial class CssDiyForm : Form
         ComboBoxCssDiyMarginBottom.Text = ComboBoxCssDiyPageBottom.Text;
         ComboBoxCssDiyMarginLeft.Text = ComboBoxCssDiyPageLeft.Text;
         ComboBoxCssDiyLineHeight.Text = ComboBoxCssDiyLineHeightOld.Text;
-        ComboBoxCssDiyMarginTop.Text = ComboBoxCssDiyPMarginTop.Text;
-        ComboBoxCssDiyMarginBottom.Text = ComboBoxCssDiyPMarginBottom.Text;
         ComboBoxCssDiyTextFontSize.Text = ComboBoxCssDiyTextFontSizeOld.Text;
         ComboBoxCssDiyColor.Text = ComboBoxCssDiyTextFontColor.Text;
         ComboBoxCssDiyTextIndent.Text = ComboBoxCssDiyTextIndentOld.Text;

@@ -244,33 +244,33 @@ Partial Module BookPages
         'background-image
         With BookTable.Rows(rowIndex)
             If .Item("h1background-image") <> "" Then
-                ' The image is copied under its own file name, while the rule added below always
-                ' points to ../Images/backgroundh1.png.
+                ' The image is copied under its own file name, and the rule added below points to
+                ' that name under ../Images/.
                 BackupFile(.Item("h1background-image").ToString.Trim())
                 ' pre takes the whole h1 block up to the closing brace, so the two declarations
                 ' land at the end of every h1 rule that starts a line. "h1 {\n color: red;\n}"
                 ' gets "\tbackground-image: ...;\n\tbackground-repeat: no-repeat;" before its "}".
                 patterns.Add("(?m)^(?<pre>\bh1\b\s*\{(?<all>[^\}]*))(?<end>\})")
-                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/backgroundh1.png);" & vbNewLine _
+                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/" & GetFileNameWithExtension(.Item("h1background-image").ToString.Trim()) & ");" & vbNewLine _
                     & vbTab & "background-repeat: no-repeat;" & "${end}")
             End If
             If .Item("h2background-image") <> "" Then
                 BackupFile(.Item("h2background-image").ToString.Trim())
                 patterns.Add("(?m)^(?<pre>\bh2\b\s*\{(?<all>[^\}]*))(?<end>\})")
-                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/backgroundh2.png);" & vbNewLine _
+                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/" & GetFileNameWithExtension(.Item("h2background-image").ToString.Trim()) & ");" & vbNewLine _
                     & vbTab & "background-repeat: no-repeat;" & "${end}")
             End If
             If .Item("h3background-image") <> "" Then
                 BackupFile(.Item("h3background-image").ToString.Trim())
                 patterns.Add("(?m)^(?<pre>\bh3\b\s*\{(?<all>[^\}]*))(?<end>\})")
-                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/backgroundh3.png);" & vbNewLine _
+                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/" & GetFileNameWithExtension(.Item("h3background-image").ToString.Trim()) & ");" & vbNewLine _
                     & vbTab & "background-repeat: no-repeat;" & "${end}")
             End If
 
             If .Item("titlepagebackground-image") <> "" Then
                 BackupFile(.Item("titlepagebackground-image").ToString.Trim())
                 patterns.Add("(?m)^(?<pre>\btitlepages\b\s*\{(?<all>[^\}]*))(?<end>\})")
-                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/backgroundtitlepage.png);" & vbNewLine _
+                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/" & GetFileNameWithExtension(.Item("titlepagebackground-image").ToString.Trim()) & ");" & vbNewLine _
                     & vbTab & "background-repeat: no-repeat;" & "${end}")
             End If
             If .Item("backcoverbackground-image") <> "" Then
@@ -278,13 +278,13 @@ Partial Module BookPages
                 ' The leading .* lets backcover sit anywhere on the line, as in "div.backcover",
                 ' and keeps that prefix in pre.
                 patterns.Add("(?m)^(?<pre>.*\bbackcover\b\s*\{(?<all>[^\}]*))(?<end>\})")
-                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/backgroundbackcover.png);" & vbNewLine _
+                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/" & GetFileNameWithExtension(.Item("backcoverbackground-image").ToString.Trim()) & ");" & vbNewLine _
                     & vbTab & "background-repeat: no-repeat;" & "${end}")
             End If
             If .Item("copyrightbackground-image") <> "" Then
                 BackupFile(.Item("copyrightbackground-image").ToString.Trim())
                 patterns.Add("(?m)^(?<pre>.\bcopyright\b[^\{\}]*\s*\{(?<all>[^\}]*))(?<end>\})")
-                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/backgroundcopyright.png);" & vbNewLine _
+                replacements.Add("${pre}" & vbTab & "background-image: url(../Images/" & GetFileNameWithExtension(.Item("copyrightbackground-image").ToString.Trim()) & ");" & vbNewLine _
                     & vbTab & "background-repeat: no-repeat;" & "${end}")
             End If
         End With

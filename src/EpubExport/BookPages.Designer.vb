@@ -234,7 +234,7 @@ Partial Module BookPages
                     strDownloadLocation = strSaveLocation & "\" & bakettfilename            '實際下載後首先放到這兒
                     myFileCopied = CssDirectory & "\~" & bakettfilename                        '備份文件緩存位置
                     oldbak = New IO.FileInfo(strDownloadLocation)                  '備份老文件
-                    If System.IO.File.Exists(strDownloadLocation) Then oldbak.CopyTo(myFileCopied)  '修改的文件試用
+                    If System.IO.File.Exists(strDownloadLocation) Then oldbak.CopyTo(myFileCopied, True)  '修改的文件試用
                     newbak = New IO.FileInfo(myFileCopied)
                     My.Computer.Network.DownloadFile(strDownloadSource, strDownloadLocation, "", "", False, 500, True) '下載
                     strMsg = strMsg & bakettheadname & "：" & Chr(9) & bakettfilename & ControlChars.NewLine '輸出下載信息
@@ -242,7 +242,7 @@ Partial Module BookPages
                 Catch
                     strMsgNoUp = strMsgNoUp & bakettheadname & "：" & Chr(9) & bakettfilename & ControlChars.NewLine '輸出下載失敗信息
                     If System.IO.File.Exists(myFileCopied) Then
-                        newbak.CopyTo(strDownloadLocation) '把備份還原過來
+                        newbak.CopyTo(strDownloadLocation, True) '把備份還原過來
                         newbak.Delete()
                     End If
                 End Try
@@ -301,7 +301,7 @@ Partial Module BookPages
                     strDownloadLocation = strSaveLocation & "\" & bakettfilename            '實際下載後首先放到這兒
                     myFileCopied = CssDirectory & "\~" & bakettfilename                        '備份文件緩存位置
                     oldbak = New IO.FileInfo(strDownloadLocation)                  '備份老文件
-                    If System.IO.File.Exists(strDownloadLocation) Then oldbak.CopyTo(myFileCopied)  '修改的文件試用
+                    If System.IO.File.Exists(strDownloadLocation) Then oldbak.CopyTo(myFileCopied, True)  '修改的文件試用
                     newbak = New IO.FileInfo(myFileCopied)
                     My.Computer.Network.DownloadFile(strDownloadSource, strDownloadLocation, "", "", False, 500, True) '下載
                     strMsg = strMsg & bakettheadname & "：" & Chr(9) & bakettfilename & ControlChars.NewLine '輸出下載信息
@@ -309,7 +309,7 @@ Partial Module BookPages
                 Catch
                     strMsgNoUp = strMsgNoUp & bakettheadname & "：" & Chr(9) & bakettfilename & ControlChars.NewLine '輸出下載失敗信息
                     If System.IO.File.Exists(myFileCopied) Then
-                        newbak.CopyTo(strDownloadLocation) '把備份還原過來
+                        newbak.CopyTo(strDownloadLocation, True) '把備份還原過來
                         newbak.Delete()
                     End If
                 End Try

@@ -22,20 +22,31 @@ Public Class StyleTests
 
     <Fact>
     Public Sub ChosenStyleAndSimpleEditorValueReachStyleCss()
+        Dim picture As String = Path.Combine(p.WorkDirectory, "heading.png")
+        Using b As New Drawing.Bitmap(4, 4) : b.Save(picture, Drawing.Imaging.ImageFormat.Png) : End Using
         p.Ui(Sub()
                  p.Form.ToolStripMenuItemStyles.PerformClick() ' menu: the Styles page
                  Assert.True(p.Form.ButtonCssDiySaveSimple.Visible)
                  p.Form.ComboBoxCssSelect.SelectedIndex = 0 ' Oxen
                  p.Form.ComboBoxCssDiyTextFontColor.Text = "#123456"
                  p.Form.ComboBoxCssDiyTextIndentOld.Text = "3"
+                 p.Form.ComboBoxCssDiyPageUp.Text = "4"
+                 p.Form.ComboBoxCssDiyPMarginTop.Text = "1"
                  p.Form.ButtonCssDiySaveSimple.PerformClick()
                  Assert.Equal("oxen.css", p.Form.TextBoxCssSelectFile.Text)
                  Assert.Equal("#123456", BookPages.BookTable.Rows(BookPages.CurrentRowIndex)("bodycolor"))
+                 Assert.Equal("4", p.Form.ComboBoxCssDiyMarginTop.Text) ' the advanced boxes show the body margins
+                 BookPages.WriteConfigValue("diy", "h1background-image", picture)
              End Sub)
-        Dim css As String = StyleCss("styled")
-        Assert.Contains("/*Name: Oxen*/", css)
-        Assert.Matches("body \{[^}]*color: #123456;", css)
-        Assert.Matches("p \{[^}]*text-indent: 3em;", css)
+        Try
+            Dim css As String = StyleCss("styled")
+            Assert.Contains("/*Name: Oxen*/", css)
+            Assert.Matches("body \{[^}]*color: #123456;", css)
+            Assert.Matches("p \{[^}]*text-indent: 3em;", css)
+            Assert.Matches("h1\s*\{[^}]*background-image: url\(../Images/heading.png\)", css)
+        Finally
+            p.Ui(Function() BookPages.WriteConfigValue("diy", "h1background-image", ""))
+        End Try
     End Sub
 
     <Fact>
@@ -149,6 +160,7 @@ Public Class StyleTests
                                              Dim ctx = listener.GetContext()
                                              asked.Add(ctx.Request.Url.AbsolutePath)
                                              Dim body = Text.Encoding.UTF8.GetBytes(If(ctx.Request.Url.AbsolutePath.EndsWith("/oxen.css"), oxen, served))
+                                             If ctx.Request.Url.AbsolutePath.EndsWith("/oxen-gone.css") Then ctx.Response.StatusCode = 404
                                              ctx.Response.OutputStream.Write(body, 0, body.Length)
                                              ctx.Response.Close()
                                          End While
@@ -163,15 +175,24 @@ Public Class StyleTests
                      Dim row As DataRow = BookPages.StyleTable.NewRow()
                      row("cssname") = "Oxen Later" : row("cssfile") = "oxen-later.css" : row("cssauthor") = "" : row("cssver") = "" : row("cssdate") = "" : row("cssnote") = ""
                      BookPages.StyleTable.Rows.Add(row)
+                     ' a style the server no longer has, with its copy here and a backup left from before
+                     row = BookPages.StyleTable.NewRow()
+                     row("cssname") = "Oxen Gone" : row("cssfile") = "oxen-gone.css" : row("cssauthor") = "" : row("cssver") = "" : row("cssdate") = "" : row("cssnote") = ""
+                     BookPages.StyleTable.Rows.Add(row)
                  End Sub)
+            File.WriteAllText(Path.Combine(dir, "oxen-gone.css"), oxen)
+            File.WriteAllText(Path.Combine(dir, "~oxen-gone.css"), "old")
             p.RunWithDialogs(Sub() BookPages.UpdateCssFiles(), AddressOf ProgramFixture.CloseMessage)
             Assert.Contains("/ad/oxen-later.css", asked)
             Assert.Equal(served, File.ReadAllText(Path.Combine(dir, "oxen-later.css")))
+            Assert.Equal(oxen, File.ReadAllText(Path.Combine(dir, "oxen-gone.css")))
+            Assert.False(File.Exists(Path.Combine(dir, "~oxen-gone.css")))
         Finally
             listener.Stop()
             p.Ui(Sub()
                      BookPages.WriteConfigValue("Style", "CssServer", "http://127.0.0.1:9/ad")
                      ForgetStyle("oxen-later.css")
+                     ForgetStyle("oxen-gone.css")
                  End Sub)
             File.WriteAllText(Path.Combine(dir, "oxen.css"), oxen)
         End Try
