@@ -293,6 +293,7 @@ Partial Module BookPages
                 xd.Load(ConfigFilePath)
             Catch ex As Exception
                 MsgBox(Localization.UiLocalizer.Resources.GetString("PromptErrer") & ControlChars.CrLf & ConfigFilePath)
+                Return Nothing
             End Try
         Else
             xd.LoadXml(configs)
@@ -302,12 +303,12 @@ Partial Module BookPages
 
         If iniele.Name = "config" Then
             Dim eleSec, eleKey As Xml.XmlElement
-            For Each eleSec In iniele.ChildNodes
+            For Each eleSec In iniele.ChildNodes.OfType(Of Xml.XmlElement)()
                 If eleSec.NodeType = XmlNodeType.Element AndAlso eleSec.HasAttributes AndAlso eleSec.Name = "Section" Then
                     ' Attributes are read by position: Name first, value second. When no section
                     ' or key matches, the function returns Nothing.
                     If eleSec.Attributes(0).Name = "Name" AndAlso eleSec.Attributes(0).Value = stt Then
-                        For Each eleKey In eleSec.ChildNodes
+                        For Each eleKey In eleSec.ChildNodes.OfType(Of Xml.XmlElement)()
                             If eleKey.NodeType = XmlNodeType.Element AndAlso eleKey.HasAttributes AndAlso eleKey.Name = "Key" Then
                                 If eleKey.Attributes(0).Name = "Name" AndAlso eleKey.Attributes(0).Value = stw Then
                                     Return eleKey.Attributes(1).Value
@@ -344,13 +345,13 @@ Partial Module BookPages
             iniele = xd.DocumentElement
 
             If iniele.Name = "config" Then
-                For Each eleSec In iniele.ChildNodes
+                For Each eleSec In iniele.ChildNodes.OfType(Of Xml.XmlElement)()
                     If eleSec.Name = "Section" Then
                         ' Keys are matched by attribute position: the first attribute must be
                         ' Name, and the second holds the value. Every matching key is updated.
                         ' When no key matches, nothing is added, yet True is still returned.
                         If eleSec.Attributes(0).Name = "Name" And eleSec.Attributes(0).Value = stt Then
-                            For Each eleKey In eleSec.ChildNodes
+                            For Each eleKey In eleSec.ChildNodes.OfType(Of Xml.XmlElement)()
                                 If eleKey.NodeType = XmlNodeType.Element AndAlso eleKey.HasAttributes AndAlso eleKey.Name = "Key" Then
                                     If eleKey.Attributes(0).Name = "Name" AndAlso eleKey.Attributes(0).Value = stw Then
                                         eleKey.Attributes(1).Value = stx

@@ -16,7 +16,7 @@ Partial Module BookPages
         Dim Root As XmlElement = xl.DocumentElement ' Get the root element.
         '取得根元素 getRoot 
         If Root.Name = "config" Then '检查是否有根元素 getRoot 
-            For Each xe As XmlElement In Root.ChildNodes
+            For Each xe As XmlElement In Root.ChildNodes.OfType(Of XmlElement)()
                 If xe.NodeType = XmlNodeType.Element Then
                     If xe.HasAttributes Then
                         If xe.Name = "Section" Then
@@ -24,7 +24,7 @@ Partial Module BookPages
                             ' only when its first attribute is Name="Style". The same Name in a
                             ' later position is skipped.
                             If xe.Attributes(0).Name = "Name" AndAlso xe.Attributes(0).Value = xSectionName Then
-                                For Each xxe As XmlElement In xe.ChildNodes
+                                For Each xxe As XmlElement In xe.ChildNodes.OfType(Of XmlElement)()
                                     If xxe.NodeType = XmlNodeType.Element Then
                                         If xxe.HasAttributes Then
                                             If xxe.Name = "Key" Then

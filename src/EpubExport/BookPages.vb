@@ -645,7 +645,7 @@ Partial Module BookPages
         ' exception here.
         ExportSettingsForm.CheckBoxCoverPage.Checked = CBool(ReadConfigValue("Options", "Cover", Nothing))
         ExportSettingsForm.CheckBoxTitlePage.Checked = CBool(ReadConfigValue("Options", "Titlepage", Nothing))
-        ExportSettingsForm.CheckBoxCoverPage.Checked = CBool(ReadConfigValue("Options", "Contents", Nothing))
+        ExportSettingsForm.CheckBoxContentsPage.Checked = CBool(ReadConfigValue("Options", "Contents", Nothing))
         ExportSettingsForm.CheckBoxAboutPage.Checked = CBool(ReadConfigValue("Options", "About", Nothing))
         ExportSettingsForm.CheckBoxHowtoreadPage.Checked = CBool(ReadConfigValue("Options", "Howtoread", Nothing))
         ExportSettingsForm.CheckBoxCopyrightPage.Checked = CBool(ReadConfigValue("Options", "Copyright", Nothing))

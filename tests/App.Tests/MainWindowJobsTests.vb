@@ -221,6 +221,10 @@ Public Class MainWindowJobsTests
             p.RunWithDialogs(Sub() GetType(BookMaker.CssDiyForm).GetMethod("PromptSaveIni", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing),
                              ProgramFixture.AnswerMessage(seen, "OK"))
             Assert.Equal({"Saved Title", "Saved Type"}, p.Ui(Function() {BookPages.ReadConfigValue("Bookinfo", "Title"), BookPages.ReadConfigValue("Bookinfo", "Type")}))
+            ' A comment written by hand under the root and in a section is passed over, and the
+            ' Contents option leaves the Cover one as saved.
+            p.Ui(Function() BookPages.WriteConfigValue("Options", "Cover", "False"))
+            File.WriteAllText(config, File.ReadAllText(config).Replace("<config>", "<config><!-- by hand -->").Replace("<Section Name=""Options"">", "<Section Name=""Options""><!-- by hand -->"))
             p.Ui(Sub()
                      f.tbBookName.Text = ""
                      f.tbBookType.Text = ""
@@ -230,6 +234,12 @@ Public Class MainWindowJobsTests
                      f.ToolStripMenuItemViewNewbie.PerformClick()
                  End Sub)
             Assert.Equal({"Saved Title", "Saved Type"}, p.Ui(Function() {f.tbBookName.Text, f.tbBookType.Text}))
+            Assert.False(p.Ui(Function() f.CheckBoxCoverPage.Checked))
+            ' An unreadable file gives its message and no value.
+            File.WriteAllText(config, "<config>")
+            Dim value As String = "unread"
+            p.RunWithDialogs(Sub() value = BookPages.ReadConfigValue("Bookinfo", "Title"), ProgramFixture.AnswerMessage(seen, "OK"))
+            Assert.Null(value)
         Finally
             File.WriteAllBytes(config, shipped)
             p.Ui(Sub()
@@ -239,8 +249,9 @@ Public Class MainWindowJobsTests
                      BookPages.PopulateCssList()
                      f.tbBookName.Text = before(0)
                      f.tbBookType.Text = before(1)
+                     f.CheckBoxCoverPage.Checked = True
                  End Sub)
         End Try
-        Assert.Single(seen)
+        Assert.Equal(2, seen.Count)
     End Sub
 End Class
