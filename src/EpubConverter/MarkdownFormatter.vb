@@ -886,7 +886,7 @@ Module MarkdownFormatter
             ' The definition for this id is removed, with any indented continuation lines, so it
             ' does not become a paragraph.
             If booPayAtt Then
-                pat = "(?m)^ *\[" & colStrCh1 & "]:\s*(?:\r?\n)?(?<text>(?<l1>(?: {4}|\t))?.*\r?\n?(?<l2>\r?\n(?: {4}|\t).*\r?\n)*)\r?\n"
+                pat = "(?m)^ *\[" & EscapeRegex(colStrCh1) & "]:\s*(?:\r?\n)?(?<text>(?<l1>(?: {4}|\t))?.*\r?\n?(?<l2>\r?\n(?: {4}|\t).*\r?\n)*)\r?\n"
                 sorMWork = Regex.Replace(sorMWork, pat, "")
                 booPayAtt = False
             End If
@@ -898,9 +898,9 @@ Module MarkdownFormatter
 
 
     ''' <summary>
-    ''' Looks up "[id]: url "title"" in BookPages.CurrentBookTitle and returns "url|title", both
-    ''' HTML-escaped. With no definition it returns "|". The definition is removed from
-    ''' CurrentBookTitle, not from the string the caller is converting.
+    ''' Looks up "[id]: url "title"" in BookPages.CurrentBookTitle and returns "url|title" as
+    ''' written; the caller escapes them. With no definition it returns "|". The definition stays
+    ''' in CurrentBookTitle, so every link with the same id finds it.
     ''' </summary>
     Public Function ResolveReferenceLink(sorMWork As String, ordWork As BackgroundWorker) As String
 
@@ -910,14 +910,13 @@ Module MarkdownFormatter
         Dim pat As String
         Dim mc As Match
 
-        pat = "\[" & sorMWork & "]:\s*(?<url>[^\(\[\r\n\s""']+)(?:\s+[""'\(](?<title>.+)[""'\)])*"
+        pat = "\[" & EscapeRegex(sorMWork) & "]:\s*(?<url>[^\(\[\r\n\s""']+)(?:\s+[""'\(](?<title>.+)[""'\)])*"
         mc = Regex.Match(BookPages.CurrentBookTitle, pat)
         If mc.Success Then
-            colStrUrl = BookPages.EscapeHtml(mc.Groups("url").Value, True)
-            colStrTitle = BookPages.EscapeHtml(mc.Groups("title").Value, True)
+            colStrUrl = mc.Groups("url").Value
+            colStrTitle = mc.Groups("title").Value
         End If
 
-        BookPages.CurrentBookTitle = Regex.Replace(BookPages.CurrentBookTitle, pat, "")
         Return colStrUrl + "|" + colStrTitle
     End Function
 

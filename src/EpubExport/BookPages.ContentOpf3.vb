@@ -231,7 +231,7 @@ Partial Module BookPages
         Next
 
         dblglSpAnnotation = ""
-        If AddFootnotes = True And Annotations = AnnotationMode.inLine Then
+        If HasFootnotes = False And AddFootnotes = True And Annotations = AnnotationMode.inLine Then
             dblglSpAnnotation = Indent & Indent & "<itemref idref=""annotation.xhtml""/>" & vbCrLf
         End If
 

@@ -296,7 +296,7 @@ Partial Module BookPages
             .Rows(8).Cells(0).Value = IIf(BookTable.Rows(CurrentRowIndex).Item("InitialStyle") = "", ReadConfigValue("Options", "InitialStyle", Nothing), BookTable.Rows(CurrentRowIndex).Item("InitialStyle"))
             .Rows(9).Cells(0).Value = IIf(BookTable.Rows(CurrentRowIndex).Item("IndentStyle") = "", ReadConfigValue("Options", "IndentStyle", Nothing), BookTable.Rows(CurrentRowIndex).Item("IndentStyle"))
             .Rows(10).Cells(0).Value = IIf(BookTable.Rows(CurrentRowIndex).Item("ImageNoteStyle") = "", ReadConfigValue("Options", "ImageNoteStyle", Nothing), BookTable.Rows(CurrentRowIndex).Item("ImageNoteStyle"))
-            .Rows(11).Cells(0).Value = IIf(BookTable.Rows(CurrentRowIndex).Item("ImageNoteStyle") = "", ReadConfigValue("Options", "ImageNoteStyle", Nothing), BookTable.Rows(CurrentRowIndex).Item("ImageNoteStyle"))
+            .Rows(11).Cells(0).Value = IIf(BookTable.Rows(CurrentRowIndex).Item("AnnotationStyle") = "", ReadConfigValue("Options", "AnnotationStyle", Nothing), BookTable.Rows(CurrentRowIndex).Item("AnnotationStyle"))
             .Rows(12).Cells(0).Value = IIf(BookTable.Rows(CurrentRowIndex).Item("HtmlStyle") = "", ReadConfigValue("Options", "HtmlStyle", Nothing), BookTable.Rows(CurrentRowIndex).Item("HtmlStyle"))
             .Rows(13).Cells(0).Value = IIf(BookTable.Rows(CurrentRowIndex).Item("WritingMode") = "", ReadConfigValue("Options", "WritingMode", Nothing), BookTable.Rows(CurrentRowIndex).Item("WritingMode"))
             .Rows(14).Cells(0).Value = IIf(BookTable.Rows(CurrentRowIndex).Item("ExportFormat") = "", ReadConfigValue("Options", "ExportFormat", Nothing), BookTable.Rows(CurrentRowIndex).Item("ExportFormat"))

@@ -75,8 +75,10 @@ Partial Module BookPages
         Dim strSpineContentItem As String
         strSpineContentItem = Indent & Indent & "<itemref idref=""titlepage.xhtml""/>" & vbCrLf
 
-        strSpineContentItem = strSpineContentItem _
+        If Not HideContentsEntry Then
+            strSpineContentItem = strSpineContentItem _
                         & Indent & Indent & "<itemref idref=""contents.xhtml""/>" & vbCrLf
+        End If
 
         Dim strSpineContentFile As String = ""
         Dim m As Ebook.Navigation.NavPoint

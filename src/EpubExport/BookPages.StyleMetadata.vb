@@ -214,7 +214,7 @@ Partial Module BookPages
         myDataTable3.Columns.Add("cssname", Type.GetType("System.String"))
         myDataTable3.Columns.Add("cssauthor", Type.GetType("System.String"))
         myDataTable3.Columns.Add("cssfile", Type.GetType("System.String"))
-        myDataTable3.PrimaryKey = New DataColumn() {myDataTable3.Columns("bookID")}
+        myDataTable3.PrimaryKey = New DataColumn() {myDataTable3.Columns("styleID")}
 
         ' Each relation makes epub.ID unique and adds a foreign key constraint. Rows in book,
         ' making and style need an ID that already exists in epub.

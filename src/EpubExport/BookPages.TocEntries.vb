@@ -146,7 +146,7 @@ Partial Module BookPages
                             ' literally. Any existing id attribute is captured and left out of the
                             ' replacement, so the heading ends up with exactly one id, the new
                             ' one.
-                            matchPattern = "<h" + level + "(?<ha>[^\<\>id]*)(?<id>\s\bid\b\s*=\s*""[^\<\>id""]*"")*(?<hb>[^\<\>id]*)\>" + escapedHeading + "</h" + level + ">"
+                            matchPattern = "<h" + level + "(?<ha>(?:(?!\sid\s*=)[^\<\>])*)(?<id>\s\bid\b\s*=\s*""[^\<\>""]*"")*(?<hb>(?:(?!\sid\s*=)[^\<\>])*)\>" + escapedHeading + "</h" + level + ">"
 
                             replacement = "<h" + level + "${ha} id = """ + CurrentEntry.Properties + """${hb}>" + heading.Trim + "</h" + level + ">"
 

@@ -130,11 +130,10 @@ Namespace HtmlExport
                 aftr = ftm
                 rRange = BookPages.ActiveDocument.Range(aftr.Reference.Start, aftr.Reference.End)
                 ' The copy goes through the system clipboard and replaces whatever it held. The
-                ' same note text is pasted again into the annotation block below.
+                ' note text is pasted into the annotation block below.
                 aftr.Range.Copy()
                 Dim mdn = rRange
                 mdn.Text = "<a href = ""#ftn_" & i & """ id = ""ftnref_" & i & """><sup>[" & i & "]</sup></a>"
-                mdn.Paste()
                 mdn.Font.ColorIndex = Microsoft.Office.Interop.Word.WdColorIndex.wdRed
 
                 noteStart = "<p>　　<a href = ""#ftnref_" & i & """ id = ""ftn_" & i & """>[" & i & "]</a>　"
