@@ -171,14 +171,13 @@ Public Class StyleTests
         Try
             p.Ui(Sub()
                      BookPages.WriteConfigValue("Style", "CssServer", "http://127.0.0.1:" & port & "/ad")
-                     ' a style listed after the DIY row
-                     Dim row As DataRow = BookPages.StyleTable.NewRow()
-                     row("cssname") = "Oxen Later" : row("cssfile") = "oxen-later.css" : row("cssauthor") = "" : row("cssver") = "" : row("cssdate") = "" : row("cssnote") = ""
-                     BookPages.StyleTable.Rows.Add(row)
-                     ' a style the server no longer has, with its copy here and a backup left from before
-                     row = BookPages.StyleTable.NewRow()
-                     row("cssname") = "Oxen Gone" : row("cssfile") = "oxen-gone.css" : row("cssauthor") = "" : row("cssver") = "" : row("cssdate") = "" : row("cssnote") = ""
-                     BookPages.StyleTable.Rows.Add(row)
+                     ' two styles listed after the DIY row; the server no longer has the second, which has
+                     ' its copy here and a backup left from before
+                     For Each style In {"Oxen Later", "Oxen Gone"}
+                         Dim row As DataRow = BookPages.StyleTable.NewRow()
+                         row("cssname") = style : row("cssfile") = style.ToLower().Replace(" ", "-") & ".css" : row("cssauthor") = "" : row("cssver") = "" : row("cssdate") = "" : row("cssnote") = ""
+                         BookPages.StyleTable.Rows.Add(row)
+                     Next
                  End Sub)
             File.WriteAllText(Path.Combine(dir, "oxen-gone.css"), oxen)
             File.WriteAllText(Path.Combine(dir, "~oxen-gone.css"), "old")
