@@ -383,8 +383,8 @@ Partial Public Class CssDiyForm
                 If prompt = DialogResult.OK Then
                     ' The path is quoted so folders with spaces work, for example
                     ' /select,"C:\out\Book.epub". Explorer opens the folder with the file
-                    ' selected.
-                    Dim shcmd As String = "/select,""" + BookPages.OutputFolder + "\" + BookPages.BookFileName + """"
+                    ' selected. An empty OutputFolder means the book went to AppDirectory.
+                    Dim shcmd As String = "/select,""" + IIf(BookPages.OutputFolder <> "", BookPages.OutputFolder, BookPages.AppDirectory) + "\" + BookPages.BookFileName + """"
                     Call Process.Start("explorer.exe", shcmd)
                 End If
             End If

@@ -283,9 +283,9 @@ Partial Module BookPages
             Dim sourceFilePath As String
             Dim destFilePath As String
             ' The move expects the generated book in OutputFolder2. Passing True overwrites a book
-            ' of the same name in OutputFolder.
+            ' of the same name in OutputFolder, or in AppDirectory when OutputFolder is empty.
             sourceFilePath = OutputFolder2 + "\" + BookFileName
-            destFilePath = (OutputFolder) + "\" + BookFileName
+            destFilePath = IIf(OutputFolder <> "", OutputFolder, AppDirectory) + "\" + BookFileName
             If Microsoft.VisualBasic.FileIO.FileSystem.FileExists(sourceFilePath) Then
                 Microsoft.VisualBasic.FileIO.FileSystem.MoveFile(sourceFilePath, destFilePath, True)
             Else

@@ -51,12 +51,12 @@ Public Class ProgramFixture
     ''' <summary>
     ''' Picks source (a file named fileName holding content) and output as the file dialogs do,
     ''' chooses the format as its menu item does ("epub2", "epub3", "epub32", "mobi6", "mobi8"),
-    ''' and runs the conversion as the form's worker does. Returns the book's path.
+    ''' and runs the conversion as the form's worker does. Returns the book's path, saveTo when given.
     ''' </summary>
-    Public Function MakeBook(ByVal fileName As String, ByVal content As Byte(), ByVal format As String) As String
+    Public Function MakeBook(ByVal fileName As String, ByVal content As Byte(), ByVal format As String, Optional ByVal saveTo As String = "") As String
         Dim source As String = Path.Combine(WorkDirectory, fileName)
         File.WriteAllBytes(source, content)
-        Dim book As String = Path.Combine(WorkDirectory, Path.GetFileNameWithoutExtension(fileName) & If(format.StartsWith("mobi"), ".mobi", ".epub"))
+        Dim book As String = If(saveTo <> "", saveTo, Path.Combine(WorkDirectory, Path.GetFileNameWithoutExtension(fileName) & If(format.StartsWith("mobi"), ".mobi", ".epub")))
         If File.Exists(book) Then File.Delete(book)
         Dim ok As Boolean = Ui(Function()
                                    BookPages.SourceFilePath = source
@@ -73,8 +73,8 @@ Public Class ProgramFixture
         Return book
     End Function
 
-    Public Function MakeBook(ByVal name As String, ByVal text As String, ByVal format As String) As String
-        Return MakeBook(name & ".md", System.Text.Encoding.UTF8.GetBytes(text), format)
+    Public Function MakeBook(ByVal name As String, ByVal text As String, ByVal format As String, Optional ByVal saveTo As String = "") As String
+        Return MakeBook(name & ".md", System.Text.Encoding.UTF8.GetBytes(text), format, saveTo)
     End Function
 
     ''' <summary>Runs a job that opens modal windows on the UI thread, and answers each window
