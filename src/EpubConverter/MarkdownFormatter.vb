@@ -426,7 +426,7 @@ Module MarkdownFormatter
 
 
         'heading(1) ## 
-        pat = "(?m)^(?<tag>#{1,6})(?<text>[^#\r?\n]*)(?<other>#*\r?\n?{:?(?<alist>[^{:}]*)}?)?"
+        pat = "(?m)^(?<tag>#{1,6})(?<text>(?:#*[^#\r\n])*)#*(?<other>\r?\n?{:?(?<alist>[^{:}]*)}?)?"
 
         mcs = Regex.Matches(sorMWork, pat)
         intCount = mcs.Count
@@ -1279,17 +1279,17 @@ Module MarkdownFormatter
             If colStrImg <> "" Then
 
                 colStrUrl = " src = """ + BookPages.ImagesRelativePath + "/" + colStrImg + """"
-                colStrTitle = If(colStrTitle = "", "", " title=""" + colStrTitle + """")
+                colStrTitle = If(colStrTitle = "", "", " title=""" + System.Security.SecurityElement.Escape(colStrTitle) + """")
 
                 colStrText = mc.Groups("text").Value
-                colStrText = If(colStrText = "", "", " alt = """ + colStrText + """")
+                colStrText = If(colStrText = "", "", " alt = """ + System.Security.SecurityElement.Escape(colStrText) + """")
 
                 rep = "<img class = ""width100""" & colStrUrl + colStrText + colStrTitle & " />"
                 sorMWork = Regex.Replace(sorMWork, pat, rep)
 
                 If booPayAtt Then
                     ' Up to four leading spaces are allowed before the removed definition.
-                    pat = "(?m)^( ){0,4}\[" & colStrCh1 & "]:.*$"
+                    pat = "(?m)^( ){0,4}\[" & EscapeRegex(colStrCh1) & "]:.*$"
                     sorMWork = Regex.Replace(sorMWork, pat, "")
                     booPayAtt = False
                 End If

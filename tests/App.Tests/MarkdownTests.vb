@@ -48,7 +48,7 @@ Public Class MarkdownTests
     <Fact>
     Public Sub ListsEndAtOneBlankLineAndChapterTenKeepsItsTitle()
         Dim text As String = "# Chapter 1" & vbLf & vbLf & "- apple" & vbLf & "- pear" & vbLf & vbLf & "Between the lists." & vbLf & vbLf &
-            "1. one" & vbLf & "2. two" & vbLf & vbLf
+            "### C# Basics ###" & vbLf & vbLf & "1. one" & vbLf & "2. two" & vbLf & vbLf
         For n As Integer = 2 To 10
             text &= "# Chapter " & n & vbLf & vbLf & "Text " & n & "." & vbLf & vbLf
         Next
@@ -60,6 +60,9 @@ Public Class MarkdownTests
             Assert.Matches("<ul>\s*<li>last item</li>\s*</ul>", all)
             Assert.Matches("<h1>\s*Chapter 10</h1>", all)
             Assert.DoesNotContain("</h1>0", all)
+            ' A "#" inside a heading's title stays in the title; the closing marks go with the line.
+            Assert.Matches("<h3>\s*C# Basics\s*</h3>", all)
+            Assert.DoesNotContain("</h3>#", all)
             Assert.Contains("<text>Chapter 10</text>", ProgramFixture.Entry(zip, "OEBPS/toc.ncx"))
         End Using
     End Sub
@@ -112,5 +115,11 @@ Public Class MarkdownTests
             ' The KF8 part (after its BOUNDARY record) has a flow table, FDST; MOBI 6 has none.
             Assert.Equal(kind = "mobi8", book.Contains("BOUNDARY") And book.Contains("FDST"))
         Next
+        ' A save path with no folder before the name puts the book in the program's folder, as EPUB does.
+        Dim inProgramFolder As String = Path.Combine(BookPages.AppDirectory, "mdmobiroot.mobi")
+        p.MakeBook("mdmobiroot", Manuscript, "mobi8", "/mdmobiroot.mobi")
+        Assert.False(File.Exists("/mdmobiroot.mobi"))
+        Assert.True(File.Exists(inProgramFolder))
+        File.Delete(inProgramFolder)
     End Sub
 End Class
