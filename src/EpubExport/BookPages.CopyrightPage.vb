@@ -42,60 +42,60 @@ Partial Module BookPages
         ' Word is hidden while the page is built and shown again at the end.
         WordApp.Visible = False
 
-        stcan = "<head>" & vbCrLf & "  <title>" & BookInfo.Title & "版权页</title>" & vbCrLf & "  <link href=""" & StylesheetFolder & "/" & StylesheetName & """ rel=""stylesheet"" type=""text/css"" />" & vbCrLf & "</head>" & vbCrLf & vbCrLf & "<body>" & vbCrLf
+        stcan = "<head>" & vbCrLf & "  <title>" & System.Security.SecurityElement.Escape(BookInfo.Title) & "版权页</title>" & vbCrLf & "  <link href=""" & StylesheetFolder & "/" & StylesheetName & """ rel=""stylesheet"" type=""text/css"" />" & vbCrLf & "</head>" & vbCrLf & vbCrLf & "<body>" & vbCrLf
         stcany = "<h2>开卷有益　快乐生活</h2>" & vbCrLf & vbCrLf & "<div class=""copyright"">" & vbCrLf
         stcanm = stcp & "<img src = ""../Images/cover.jpg"" width = ""100"" height = ""135"" alt = ""封面"" />" & stcpz & vbCrLf
 
         stb1 = "" : stb1y = "" : stb1m = "" : stb1j = "" : stb2c = "" : stb2a = "" : stb2d = "" : stb2m = "" : stb2j = "" : stb2das = "" : stb2ax = "" : stb3z = ""
 
         If BookInfo.Title <> "" Then
-            stb1 = stcp & "书名／" & BookInfo.Title & stcpz & vbCrLf
+            stb1 = stcp & "书名／" & System.Security.SecurityElement.Escape(BookInfo.Title) & stcpz & vbCrLf
         Else
-            stb1 = stcp & "书名／" & DefaultTitle & stcpz & vbCrLf
+            stb1 = stcp & "书名／" & System.Security.SecurityElement.Escape(DefaultTitle) & stcpz & vbCrLf
         End If
 
         If BookInfo.Language <> "" Then
-            stb1y = stcp & "作者／" & BookInfo.Language & stcpz & vbCrLf
+            stb1y = stcp & "作者／" & System.Security.SecurityElement.Escape(BookInfo.Language) & stcpz & vbCrLf
         End If
 
         If BookInfo.Identifier <> "" Then
-            stb1m = stcp & "译者／" & BookInfo.Identifier & stcpz & vbCrLf
+            stb1m = stcp & "译者／" & System.Security.SecurityElement.Escape(BookInfo.Identifier) & stcpz & vbCrLf
         End If
 
         If BookInfo.Coverage <> "" Then
-            stb1j = stcp & "刊期／" & BookInfo.Coverage & stcpz & vbCrLf
+            stb1j = stcp & "刊期／" & System.Security.SecurityElement.Escape(BookInfo.Coverage) & stcpz & vbCrLf
         End If
 
         If BookInfo.Subject <> "" Then
-            stb2c = stcp & "出版／" & BookInfo.Subject & stcpz & vbCrLf
+            stb2c = stcp & "出版／" & System.Security.SecurityElement.Escape(BookInfo.Subject) & stcpz & vbCrLf
         End If
 
         If BookInfo.Relation <> "" Then
-            stb2a = stcp & "出版日期／" & BookInfo.Relation & stcpz & vbCrLf
+            stb2a = stcp & "出版日期／" & System.Security.SecurityElement.Escape(BookInfo.Relation) & stcpz & vbCrLf
         End If
 
         If BookInfo.[Date] <> "" Then
-            stb2d = stcp & "开本／" & BookInfo.[Date] & stcpz & vbCrLf
+            stb2d = stcp & "开本／" & System.Security.SecurityElement.Escape(BookInfo.[Date]) & stcpz & vbCrLf
         End If
 
         If BookInfo.Pages <> "" Then
-            stb2m = stcp & "页码／" & BookInfo.Pages & stcpz & vbCrLf
+            stb2m = stcp & "页码／" & System.Security.SecurityElement.Escape(BookInfo.Pages) & stcpz & vbCrLf
         End If
 
         If BookInfo.Format <> "" Then
-            stb2j = stcp & "字数／" & BookInfo.Format & stcpz & vbCrLf
+            stb2j = stcp & "字数／" & System.Security.SecurityElement.Escape(BookInfo.Format) & stcpz & vbCrLf
         End If
 
         If BookInfo.Rights <> "" Then
-            stb2das = stcp & "ISBN／" & BookInfo.Rights & stcpz & vbCrLf
+            stb2das = stcp & "ISBN／" & System.Security.SecurityElement.Escape(BookInfo.Rights) & stcpz & vbCrLf
         End If
 
         If BookInfo.Contributor <> "" Then
-            stb2ax = stcp & "定价／" & BookInfo.Contributor & stcpz & vbCrLf
+            stb2ax = stcp & "定价／" & System.Security.SecurityElement.Escape(BookInfo.Contributor) & stcpz & vbCrLf
         End If
 
         If BookInfo.SeriesName <> "" Then
-            stb3z = stcp & "类别／" & BookInfo.SeriesName & stcpz & vbCrLf & vbCrLf
+            stb3z = stcp & "类别／" & System.Security.SecurityElement.Escape(BookInfo.SeriesName) & stcpz & vbCrLf & vbCrLf
         End If
 
         ' The order of this concatenation sets the line order on the page. Fields left empty
@@ -105,17 +105,17 @@ Partial Module BookPages
         stc = "" : stcdt = "" : stcw = "" : stcup = "" : stb3 = ""
 
         If BookInfo.SeriesIndex <> "" Then
-            stc = stcp & "排版制作／" & BookInfo.SeriesIndex & stcpz & vbCrLf
+            stc = stcp & "排版制作／" & System.Security.SecurityElement.Escape(BookInfo.SeriesIndex) & stcpz & vbCrLf
         Else
-            stc = stcp & "排版制作／" & DefaultCreator & stcpz & vbCrLf
+            stc = stcp & "排版制作／" & System.Security.SecurityElement.Escape(DefaultCreator) & stcpz & vbCrLf
         End If
 
         If BookInfo.FilePath <> "" Then
-            stcdt = stcp & "制作版本／" & BookInfo.FilePath & stcpz & vbCrLf
+            stcdt = stcp & "制作版本／" & System.Security.SecurityElement.Escape(BookInfo.FilePath) & stcpz & vbCrLf
         End If
 
         If BookInfo.SortKey <> "" Then
-            stcw = stcp & "制作时间／" & BookInfo.SortKey & stcpz & vbCrLf
+            stcw = stcp & "制作时间／" & System.Security.SecurityElement.Escape(BookInfo.SortKey) & stcpz & vbCrLf
         Else
             ' Without a stored value, today's date is used; the update time below uses the current
             ' date and time.
@@ -123,7 +123,7 @@ Partial Module BookPages
         End If
 
         If BookInfo.Editor <> "" Then
-            stcup = stcp & "更新时间／" & BookInfo.Editor & stcpz & vbCrLf
+            stcup = stcp & "更新时间／" & System.Security.SecurityElement.Escape(BookInfo.Editor) & stcpz & vbCrLf
         Else
             stcup = stcp & "更新时间／" & Now.ToString & stcpz & vbCrLf
         End If

@@ -27,7 +27,7 @@ Partial Module DocumentExporter
                 Pos = "</h2>"
             ' Front-matter title styles render as h2 without an anchor id, the same as level-2
             ' headings.
-            Case "前言标题", "TOC 标题", "简介标题", "说明标题", "老牛读书　快乐生活", "前言標題", "TOC 標題", "簡介標題", "說明標題", "老牛讀書　快樂生活", "版权信息", "版權資訊", "Preface", "TOC Heading", "TOC Title", "Copyright"
+            Case "前言标题", "TOC 标题", "简介标题", "说明标题", "老牛读书　快乐生活", "前言標題", "TOC 標題", "簡介標題", "說明標題", "老牛讀書　快樂生活", "版权信息", "版權資訊", "Preface Heading", "TOC Heading", "TOC Title", "Copyright"
                 Pre = "<h2>"
                 Pos = "</h2>"
             Case "标题 3", "標題 3", "Heading 3"

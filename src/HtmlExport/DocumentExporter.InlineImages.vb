@@ -78,10 +78,11 @@ Partial Module DocumentExporter
             Next
         Catch ex As Exception
             ' Any failure shows a message, releases Word and closes the progress form, then
-            ' returns normally, so the caller cannot tell from the return.
+            ' passes the exception on, so the caller stops instead of using the released objects.
             MsgBox(UiLocalizer.Resources.GetString("PromptPicErrer", UiLocalizer.UiCulture))
             ReleaseWordObjects()
             ProgressForm.Close()
+            Throw
         End Try
     End Sub
 

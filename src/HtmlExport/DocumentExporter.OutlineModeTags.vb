@@ -99,7 +99,7 @@ Partial Module DocumentExporter
                     Case "标题 2", "标题 2,文标题", "附录标题2", "標題 2", "標題 2,文標題", "附錄標題2", "Heading 2"
                         str_Tag_Start = "<h2>"
                         str_Tag_End = "</h2>"
-                    Case "前言标题", "TOC 标题", "简介标题", "说明标题", "老牛读书　快乐生活", "前言標題", "TOC 標題", "簡介標題", "說明標題", "老牛讀書　快樂生活", "版权信息", "版權資訊", "Preface", "TOC Heading", "TOC Title", "Copyright"
+                    Case "前言标题", "TOC 标题", "简介标题", "说明标题", "老牛读书　快乐生活", "前言標題", "TOC 標題", "簡介標題", "說明標題", "老牛讀書　快樂生活", "版权信息", "版權資訊", "Preface Heading", "TOC Heading", "TOC Title", "Copyright"
                         str_Tag_Start = "<h2>"
                         str_Tag_End = "</h2>"
                     Case "标题 3", "標題 3", "Heading 3"
@@ -266,7 +266,7 @@ Partial Module DocumentExporter
                         ' of this method, so it sees the text without markup. Only AllLevels mode
                         ' makes this call.
                         BookPages.MarkInitialSection("h2", obj_Style_Range.Range.Text)
-                    Case "前言标题", "TOC 标题", "简介标题", "说明标题", "老牛读书　快乐生活", "前言標題", "TOC 標題", "簡介標題", "說明標題", "老牛讀書　快樂生活", "版权信息", "版權資訊", "Preface", "TOC Heading", "TOC Title", "Copyright"
+                    Case "前言标题", "TOC 标题", "简介标题", "说明标题", "老牛读书　快乐生活", "前言標題", "TOC 標題", "簡介標題", "說明標題", "老牛讀書　快樂生活", "版权信息", "版權資訊", "Preface Heading", "TOC Heading", "TOC Title", "Copyright"
                         str_Tag_Start = "<h2>"
                         str_Tag_End = "</h2>"
                     Case "标题 3", "標題 3", "Heading 3"
